@@ -48,6 +48,7 @@ Partial Module mdlBrareNo
             .PBarPlus()
         End With
 
+        If Not BPArtikel_Initialisieren(True) Then GoTo Fehler
         If Not BPArtikel2_Initialisieren(False) Then GoTo Fehler
         With frmSplashScreen
             .PBarPlus()

@@ -8,7 +8,24 @@ Partial Module mdlbpkonstArtikel
     Public BPARTIKEL_EINH As BpNT.AutoField
     Public BPARTIKEL_KUBEZ1 As BpNT.AutoField
     Public BPARTIKEL_STSCHL As BpNT.AutoField
+    Public BPARTIKEL_AUCWEBKZ As BpNT.AutoField
+    Public BPARTIKEL_AUCWEBID As BpNT.AutoField
+    Public BPARTIKEL_LTZAEND As BpNT.AutoField
+    Public BPARTIKEL_ERSTBZR As BpNT.AutoField
 #End Region
+
+    Public Sub BPKonstArtikel_init()
+        On Error Resume Next
+        BPARTIKEL_ARTIKELART = BPArtikel.Fields("Artikelart")
+        BPARTIKEL_ARTNR = BPArtikel.Fields("ArtNr")
+        BPARTIKEL_EINH = BPArtikel.Fields("EinH")
+        BPARTIKEL_KUBEZ1 = BPArtikel.Fields("KUBEZ1")
+        BPARTIKEL_STSCHL = BPArtikel.Fields("STSCHL")
+        BPARTIKEL_AUCWEBKZ = BPArtikel.Fields("AucWebKz")
+        BPARTIKEL_AUCWEBID = BPArtikel.Fields("AucWebID")
+        BPARTIKEL_LTZAEND = BPArtikel.Fields("LtzAend")
+        BPARTIKEL_ERSTBZR = BPArtikel.Fields("ErstBzr")
+    End Sub
 
     ''' <summary>
     ''' This is idempotent through BPTabelleInitialisiert. It returns False only when the Artikel
@@ -407,6 +424,30 @@ Partial Module mdlbpkonstArtikel
             Protokoll.WriteEntry("BPGetVerfuegbareMenge: " & Meldung, 999)
         End If
         Return verfMenge
+    End Function
+
+    ''' <summary>
+    ''' Summe der Menge (Mge) des Artikels in den Kundenlagern, d.h. den Lagern aus Mandant_LagS mit
+    ''' gesetztem KdLagKz. Verschiebt BPLager.
+    ''' </summary>
+    Public Function BPGetMengeInKundenLagern(ByVal BPArtnr As String) As Double
+        Dim Menge As Double = 0
+        Try
+            BPMandant_Lags.First()
+            Do Until BPMandant_Lags.Eof
+                If BooleanNotDBnull(BPMandant_Lags.Fields("KdLagKz").Value, False) Then
+                    BPLager.Indices("LagNr").Select()
+                    BPLager.SetKey()
+                    BPLager_LagNR.AsString = BPMandant_Lags.Fields("LagNr").Text
+                    BPLager_ArtNR.AsString = BPArtnr
+                    If BPLager.GotoKey() Then Menge += DoubleNOTDBNull(BPLager.Fields("Mge").Value, 0)
+                End If
+                BPMandant_Lags.Next()
+            Loop
+        Catch ex As Exception
+            Protokoll.WriteErrorEntry("BPGetMengeInKundenLagern: " & ex.Message)
+        End Try
+        Return Menge
     End Function
 
 End Module
