@@ -1,6 +1,6 @@
 Imports BpNT
 ''' <summary>
-''' Tabelle Benutzer (Index Name); liefert die Berechtigung des angemeldeten Benutzers.
+''' Tabelle Benutzer (Index Nr = Name); liefert die Berechtigung des angemeldeten Benutzers.
 ''' </summary>
 Module mdlBPKonstBenutzer
     Public BPBenutzer As AutoDataSet

@@ -50,7 +50,7 @@ Module mdlBPKonstMandant
     End Function
 
     ''' <summary>
-    ''' Liest alle Einheiten mit ihrem Mengenfaktor (Einh, Mengenfaktor) in
+    ''' Liest alle Einheiten mit ihrem Mengenfaktor (Einh, MgeFkt) in
     ''' BPMandant_Einh_Mengenfaktor_Hash; ein leerer Faktor zählt als 1.
     ''' </summary>
     Public Sub BPMandant_Einh_MengenfaktorHash_Einlesen()
@@ -58,7 +58,7 @@ Module mdlBPKonstMandant
         Try
             BPMandant_Einh.First()
             Do Until BPMandant_Einh.Eof
-                BPMandant_Einh_Mengenfaktor_Hash(StringNOTDBNull(BPMandant_Einh.Fields.Item("Einh").Text, "")) = DoubleNOTDBNull(BPMandant_Einh.Fields.Item("Mengenfaktor").Value, 1)
+                BPMandant_Einh_Mengenfaktor_Hash(StringNOTDBNull(BPMandant_Einh.Fields.Item("Einh").Text, "")) = DoubleNOTDBNull(BPMandant_Einh.Fields.Item("MgeFkt").Value, 1)
                 BPMandant_Einh.Next()
             Loop
         Catch ex As Exception

@@ -123,7 +123,7 @@ Module mdlBPLogin
     ''' </summary>
     Public Function BPBenutzer_Berechtigungsbezeichnung(ByVal Benutzer As String) As String
         Try
-            BPBenutzer.Indices("Name").Select()
+            BPBenutzer.Indices("Nr").Select()
             BPBenutzer.SetKey()
             BPBenutzer.Fields("Name").AsString = Benutzer
             If BPBenutzer.GotoKey() Then
