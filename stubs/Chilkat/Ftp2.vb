@@ -126,6 +126,7 @@ Namespace Chilkat
             Return Liste()(index).Modified
         End Function
 
+        ''' <summary>Unix-Rechte wie "-rw-r--r--"; leer, wenn der Server per MLSD listet (FluentFTP liefert dann keine).</summary>
         Public Function GetPermissions(index As Integer) As String
             Return Liste()(index).RawPermissions
         End Function
@@ -138,25 +139,25 @@ Namespace Chilkat
         ''' <summary>Lädt die lokale Datei in den aktuellen entfernten Ordner (oder den Pfad remoteFilename).</summary>
         Public Function PutFile(localFilename As String, remoteFilename As String) As Boolean
             Dim modus = If(RestartNext, FtpRemoteExists.Resume, FtpRemoteExists.Overwrite)
-            Return Uebertragen(localFilename, True,
+            Return Uebertragen(localFilename, True, Function() New FileInfo(localFilename).Length,
                                Function() m_Client.UploadFile(localFilename, remoteFilename, modus, False, FtpVerify.None, AddressOf Fortschritt_Hoch))
         End Function
 
         Public Function GetFile(remoteFilename As String, localFilename As String) As Boolean
             Dim modus = If(RestartNext, FtpLocalExists.Resume, FtpLocalExists.Overwrite)
-            Return Uebertragen(localFilename, False,
+            Return Uebertragen(localFilename, False, Function() m_Client.GetFileSize(remoteFilename, 0),
                                Function() m_Client.DownloadFile(localFilename, remoteFilename, modus, FtpVerify.None, AddressOf Fortschritt_Runter))
         End Function
 
         ' Gemeinsamer Ablauf von PutFile/GetFile: Beginn-Ereignis, Übertragung, Ende-Ereignis.
-        Private Function Uebertragen(lokal As String, hoch As Boolean, uebertragung As Func(Of FtpStatus)) As Boolean
+        Private Function Uebertragen(lokal As String, hoch As Boolean, groesse As Func(Of Long), uebertragung As Func(Of FtpStatus)) As Boolean
             RestartNext = False
             m_Abgebrochen = False
             m_Prozent = -1
             m_LetzterHeartbeat = Now
             Dim ok = Ausfuehren(Sub()
                                     If EnableEvents Then
-                                        Dim beginn As New FtpTreeEventArgs With {.Path = lokal, .NumBytes = If(hoch, New FileInfo(lokal).Length, 0)}
+                                        Dim beginn As New FtpTreeEventArgs With {.Path = lokal, .NumBytes = groesse()}
                                         If hoch Then RaiseEvent OnBeginUploadFile(Me, beginn) Else RaiseEvent OnBeginDownloadFile(Me, beginn)
                                     End If
                                     If uebertragung() <> FtpStatus.Success Then Throw New InvalidOperationException("Die Übertragung ist fehlgeschlagen.")
