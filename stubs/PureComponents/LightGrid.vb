@@ -45,7 +45,7 @@ Namespace PureComponents.EntrySet.Lists
         ''' <summary>Mausklick auf eine Zelle.</summary>
         Public Event CellClick(ByVal source As Object, ByVal e As CellClickEventArgs)
         Public Event CellDoubleClick(ByVal source As Object, ByVal e As CellDoubleClickEventArgs)
-        ''' <summary>Eine andere Zeile wurde mit der Tastatur gewählt.</summary>
+        ''' <summary>Eine andere Zeile wurde mit der Tastatur gewählt (nicht mit der Maus, nicht vom Code).</summary>
         Public Event RowSelected(ByVal sender As Object, ByVal e As RowSelectedEventArgs)
         ''' <summary>Zeilen kamen aus der Datenquelle hinzu (Row: die neue Zeile) oder wurden neu gebunden (Row: Nothing).</summary>
         Public Event RowsChange(ByVal source As Object, ByVal e As ChangeEventArgs)
@@ -72,7 +72,9 @@ Namespace PureComponents.EntrySet.Lists
 
             Protected Overrides Sub OnMouseWheel(e As System.Windows.Forms.MouseEventArgs)
                 MyBase.OnMouseWheel(e)
-                CType(Me.Parent, LightGrid).OnMouseWheel(e)
+                CType(Me.Parent, LightGrid).MausradMelden(e)
+                ' Schon gemeldet: nicht noch einmal an das Grid als Elternelement weiterreichen.
+                If TypeOf e Is System.Windows.Forms.HandledMouseEventArgs Then CType(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
             End Sub
         End Class
 
@@ -87,6 +89,7 @@ Namespace PureComponents.EntrySet.Lists
         Private _AllowEditing As Boolean = True
         Private Reihenfolge As New List(Of LightGridRow)
         Private CodeAuswahl As Boolean
+        Private GemeldeteZeile As LightGridRow
         Private Ordnet As Boolean
 
         Public Sub New()
@@ -229,7 +232,8 @@ Namespace PureComponents.EntrySet.Lists
             End Get
             Set(value As LightGridSelectionMode)
                 _SelectionMode = value
-                Raster.MultiSelect = (value = LightGridSelectionMode.MultiRow)
+                ' FullRow und MultiRow: mehrere Zeilen (Strg/Umschalt); RowSelect, FullRowSelect: eine Zeile.
+                Raster.MultiSelect = (value = LightGridSelectionMode.MultiRow OrElse value = LightGridSelectionMode.FullRow)
             End Set
         End Property
 
@@ -472,10 +476,11 @@ Namespace PureComponents.EntrySet.Lists
         Friend Sub Neuordnen()
             If Ordnet OrElse Rows Is Nothing Then Return
             Ordnet = True
+            Dim VorherCode As Boolean = CodeAuswahl
             Try
                 Dim Gewaehlt As List(Of LightGridRow) = GewaehlteZeilen()
                 Dim Aktuell As LightGridRow = CurrentRow
-                Dim ErsteZeile As Integer = If(Raster.RowCount > 0, Raster.FirstDisplayedScrollingRowIndex, -1)
+                Dim ErsteZeile As Integer = If(Raster.RowCount > 0, ErsteSichtbare(), -1)
 
                 For i As Integer = 0 To Rows.Count - 1
                     Rows(i)._Index = i
@@ -494,22 +499,43 @@ Namespace PureComponents.EntrySet.Lists
                         Sortierspalte.Anzeige.HeaderCell.SortGlyphDirection = If(Faktor < 0, System.Windows.Forms.SortOrder.Descending, System.Windows.Forms.SortOrder.Ascending)
                     End If
                 End If
+                Dim Gleich As Boolean = Folge.SequenceEqual(Reihenfolge) AndAlso Raster.RowCount = Folge.Count
                 Reihenfolge = Folge
+                If Gleich Then
+                    Raster.Invalidate()
+                    Return
+                End If
 
-                If Style.ListStyle.RowHeight > 0 Then Raster.RowTemplate.Height = Style.ListStyle.RowHeight
                 CodeAuswahl = True
-                Raster.RowCount = 0
-                If Raster.ColumnCount > 0 Then Raster.RowCount = Reihenfolge.Count
+                Dim Zeilenhoehe As Integer = Style.ListStyle.RowHeight
+                If Zeilenhoehe > 0 AndAlso Raster.RowTemplate.Height <> Zeilenhoehe Then
+                    Raster.RowTemplate.Height = Zeilenhoehe
+                    Raster.RowCount = 0
+                End If
+                ' Nur die Zahl ändern (nicht erst leeren): so bleibt die aktuelle Zelle möglichst, wo sie ist.
+                Dim Anzahl As Integer = If(Raster.ColumnCount > 0, Reihenfolge.Count, 0)
+                If Raster.RowCount <> Anzahl Then Raster.RowCount = Anzahl
                 Raster.ClearSelection()
-                If Aktuell IsNot Nothing AndAlso Reihenfolge.Contains(Aktuell) Then ZeileWaehlen(Aktuell, -1, True)
-                For Each Zeile As LightGridRow In Gewaehlt
-                    Dim Pos As Integer = Reihenfolge.IndexOf(Zeile)
-                    If Pos >= 0 Then Raster.Rows(Pos).Selected = True
-                Next
-                If ErsteZeile >= 0 AndAlso ErsteZeile < Raster.RowCount Then Raster.FirstDisplayedScrollingRowIndex = ErsteZeile
+                Dim AktuellPos As Integer = If(Aktuell Is Nothing, -1, Reihenfolge.IndexOf(Aktuell))
+                If AktuellPos >= 0 Then
+                    If Raster.CurrentCell Is Nothing OrElse Raster.CurrentCell.RowIndex <> AktuellPos Then
+                        ZeileWaehlen(Aktuell, -1, True)
+                    Else
+                        Raster.Rows(AktuellPos).Selected = True
+                    End If
+                ElseIf Raster.CurrentCell IsNot Nothing AndAlso Not Raster.MultiSelect Then
+                    Raster.Rows(Raster.CurrentCell.RowIndex).Selected = True
+                End If
+                If Raster.MultiSelect Then
+                    For Each Zeile As LightGridRow In Gewaehlt
+                        Dim Pos As Integer = Reihenfolge.IndexOf(Zeile)
+                        If Pos >= 0 Then Raster.Rows(Pos).Selected = True
+                    Next
+                End If
+                If ErsteZeile >= 0 AndAlso ErsteZeile < Raster.RowCount AndAlso ErsteSichtbare() <> ErsteZeile Then RollenAuf(ErsteZeile)
                 Raster.Invalidate()
             Finally
-                CodeAuswahl = False
+                CodeAuswahl = VorherCode
                 Ordnet = False
             End Try
         End Sub
@@ -574,7 +600,7 @@ Namespace PureComponents.EntrySet.Lists
         Public ReadOnly Property DrawedRows As LightGridRow()
             Get
                 If Reihenfolge.Count = 0 Then Return New LightGridRow() {}
-                Dim Erste As Integer = Math.Max(0, Raster.FirstDisplayedScrollingRowIndex)
+                Dim Erste As Integer = ErsteSichtbare()
                 Dim Anzahl As Integer = Raster.DisplayedRowCount(True)
                 If Anzahl <= 0 Then Anzahl = Math.Max(1, Raster.ClientSize.Height \ Math.Max(1, Raster.RowTemplate.Height))
                 Anzahl = Math.Min(Anzahl, Reihenfolge.Count - Erste)
@@ -586,7 +612,35 @@ Namespace PureComponents.EntrySet.Lists
         Public Sub ScrollToRow(index As Integer)
             If index < 0 OrElse index >= Rows.Count OrElse Raster.RowCount = 0 Then Return
             Dim Pos As Integer = Reihenfolge.IndexOf(Rows(index))
-            If Pos >= 0 Then Raster.FirstDisplayedScrollingRowIndex = Pos
+            If Pos >= 0 Then RollenAuf(Pos)
+        End Sub
+
+        ''' <summary>Die oberste sichtbare Zeile der Anzeige, aus dem Bildlaufversatz des Rasters.</summary>
+        Private Function ErsteSichtbare() As Integer
+            Dim Versatz As Integer = Raster.VerticalScrollingOffset
+            Dim Oben As Integer = 0
+            For Pos As Integer = 0 To Raster.RowCount - 1
+                Oben += Raster.Rows.SharedRow(Pos).Height
+                If Oben > Versatz Then Return Pos
+            Next
+            Return 0
+        End Function
+
+        Private Sub RollenAuf(Pos As Integer)
+            If Pos < 0 OrElse Pos >= Raster.RowCount Then Return
+            Raster.FirstDisplayedScrollingRowIndex = Pos
+            If ErsteSichtbare() = Pos Then Return
+            ' Mono merkt sich FirstDisplayedScrollingRowIndex nur: dann über die Bildlaufleiste des Rasters rollen.
+            Dim Leiste As System.Windows.Forms.VScrollBar = Raster.Controls.OfType(Of System.Windows.Forms.VScrollBar)().FirstOrDefault()
+            If Leiste Is Nothing OrElse Not Leiste.Visible Then Return
+            Dim Versatz As Integer = 0
+            For i As Integer = 0 To Pos - 1
+                Versatz += Raster.Rows.SharedRow(i).Height
+            Next
+            Versatz = Math.Max(Leiste.Minimum, Math.Min(Versatz, Leiste.Maximum - Leiste.LargeChange + 1))
+            Leiste.Value = Versatz
+            Dim Melden As Reflection.MethodInfo = GetType(System.Windows.Forms.ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Melden?.Invoke(Leiste, New Object() {New System.Windows.Forms.ScrollEventArgs(System.Windows.Forms.ScrollEventType.ThumbPosition, Versatz)})
         End Sub
 
         Public Property CurrentRow As LightGridRow
@@ -600,6 +654,14 @@ Namespace PureComponents.EntrySet.Lists
                 If value IsNot Nothing Then ZeileWaehlen(value, -1, True)
             End Set
         End Property
+
+        ''' <summary>MouseWheel kommt nur vom Raster (Mono schickt das Rad zusätzlich ans Grid selbst).</summary>
+        Protected Overrides Sub OnMouseWheel(e As System.Windows.Forms.MouseEventArgs)
+        End Sub
+
+        Friend Sub MausradMelden(e As System.Windows.Forms.MouseEventArgs)
+            MyBase.OnMouseWheel(e)
+        End Sub
 
         Protected Overrides Sub OnFontChanged(e As EventArgs)
             MyBase.OnFontChanged(e)
@@ -643,22 +705,43 @@ Namespace PureComponents.EntrySet.Lists
                 End If
                 Dim Zielspalte As Integer = Spalte
                 If Zielspalte < 0 OrElse Zielspalte >= Raster.ColumnCount OrElse Not Raster.Columns(Zielspalte).Visible Then
-                    Dim Erste As System.Windows.Forms.DataGridViewColumn = Raster.Columns.GetFirstColumn(System.Windows.Forms.DataGridViewElementStates.Visible)
+                    Dim Erste As System.Windows.Forms.DataGridViewColumn = Raster.Columns.Cast(Of System.Windows.Forms.DataGridViewColumn).
+                        Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).FirstOrDefault()
                     Zielspalte = If(Erste Is Nothing, -1, Erste.Index)
                 End If
-                If Zielspalte >= 0 AndAlso Not Raster.MultiSelect Then
-                    Raster.CurrentCell = Raster(Zielspalte, Pos)
+                If Not Raster.MultiSelect Then
+                    If Zielspalte >= 0 Then Raster.CurrentCell = Raster(Zielspalte, Pos)
+                    Raster.ClearSelection()
                 End If
                 Raster.Rows(Pos).Selected = True
+                GemeldeteZeile = Zeile
             Finally
                 CodeAuswahl = Vorher
             End Try
         End Sub
 
         Private Sub Raster_SelectionChanged(sender As Object, e As EventArgs) Handles Raster.SelectionChanged
-            If CodeAuswahl OrElse Raster.Maus OrElse Raster.CurrentCell Is Nothing Then Return
+            If Raster.CurrentCell Is Nothing Then Return
             Dim Zelle As LightGridCell = ZelleAn(Raster.CurrentCell.RowIndex, Raster.CurrentCell.ColumnIndex)
-            If Zelle IsNot Nothing Then RaiseEvent RowSelected(Me, New RowSelectedEventArgs(Zelle))
+            If Zelle Is Nothing OrElse Zelle.Row Is GemeldeteZeile Then Return
+            GemeldeteZeile = Zelle.Row
+            If CodeAuswahl OrElse Raster.Maus OrElse Not Raster.Focused Then Return
+            RaiseEvent RowSelected(Me, New RowSelectedEventArgs(Zelle))
+        End Sub
+
+        ''' <summary>Ein Mausklick wählt die Zeile gleich beim Drücken (ohne Strg/Umschalt nur sie).</summary>
+        Private Sub Raster_CellMouseDown(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles Raster.CellMouseDown
+            If e.RowIndex < 0 OrElse e.RowIndex >= Raster.RowCount OrElse e.Button <> System.Windows.Forms.MouseButtons.Left Then Return
+            If Raster.MultiSelect AndAlso (System.Windows.Forms.Control.ModifierKeys And (System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift)) <> 0 Then Return
+            Dim Vorher As Boolean = CodeAuswahl
+            CodeAuswahl = True
+            Try
+                Raster.ClearSelection()
+                Raster.Rows(e.RowIndex).Selected = True
+                GemeldeteZeile = ZelleAn(e.RowIndex, 0)?.Row
+            Finally
+                CodeAuswahl = Vorher
+            End Try
         End Sub
 
         Private Sub Raster_CellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Raster.CellClick
