@@ -208,14 +208,6 @@ Namespace PureComponents.EntrySet.Lists
             End Set
         End Property
 
-        Public Property ShowFocusRectangle As Boolean
-            Get
-                Return Raster.StandardTab
-            End Get
-            Set(value As Boolean)
-            End Set
-        End Property
-
         ''' <summary>Die Zellen lassen sich nicht im Grid bearbeiten; die Eigenschaft wird nur gehalten.</summary>
         Public Property AllowEditing As Boolean
             Get
@@ -263,6 +255,7 @@ Namespace PureComponents.EntrySet.Lists
         Public Property ShowListNavigator As Boolean
         Public Property ShowTotalRow As Boolean
         Public Property ShowSelectedCellBorder As Boolean = True
+        Public Property ShowFocusRectangle As Boolean = True
         Public Property StatusRowMode As LightGridStatusRowMode = LightGridStatusRowMode.Default
         Public Property TotalRowColumn As LightGridColumn
         Public Property TotalRowFunction As LightGridTotalRowFunction = LightGridTotalRowFunction.None

@@ -201,7 +201,7 @@ Namespace PureComponents.EntrySet.Lists
         End Property
 
         ''' <summary>Stelle der Zelle in ihrer Zeile (= Spaltenindex).</summary>
-        Public ReadOnly Property Index As Integer
+        Friend ReadOnly Property Index As Integer
             Get
                 If _Row Is Nothing Then Return -1
                 Return _Row.Cells.IndexOf(Me)

@@ -85,12 +85,6 @@ Namespace PureComponents.EntrySet.Lists
             Me.Liste = Liste
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Liste.Count
-            End Get
-        End Property
-
         Default Public ReadOnly Property Item(index As Integer) As Node
             Get
                 Return CType(Liste(index), Node)
