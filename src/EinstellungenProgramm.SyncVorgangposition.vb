@@ -50,9 +50,9 @@ Public Class frmEinstSyncVorgangposition
         ' These name lists supply the explicit column list for the demo-order query in
         ' ComboASVorschauDemoNr_Textchange.
         AStransactionsFeldnamenListe.Clear()
-        AStransactionsFeldnamenListe = FBGetFieldnames("transactions", FB_CON_evretro)
+        AStransactionsFeldnamenListe = FBGetFieldnames("transactions", FB_CON_byzo)
         ASapOrdersFeldnamenListe.Clear()
-        ASapOrdersFeldnamenListe = FBGetFieldnames("apOrders", FB_CON_evretro)
+        ASapOrdersFeldnamenListe = FBGetFieldnames("apOrders", FB_CON_byzo)
 
 
         'Demo-Artikel einstellen
@@ -69,7 +69,7 @@ Public Class frmEinstSyncVorgangposition
         str2 += "(""transactions"".""Sku"" <> '')" & vbCrLf
 
 
-        FBFillDataset("astransactionslimit", 150, "", str2, "", FB_CON_evretro, Nothing)
+        FBFillDataset("astransactionslimit", 150, "", str2, "", FB_CON_byzo, Nothing)
         For Each modd In FBDataset.Tables("astransactionslimit").Rows()
             tmpitem = modd("OrderNr").ToString & "," & modd("Sku").ToString & ", " & modd("Name").ToString
             str1 = tmpitem
@@ -77,7 +77,7 @@ Public Class frmEinstSyncVorgangposition
         Next
 
         'Ggf. die letzten 10 Bestellpositionen einfügen
-        If FBGetRecordcount("""transactions""", "", FB_CON_evretro) > 50 Then
+        If FBGetRecordcount("""transactions""", "", FB_CON_byzo) > 50 Then
             str2 = "SELECT first 10 ""apOrders"".""OrderNr"",""transactions"".""ID"",""transactions"".""Sku"",""address"".""Name"",""address"".""Company""" & vbCrLf
             str2 += " FROM " & vbCrLf
             str2 += """transactions""" & vbCrLf
@@ -86,7 +86,7 @@ Public Class frmEinstSyncVorgangposition
             str2 += " WHERE " & vbCrLf
             str2 += "(""transactions"".""Sku"" IS NOT NULL) AND " & vbCrLf
             str2 += "(""transactions"".""Sku"" <> '') order by ""ID"" desc;" & vbCrLf
-            FBFillDataset("astransactionslimit", 150, "", str2, "", FB_CON_evretro, Nothing)
+            FBFillDataset("astransactionslimit", 150, "", str2, "", FB_CON_byzo, Nothing)
             For Each d In FBDataset.Tables("astransactionslimit").Rows()
                 tmpitem = d("OrderNr").ToString & "," & d("Sku").ToString & ", " & d("Name").ToString
                 str1 = tmpitem
@@ -710,7 +710,7 @@ Public Class frmEinstSyncVorgangposition
         If IsIde() = True Then
             Protokoll.WriteEntry(sql, 999)
         End If
-        FBFillDataset("astransactions", 160, "", sql, "", FB_CON_evretro, Nothing)
+        FBFillDataset("astransactions", 160, "", sql, "", FB_CON_byzo, Nothing)
 
 
         Try

@@ -332,7 +332,7 @@ Partial Public Class frmAbgleich
             Protokoll.WriteEntry(Meldung, 999)
         End If
 
-        FBFillDataset("ASNEUBESTELLUNG", 170, "", SQLStatement, "", FB_CON_evretro, Nothing)
+        FBFillDataset("ASNEUBESTELLUNG", 170, "", SQLStatement, "", FB_CON_byzo, Nothing)
         If FBDataset.Tables("ASNEUBESTELLUNG").Rows.Count = 0 Then
             Meldung = "Keine neuen Adressen von Bestellungen gefunden, die nicht schon zugewiesen wurden."
             Protokoll.WriteEntryProcedure(Meldung, 999)
@@ -424,7 +424,7 @@ Partial Public Class frmAbgleich
                     ' intact.
                     SQLStatement += "'" & Neue_AdrNr.Replace("'", "''") & "');"
 
-                    FBExecuteSQLNonQuery(SQLStatement, FB_CON_evretro)
+                    FBExecuteSQLNonQuery(SQLStatement, FB_CON_byzo)
 
                     With BPAdressen
                         .First()

@@ -5,16 +5,16 @@ Public Class frmDiagnose
 
 
         sSQL = "Delete from ""StockItemHistory"";"
-        FBExecuteSQLNonQuery(sSQL, FB_CON_evretro)
+        FBExecuteSQLNonQuery(sSQL, FB_CON_byzo)
 
         sSQL = "Delete from ""StockItemDetail"";"
-        FBExecuteSQLNonQuery(sSQL, FB_CON_evretro)
+        FBExecuteSQLNonQuery(sSQL, FB_CON_byzo)
 
         sSQL = "delete from ""StockItem"";"
-        FBExecuteSQLNonQuery(sSQL, FB_CON_evretro)
+        FBExecuteSQLNonQuery(sSQL, FB_CON_byzo)
 
         sSQL = "delete from ""StockItemDetail"";"
-        FBExecuteSQLNonQuery(sSQL, FB_CON_evretro)
+        FBExecuteSQLNonQuery(sSQL, FB_CON_byzo)
 
         cmdDeleteasarticles.BackColor = Color.LightGreen
 
@@ -57,10 +57,10 @@ Public Class frmDiagnose
         Loop
 
         sSQL = "Delete from BRARENO where asorderid is not null;"
-        FBExecuteSQLNonQuery(sSQL, FB_CON_evretro)
+        FBExecuteSQLNonQuery(sSQL, FB_CON_byzo)
 
         sSQL = "Delete from BRARENO where asuserid is null;"
-        FBExecuteSQLNonQuery(sSQL, FB_CON_evretro)
+        FBExecuteSQLNonQuery(sSQL, FB_CON_byzo)
 
         cmdDeleteVorgang.BackColor = Color.LightGreen
 
@@ -118,7 +118,7 @@ Public Class frmDiagnose
     Private Sub cmdDeleteManufacturers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteManufacturers.Click
         Dim sSQL As String = ""
         sSQL = "Delete from ""Manufacturer"""
-        FBExecuteSQLNonQuery(sSQL, FB_CON_evretro)
+        FBExecuteSQLNonQuery(sSQL, FB_CON_byzo)
 
 
         cmdDeleteManufacturers.BackColor = Color.LightGreen
@@ -159,7 +159,7 @@ Public Class frmDiagnose
         ' Together with the two deletes in cmdDeleteVorgang_Click, this removes every
         ' BRARENO row.
         sSQL = "Delete from ""BRARENO"" where ASUSERID is not null"
-        FBExecuteSQLNonQuery(sSQL, FB_CON_evretro)
+        FBExecuteSQLNonQuery(sSQL, FB_CON_byzo)
 
 
         cmdAdressenLöschen.BackColor = Color.LightGreen

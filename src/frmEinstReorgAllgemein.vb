@@ -32,7 +32,7 @@ Public Class frmEinstReorgAllgemein
         Else
             Try
                 ' Without a backslash InStrRev gives 0 and Left returns an empty string.
-                dlg.InitialDirectory = Left(txtASCFHINTERGRUNDBILD.Text, InStrRev(txtASCFHINTERGRUNDBILD.Text, "\"))
+                dlg.InitialDirectory = Strings.Left(txtASCFHINTERGRUNDBILD.Text, InStrRev(txtASCFHINTERGRUNDBILD.Text, "\"))
             Catch ex As Exception
                 dlg.InitialDirectory = "C:\"
             End Try

@@ -45,7 +45,7 @@ Public Class frmEinstReorgPosKorrektur
         strsql += " WHERE "
         strsql += " (brareno.ASORDERPOSID is null);"
 
-        FBFillDataset("KORREKTUR", 220, "", strsql, "", FB_CON_evretro, Nothing)
+        FBFillDataset("KORREKTUR", 220, "", strsql, "", FB_CON_byzo, Nothing)
 
         ' With no rows, the controls are hidden and binding is skipped. This also happens after
         ' the last open positions have been marked.
@@ -144,7 +144,7 @@ Public Class frmEinstReorgPosKorrektur
             strsql += CStr(Val(Bestellposition)) & ","
             strsql += "'<manuell_ausgebucht>'"
             strsql += ");"
-            FBExecuteSQLNonQuery(strsql, FB_CON_evretro)
+            FBExecuteSQLNonQuery(strsql, FB_CON_byzo)
             i += 1
             PBarFortschritt.Value = i
         Next
@@ -186,7 +186,7 @@ Public Class frmEinstReorgPosKorrektur
                 strsql += Zeile.Item("ID").ToString & ","
                 strsql += "'<manuell_ausgebucht>'"
                 strsql += ");"
-                FBExecuteSQLNonQuery(strsql, FB_CON_evretro)
+                FBExecuteSQLNonQuery(strsql, FB_CON_byzo)
                 i += 1
                 PBarFortschritt.Value = i
             End If

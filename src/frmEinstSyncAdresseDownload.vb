@@ -39,16 +39,16 @@ Public Class frmEinstSyncAdresseDownload
         ' This fills the demo list with 10 addresses that have a name. Entries read "ID - Name
         ' City", and the combo sorts them as text.
         sql = "select first 10 " & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "ID" & Chr(34) & ", " & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "Name" & Chr(34) & "," & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "CityName" & Chr(34) & " from " & Chr(34) & "address" & Chr(34) & " where CHAR_LENGTH(" & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "Name" & Chr(34) & ")>0;"
-        FBFillDataset("addresslimit", 80, "", sql, "", FB_CON_evretro, Nothing)
+        FBFillDataset("addresslimit", 80, "", sql, "", FB_CON_byzo, Nothing)
         For Each dr As DataRow In FBDataset.Tables.Item("addresslimit").Rows
             addresszeile = dr.Item("ID").ToString & " - " & dr.Item("Name").ToString & " " & dr.Item("CityName").ToString
             ComboASVorschauDemoAdrNr.Items.Add(addresszeile)
         Next
 
         ' For more than 80 addresses, the 30 highest IDs are added as well.
-        If FBGetRecordcount(Chr(34) & "address" & Chr(34), "", FB_CON_evretro) > 80 Then
+        If FBGetRecordcount(Chr(34) & "address" & Chr(34), "", FB_CON_byzo) > 80 Then
             sql = "select first 30 " & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "ID" & Chr(34) & ", " & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "Name" & Chr(34) & "," & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "CityName" & Chr(34) & " from " & Chr(34) & "address" & Chr(34) & " where CHAR_LENGTH(" & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "Name" & Chr(34) & ")>0 order by " & Chr(34) & "ID" & Chr(34) & " desc;"
-            FBFillDataset("addresslimit", 80, "", sql, "", FB_CON_evretro, Nothing)
+            FBFillDataset("addresslimit", 80, "", sql, "", FB_CON_byzo, Nothing)
             For Each dr As DataRow In FBDataset.Tables.Item("addresslimit").Rows
                 addresszeile = dr.Item("ID").ToString & " - " & dr.Item("Name").ToString & " " & dr.Item("CityName").ToString
                 ComboASVorschauDemoAdrNr.Items.Add(addresszeile)
@@ -647,9 +647,9 @@ weiter:
         End If
         Protokoll.WriteEntry("------------ Demo Adressnummer: " & addressnr & " ------------", 999)
         ASaddressFeldnamenListe.Clear()
-        ASaddressFeldnamenListe = FBGetFieldnames("address", FB_CON_evretro)
+        ASaddressFeldnamenListe = FBGetFieldnames("address", FB_CON_byzo)
         ASebayuserFeldnamenListe.Clear()
-        ASebayuserFeldnamenListe = FBGetFieldnames("ebayuser", FB_CON_evretro)
+        ASebayuserFeldnamenListe = FBGetFieldnames("ebayuser", FB_CON_byzo)
 
         sql = "Select " & vbNewLine
         For Each feldname In ASaddressFeldnamenListe
@@ -678,7 +678,7 @@ weiter:
         End If
 
 
-        FBFillDataset("asaddress", 82, "", sql, "", FB_CON_evretro, Nothing)
+        FBFillDataset("asaddress", 82, "", sql, "", FB_CON_byzo, Nothing)
         ' If the fill failed and the table is absent, the exception is logged and the previous
         ' variables stay loaded.
         Try

@@ -165,7 +165,7 @@ Public Class frmVoraussetzungenPrüfen
         ' ends when RunWorkerCompleted moves the status away from LAEUFT, or after the fourth
         ' click on Abbruch, because the counter must exceed 3.
         While BGWPrecheck_Status = BGW_Status.LAEUFT
-            Application.DoEvents()
+            System.Windows.Forms.Application.DoEvents()
             If Abbruch_Angefordert_Counter > 3 Then Exit While
         End While
         Abbruch_Angefordert_Counter = 0
@@ -358,7 +358,7 @@ Public Class frmVoraussetzungenPrüfen
         BPCHECK_Tabellen.Add(BPTabellenname_Auswahl.ANSPRECHPARTNER)
         BPCHECK_Tabellen.Add(BPTabellenname_Auswahl.ARTIKEL)
         BPCHECK_Tabellen.Add(BPTabellenname_Auswahl.ARTIKELLIEFERANTEN)
-        BPCHECK_Tabellen.Add(BPTabellenname_Auswahl.ARTIKELSTUECKLISTEN)
+        BPCHECK_Tabellen.Add(BPTabellenname_Auswahl.ARTIKELSTUECKLISTE)
         BPCHECK_Tabellen.Add(BPTabellenname_Auswahl.LAGER)
         BPCHECK_Tabellen.Add(BPTabellenname_Auswahl.LAGERBESTAND)
         BPCHECK_Tabellen.Add(BPTabellenname_Auswahl.VORGANG)
@@ -381,7 +381,7 @@ Public Class frmVoraussetzungenPrüfen
                     DGVBPCheck_Eintrag_E = "Artikel"
                 Case BPTabellenname_Auswahl.ARTIKELLIEFERANTEN
                     DGVBPCheck_Eintrag_E = "Artikellieferanten"
-                Case BPTabellenname_Auswahl.ARTIKELSTUECKLISTEN
+                Case BPTabellenname_Auswahl.ARTIKELSTUECKLISTE
                     DGVBPCheck_Eintrag_E = "Artikelstücklisten"
                 Case BPTabellenname_Auswahl.LAGER
                     DGVBPCheck_Eintrag_E = "Lager"

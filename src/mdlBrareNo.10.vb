@@ -1,4 +1,4 @@
-Module mdlBrareNo
+Partial Module mdlBrareNo
 
   ''' <summary>
   ''' Reads the SMTP settings for error notices from APPPARAMETER into SMTPProtokollParameter. Unset

@@ -55,7 +55,7 @@ Partial Module mdlBrareNo
             SQLQuery = SQLQuery + " ORDER BY R.RDB$FIELD_POSITION"
             ' Returns False before the remaining tables are read. Changes already made for earlier
             ' tables stay.
-            If Not FBFillDataset("ALLEFELDER", 30, "", SQLQuery, "", FB_CON_evretro, Nothing) Then
+            If Not FBFillDataset("ALLEFELDER", 30, "", SQLQuery, "", FB_CON_byzo, Nothing) Then
                 Meldung = "Konnte keine Feldliste für Tabelle: " & strZielTAbelle & " einlesen. Bitte prüfen Sie das Protokoll."
                 Protokoll.WriteEntry(Meldung, 999)
                 MessageBox.Show(Meldung)
@@ -124,7 +124,7 @@ Partial Module mdlBrareNo
 
             ElseIf Zieltabellen.Contains(dr.Item("ZIELTABELLE").ToString) = False Then
                 'nichts
-            ElseIf FBExistsField(dr.Item("ZielTabelle").ToString, dr.Item("Feldname").ToString, FB_CON_evretro, False) = False Then
+            ElseIf FBExistsField(dr.Item("ZielTabelle").ToString, dr.Item("Feldname").ToString, FB_CON_byzo, False) = False Then
                 ' This hides by field name and target table, so the rows of that field for every
                 ' marketplace and source table go invisible, not just this ID.
                 SQLQuery = "Update Feldzuweisungen set Invisible=1" & " " & " where Feldname='" & dr.Item("Feldname").ToString & "' and Zieltabelle='" & dr.Item("Zieltabelle").ToString & "';"

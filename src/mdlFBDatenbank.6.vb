@@ -3,21 +3,6 @@ Imports System.IO
 
 Partial Module mdlFBDatenbank
 
-    Structure FBDasiScriptStruct
-        Dim Datenbankdateiname As String
-        Dim ProgrammName As String
-    End Structure
-
-
-    ''' <summary>
-    ''' Result is False on failure, and Message then holds the exception text.
-    ''' </summary>
-    Structure FBExecuteQueryWithParameterResult
-        Dim Message As String
-        Dim Result As Boolean
-    End Structure
-
-
     ' Die Namen der Felder, die benötigt werden.
 
     ' Liste besteht aus Name@@@Feld

@@ -1,7 +1,5 @@
 Partial Module mdlFBDatenbank
 
-    Public Const FBPROTECTIONKEY As String = "YOUR_PROTECTION_KEY"
-
 
     ''' <summary>
     ''' Liest einen Programmparameter aus der Firebird-Datenbanktabelle und gibt ihn zurück

@@ -1,6 +1,5 @@
 Imports FirebirdSql.Data.FirebirdClient
 Partial Module mdlFBDatenbank
-    Public Const FBPROTECTIONKEY As String = "REPLACE_WITH_PROTECTION_KEY"
     Public Enum FBProgramParameterType
         [STRING]
         PASSWORD
@@ -10,6 +9,9 @@ Partial Module mdlFBDatenbank
         [DATE]
         [LONG]
     End Enum
+    ''' <summary>
+    ''' Result is False on failure, and Message then holds the exception text.
+    ''' </summary>
     Public Structure FBExecuteQueryWithParameterResult
         Dim Result As Boolean
         Dim Message As String
