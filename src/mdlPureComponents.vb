@@ -268,4 +268,81 @@ Module mdlPureComponents
         Return list
     End Function
 
+    ''' <summary>
+    ''' Sammelt alle Steuerelemente unterhalb von Container, auch in Panels und Gruppen.
+    ''' </summary>
+    Public Sub PureAddContainerControls(Container As Control, list As ArrayList)
+        For Each ctl As Control In Container.Controls
+            list.Add(ctl)
+            If ctl.HasChildren Then PureAddContainerControls(ctl, list)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Gegenstück zu FB_Formularfelder_Laden für die PureComponents-Steuerelemente (und die
+    ''' WinForms-Steuerelemente daneben): der Name ohne Präfix (txt, chk, Combo, nud, dtp) ist der
+    ''' Parametername, ein Tag mit "indirekt" wird übersprungen, ein Kennwortfeld (PasswordChar)
+    ''' wird entschlüsselt gelesen. Fehlende Parameter legt FBGetProgrammParameter an.
+    ''' Steuerelemente = Nothing: alle Steuerelemente des Formulars.
+    ''' </summary>
+    Public Function Pure_Formularfelder_Laden(frm As Form, Optional Tabellenname As String = "APPPARAMETER", Optional FBCon As FirebirdSql.Data.FirebirdClient.FbConnection = Nothing, Optional Steuerelemente As ArrayList = Nothing) As Boolean
+        If IsNothing(Steuerelemente) Then Steuerelemente = PureAllControls(frm)
+        For Each ctl As Control In Steuerelemente
+            If InStr(StringNotNothing(ctl.Tag, "").ToLower, "indirekt") > 0 Then Continue For
+            If ctl.Name.StartsWith("txt", StringComparison.CurrentCultureIgnoreCase) AndAlso TypeOf ctl Is System.Windows.Forms.TextBox Then
+                If Kennwortfeld(ctl) Then
+                    ctl.Text = StringNOTDBNull(FBGetProgrammParameter(Mid(ctl.Name, 4), FBProgramParameterType.PASSWORD, Tabellenname, FBCon), "")
+                Else
+                    ctl.Text = StringNOTDBNull(FBGetProgrammParameter(Mid(ctl.Name, 4), FBProgramParameterType.STRING, Tabellenname, FBCon), "")
+                End If
+            ElseIf ctl.Name.StartsWith("chk", StringComparison.CurrentCultureIgnoreCase) AndAlso TypeOf ctl Is System.Windows.Forms.CheckBox Then
+                CType(ctl, System.Windows.Forms.CheckBox).Checked = BooleanNotDBnull(FBGetProgrammParameter(Mid(ctl.Name, 4), FBProgramParameterType.BOOLEAN, Tabellenname, FBCon), False)
+            ElseIf ctl.Name.StartsWith("combo", StringComparison.CurrentCultureIgnoreCase) AndAlso TypeOf ctl Is System.Windows.Forms.ComboBox Then
+                ctl.Text = StringNOTDBNull(FBGetProgrammParameter(Mid(ctl.Name, 6), FBProgramParameterType.STRING, Tabellenname, FBCon), "")
+            ElseIf ctl.Name.StartsWith("nud", StringComparison.CurrentCultureIgnoreCase) AndAlso TypeOf ctl Is NumericUpDown Then
+                Dim nud As NumericUpDown = CType(ctl, NumericUpDown)
+                ' Werte außerhalb des Bereichs werden auf Minimum bzw. Maximum gesetzt.
+                Dim Wert As Decimal = CDec(DoubleNOTDBNull(FBGetProgrammParameter(Mid(ctl.Name, 4), FBProgramParameterType.DOUBLE, Tabellenname, FBCon), 0))
+                nud.Value = Math.Min(nud.Maximum, Math.Max(nud.Minimum, Wert))
+            ElseIf ctl.Name.StartsWith("dtp", StringComparison.CurrentCultureIgnoreCase) AndAlso TypeOf ctl Is DateTimePicker Then
+                Dim dtp As DateTimePicker = CType(ctl, DateTimePicker)
+                Dim Datum As Date = DateNOTDBNull(FBGetProgrammParameter(Mid(ctl.Name, 4), FBProgramParameterType.DATE, Tabellenname, FBCon), #1/1/1900#)
+                dtp.Value = If(Datum < dtp.MinDate, dtp.MinDate, If(Datum > dtp.MaxDate, dtp.MaxDate, Datum))
+            End If
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Gegenstück zu FB_Formularfelder_Schreiben: schreibt die Felder mit den Regeln von
+    ''' Pure_Formularfelder_Laden zurück (fehlende Parameter werden angelegt). Kennwortfelder werden
+    ''' mit FBPROTECTIONKEY verschlüsselt gespeichert, Kontrollkästchen als 1/0.
+    ''' </summary>
+    Public Function Pure_Formularfelder_Schreiben(frm As Form, Optional Tabellenname As String = "APPPARAMETER", Optional FBCon As FirebirdSql.Data.FirebirdClient.FbConnection = Nothing, Optional Steuerelemente As ArrayList = Nothing) As Boolean
+        If IsNothing(Steuerelemente) Then Steuerelemente = PureAllControls(frm)
+        For Each ctl As Control In Steuerelemente
+            If InStr(StringNotNothing(ctl.Tag, "").ToLower, "indirekt") > 0 Then Continue For
+            If ctl.Name.StartsWith("txt", StringComparison.CurrentCultureIgnoreCase) AndAlso TypeOf ctl Is System.Windows.Forms.TextBox Then
+                If Kennwortfeld(ctl) Then
+                    FBSetProgrammParameter(Mid(ctl.Name, 4), FBProgramParameterType.PASSWORD, Text_Verschluesseln(FBPROTECTIONKEY, ctl.Text), Tabellenname, FBCon)
+                Else
+                    FBSetProgrammParameter(Mid(ctl.Name, 4), FBProgramParameterType.STRING, ctl.Text, Tabellenname, FBCon)
+                End If
+            ElseIf ctl.Name.StartsWith("chk", StringComparison.CurrentCultureIgnoreCase) AndAlso Not ctl.Name.StartsWith("chkListbox", StringComparison.CurrentCultureIgnoreCase) AndAlso TypeOf ctl Is System.Windows.Forms.CheckBox Then
+                FBSetProgrammParameter(Mid(ctl.Name, 4), FBProgramParameterType.BOOLEAN, CShort(If(CType(ctl, System.Windows.Forms.CheckBox).Checked, 1, 0)), Tabellenname, FBCon)
+            ElseIf ctl.Name.StartsWith("combo", StringComparison.CurrentCultureIgnoreCase) AndAlso TypeOf ctl Is System.Windows.Forms.ComboBox Then
+                FBSetProgrammParameter(Mid(ctl.Name, 6), FBProgramParameterType.STRING, ctl.Text, Tabellenname, FBCon)
+            ElseIf ctl.Name.StartsWith("nud", StringComparison.CurrentCultureIgnoreCase) AndAlso TypeOf ctl Is NumericUpDown Then
+                FBSetProgrammParameter(Mid(ctl.Name, 4), FBProgramParameterType.DOUBLE, CDbl(CType(ctl, NumericUpDown).Value), Tabellenname, FBCon)
+            ElseIf ctl.Name.StartsWith("dtp", StringComparison.CurrentCultureIgnoreCase) AndAlso TypeOf ctl Is DateTimePicker Then
+                FBSetProgrammParameter(Mid(ctl.Name, 4), FBProgramParameterType.DATE, CType(ctl, DateTimePicker).Value, Tabellenname, FBCon)
+            End If
+        Next
+        Return True
+    End Function
+
+    Private Function Kennwortfeld(ctl As Control) As Boolean
+        Return CType(ctl, System.Windows.Forms.TextBox).PasswordChar <> vbNullChar OrElse CType(ctl, System.Windows.Forms.TextBox).UseSystemPasswordChar
+    End Function
+
 End Module

@@ -665,4 +665,61 @@ Module mdlWasserzeichen
 
     End Function
 
+    ''' <summary>
+    ''' Füllt Wasserzeichen aus den Einstellungen der Seite "Wasserzeichen"
+    ''' (frmEinstSyncArtikWasserzeichen, Parameter WASSERZEICHEN_* in APPPARAMETER). Ohne lesbare
+    ''' Logodatei bleibt die Grafik aus. Originalbild setzt der Aufrufer je Bild.
+    ''' </summary>
+    Public Sub Wasserzeichen_Initialisieren()
+        Wasserzeichen = New Wasserzeichen_Felder
+        With Wasserzeichen
+            .USE_TEXT = CBool(FBGetProgrammParameter("WASSERZEICHEN_USE_TEXT", FBProgramParameterType.BOOLEAN, "APPPARAMETER", Nothing))
+            .TEXT_POSITION = CStr(FBGetProgrammParameter("WASSERZEICHEN_TEXT_POSITION", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+            .TEXT_TRANSPARENCY = CStr(FBGetProgrammParameter("WASSERZEICHEN_TEXT_TRANSPARENCY", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+            .WATERMARK_TEXT = New PureComponents.EntrySet.Controls.EditBox
+            .WATERMARK_TEXT.Text = CStr(FBGetProgrammParameter("WASSERZEICHEN_TEXT", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+            ' Schrift als Text des FontConverters ("Arial, 20pt, style=Bold"), Farbe als HTML-Farbe ("#808080" oder "Gray").
+            Try
+                .WATERMARK_TEXT.Font = CType(System.ComponentModel.TypeDescriptor.GetConverter(GetType(Font)).ConvertFromInvariantString(CStr(FBGetProgrammParameter("WASSERZEICHEN_TEXT_SCHRIFT", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))), Font)
+            Catch ex As Exception
+                .WATERMARK_TEXT.Font = New Font("Arial", 20, FontStyle.Bold)
+            End Try
+            If IsNothing(.WATERMARK_TEXT.Font) Then .WATERMARK_TEXT.Font = New Font("Arial", 20, FontStyle.Bold)
+            .WATERMARK_TEXT.ForeColor = Wasserzeichen_Farbe("WASSERZEICHEN_TEXT_FARBE", Color.Gray)
+
+            .USE_GRAPHIC = CBool(FBGetProgrammParameter("WASSERZEICHEN_USE_GRAPHIC", FBProgramParameterType.BOOLEAN, "APPPARAMETER", Nothing))
+            .GRAPHIC_POSITION = CStr(FBGetProgrammParameter("WASSERZEICHEN_GRAPHIC_POSITION", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+            .GRAPHIC_TRANSPARENCY = CStr(FBGetProgrammParameter("WASSERZEICHEN_GRAPHIC_TRANSPARENCY", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+            .GRAPHIC_TRANSPARENCY_COLOR = Wasserzeichen_Farbe("WASSERZEICHEN_GRAPHIC_TRANSPARENCY_COLOR", Color.White)
+            .GRAPHIC_AUTOTRANSPARENCY = CBool(FBGetProgrammParameter("WASSERZEICHEN_GRAPHIC_AUTOTRANSPARENCY", FBProgramParameterType.BOOLEAN, "APPPARAMETER", Nothing))
+            .GRAPHIC_CONVERT2GREY = CBool(FBGetProgrammParameter("WASSERZEICHEN_GRAPHIC_CONVERT2GREY", FBProgramParameterType.BOOLEAN, "APPPARAMETER", Nothing))
+            ' 0 (nicht eingestellt) ergäbe ein Logo der Größe 0: dann 25 % der Bildgröße.
+            .GRAPHIC_SCALE = CInt(FBGetProgrammParameter("WASSERZEICHEN_GRAPHIC_SCALE", FBProgramParameterType.DOUBLE, "APPPARAMETER", Nothing))
+            If .GRAPHIC_SCALE <= 0 Then .GRAPHIC_SCALE = 25
+
+            Dim Logodatei As String = CStr(FBGetProgrammParameter("WASSERZEICHEN_GRAPHIC_DATEI", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+            If .USE_GRAPHIC Then
+                Try
+                    ' Über den Speicher geladen, damit die Datei nicht gesperrt bleibt.
+                    .LOGOBILD = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(Logodatei)))
+                Catch ex As Exception
+                    .USE_GRAPHIC = False
+                    Meldung = "Die Logodatei für das Wasserzeichen (" & Logodatei & ") kann nicht geladen werden - es wird ohne Grafik weitergearbeitet: " & ex.Message
+                    Protokoll.WriteErrorEntry("Wasserzeichen_Initialisieren: " & Meldung)
+                End Try
+            End If
+        End With
+        Protokoll.WriteEntry("Wasserzeichen_Initialisieren: Text: " & Wasserzeichen.USE_TEXT.ToString & ", Grafik: " & Wasserzeichen.USE_GRAPHIC.ToString, 999)
+    End Sub
+
+    Private Function Wasserzeichen_Farbe(ByVal Parametername As String, ByVal Vorgabe As Color) As Color
+        Dim Farbtext As String = CStr(FBGetProgrammParameter(Parametername, FBProgramParameterType.STRING, "APPPARAMETER", Nothing)).Trim
+        If Farbtext = "" Then Return Vorgabe
+        Try
+            Return ColorTranslator.FromHtml(Farbtext)
+        Catch ex As Exception
+            Return Vorgabe
+        End Try
+    End Function
+
 End Module
