@@ -50,15 +50,19 @@ Module mdlBPKonstVorgang
         Protokoll.WriteEntry(Meldung, ProtokollGruppe.Vorgang)
 
         ' Die Formeln sehen die Spalten als transactions_<Spalte> und apOrders_<Spalte>, wie in den
-        ' Einstellungen zur Vorgangposition.
+        ' Einstellungen zur Vorgangposition; geladen werden nur die Spalten, die eine Formel nennt.
+        Formel = ""
+        For Each Zuweisung As DataRow In Feldzuweisungen.Rows
+            Formel &= Zuweisung.Item("Feldzuweisung").ToString.ToUpper & ","
+        Next
         If AStransactionsFeldnamenListe.Count = 0 Then AStransactionsFeldnamenListe = FBGetFieldnames("transactions", FB_CON_byzo)
         If ASapOrdersFeldnamenListe.Count = 0 Then ASapOrdersFeldnamenListe = FBGetFieldnames("apOrders", FB_CON_byzo)
         SQL = "Select " & vbNewLine
         For Each Spalte As String In AStransactionsFeldnamenListe
-            SQL &= " ""transactions"".""" & Spalte & """ as transactions_" & Spalte & "," & vbNewLine
+            If InStr(Formel, "TRANSACTIONS_" & Spalte.ToUpper) > 0 Then SQL &= " ""transactions"".""" & Spalte & """ as transactions_" & Spalte & "," & vbNewLine
         Next
         For Each Spalte As String In ASapOrdersFeldnamenListe
-            SQL &= " ""apOrders"".""" & Spalte & """ as apOrders_" & Spalte & "," & vbNewLine
+            If InStr(Formel, "APORDERS_" & Spalte.ToUpper) > 0 Then SQL &= " ""apOrders"".""" & Spalte & """ as apOrders_" & Spalte & "," & vbNewLine
         Next
         SQL &= " ""transactions"".""OrderDBID"" as BPPOS_ORDERDBID" & vbNewLine
         SQL &= " FROM ""transactions"" LEFT OUTER JOIN ""apOrders"" ON (""transactions"".""OrderDBID"" = ""apOrders"".""ID"")" & vbNewLine
