@@ -572,7 +572,7 @@ Namespace BpNT
 
     ''' <summary>Die Felder eines AutoDataSet.</summary>
     Public Class AutoFields
-        Implements IEnumerable
+        Implements IEnumerable(Of AutoField)
 
         Private ReadOnly liste As List(Of AutoField)
 
@@ -594,14 +594,18 @@ Namespace BpNT
             End Get
         End Property
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+        Public Function GetEnumerator() As IEnumerator(Of AutoField) Implements IEnumerable(Of AutoField).GetEnumerator
+            Return liste.GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return liste.GetEnumerator()
         End Function
     End Class
 
     ''' <summary>Die Indizes eines AutoDataSet.</summary>
     Public Class AutoIndices
-        Implements IEnumerable
+        Implements IEnumerable(Of AutoIndex)
 
         Private ReadOnly liste As List(Of AutoIndex)
 
@@ -623,7 +627,11 @@ Namespace BpNT
             End Get
         End Property
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+        Public Function GetEnumerator() As IEnumerator(Of AutoIndex) Implements IEnumerable(Of AutoIndex).GetEnumerator
+            Return liste.GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return liste.GetEnumerator()
         End Function
     End Class

@@ -5,7 +5,7 @@ Namespace BpNT
 
     ''' <summary>Alle Tabellen (For Each: die obersten), Item findet auch Untertabellen über ihren vollen Namen, z. B. "Mandant_ArtAP".</summary>
     Public Class AutoDataSetInfos
-        Implements IEnumerable
+        Implements IEnumerable(Of AutoDataSetInfo)
 
         Private ReadOnly liste As List(Of AutoDataSetInfo)
 
@@ -40,7 +40,11 @@ Namespace BpNT
             End Get
         End Property
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+        Public Function GetEnumerator() As IEnumerator(Of AutoDataSetInfo) Implements IEnumerable(Of AutoDataSetInfo).GetEnumerator
+            Return liste.GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return liste.GetEnumerator()
         End Function
     End Class
@@ -96,7 +100,7 @@ Namespace BpNT
     End Class
 
     Public Class AutoFieldInfos
-        Implements IEnumerable
+        Implements IEnumerable(Of AutoFieldInfo)
 
         Private ReadOnly liste As List(Of AutoFieldInfo)
 
@@ -118,7 +122,11 @@ Namespace BpNT
             End Get
         End Property
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+        Public Function GetEnumerator() As IEnumerator(Of AutoFieldInfo) Implements IEnumerable(Of AutoFieldInfo).GetEnumerator
+            Return liste.GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return liste.GetEnumerator()
         End Function
     End Class
@@ -177,7 +185,7 @@ Namespace BpNT
     End Class
 
     Public Class AutoIndexInfos
-        Implements IEnumerable
+        Implements IEnumerable(Of AutoIndexInfo)
 
         Private ReadOnly liste As List(Of AutoIndexInfo)
 
@@ -199,7 +207,11 @@ Namespace BpNT
             End Get
         End Property
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+        Public Function GetEnumerator() As IEnumerator(Of AutoIndexInfo) Implements IEnumerable(Of AutoIndexInfo).GetEnumerator
+            Return liste.GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return liste.GetEnumerator()
         End Function
     End Class
