@@ -1,7 +1,7 @@
 #!/bin/bash
-# Installiert, was BrareNo auf einem neuen Debian-Rechner braucht (nur was fehlt).
+# Installiert, was BrareNo auf einem neuen Debian-Rechner braucht (nur was fehlt; Firebird: firebird.sh).
 set -e
-pakete="mono-complete xvfb xauth libgdiplus firebird3.0-server firebird3.0-utils python3-aiosmtpd fonts-dejavu-core"
+pakete="mono-complete xvfb xauth libgdiplus python3-aiosmtpd fonts-dejavu-core"
 fehlt=""
 for p in $pakete; do
   dpkg -s "$p" >/dev/null 2>&1 || fehlt="$fehlt $p"

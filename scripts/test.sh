@@ -1,14 +1,27 @@
 #!/bin/bash
 # Installiert, was fehlt, baut BrareNo mit den Stand-ins und führt alle Tests aus.
+# Die Tests laufen auf eigenen, frischen Daten: eigene Datenbank und Shop-Datenbank, ERP-Daten
+# und CommonAppDataFolder (/usr/share/BrareNo, in einem eigenen Mount-Namensraum überblendet),
+# so bleiben die Daten des Anwenders unberührt.
 # Letzte Zeile: "N passed, N failed" aus der Zusammenfassung des xunit-Runners.
 set -e
 cd "$(dirname "$0")/.."
+repo=$(pwd)
 bash scripts/pakete.sh >/tmp/brareno-pakete.log 2>&1 || { cat /tmp/brareno-pakete.log; exit 1; }
-bash scripts/firebird.sh
 dotnet build tests/BrareNo.Tests.vbproj -nologo -clp:ErrorsOnly
+
+T=$(mktemp -d /tmp/brareno-test.XXXX)
+chmod 0777 "$T"
+mkdir -p "$T/appdata" "$T/fb"
+chown firebird:firebird "$T/fb" 2>/dev/null || true
+cp -r stubs/BpNT/Daten "$T/bpnt"
+BRARENO_FB_DATA="$T/fb" BRARENO_INI_DIR="$T/appdata/Datenbank" bash scripts/firebird.sh
+
 cd tests/bin/Debug/net48
 set +e
-LANG=de_DE.UTF-8 MONO_IOMAP=all xvfb-run -a mono runner/xunit.console.exe BrareNo.Tests.dll -noappdomain -parallel none | tee /tmp/brareno-tests.log
+export BRARENO_TESTORDNER="$T" BPNT_DATEN="$T/bpnt" BRARENO_FDB="$T/fb/BRARENO.FDB" BRARENO_SHOP_FDB="$T/fb/SHOP.FDB"
+export LANG=de_DE.UTF-8 MONO_IOMAP=all
+unshare -m bash -c "mkdir -p /usr/share/BrareNo && mount --bind '$T/appdata' /usr/share/BrareNo && exec xvfb-run -a -s '-screen 0 1280x1024x24' mono runner/xunit.console.exe BrareNo.Tests.dll -noappdomain -parallel none" 2>&1 | tee /tmp/brareno-tests.log
 rc=${PIPESTATUS[0]}
 set -e
 python3 - <<'PY'
@@ -16,7 +29,7 @@ import re
 t=open('/tmp/brareno-tests.log',encoding='utf-8',errors='replace').read()
 m=re.findall(r'Total: (\d+), Errors: (\d+), Failed: (\d+), Skipped: (\d+)',t)
 if not m:
-    print("0 passed, 1 failed"); raise SystemExit
+    print("0 passed, 1 failed"); open('/tmp/brareno-summary.txt','w').write("0 passed, 1 failed\n"); raise SystemExit
 tot,err,fail,skip=map(int,m[-1])
 line=f"{tot-fail-skip-err} passed, {fail+err} failed"+(f", {skip} skipped" if skip else "")
 print(line)
