@@ -45,9 +45,9 @@ Module mdlBPLogin
         End Try
         Protokoll.WriteEntry("büro+ Version: " & Version, 999)
 
-        ' z.B. "10.3.6305": erste Zahl = Hauptnummer, letzte Zahl = Build-Nummer
+        ' z.B. "10.3.6305" oder "6201": erste von mehreren Zahlen = Hauptnummer, letzte Zahl = Build-Nummer
         Teile = Version.Split("."c, " "c)
-        BPProgrammversionHauptnummer = CInt(Val(Teile(0)))
+        If Teile.Length > 1 Then BPProgrammversionHauptnummer = CInt(Val(Teile(0)))
         BPProgrammversionBuildNummer = CInt(Val(Teile(Teile.Length - 1)))
         Return BPProgrammversion & "|" & BPProgrammversionBuildNummer.ToString
     End Function
