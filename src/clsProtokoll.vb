@@ -27,7 +27,7 @@ Public Class clsProtokoll
         End Get
     End Property
 
-    Public Sub WriteEntry(ByVal Text As String, ByVal Stufe As Integer)
+    Public Sub WriteEntry(ByVal Text As String, Optional ByVal Stufe As Integer = 999)
         If Stufe >= 10 AndAlso Stufe < 999 AndAlso Protokoll_Protokollierstufe < Stufe Then Exit Sub
         Schreiben(Stufenname(Stufe), Text)
     End Sub

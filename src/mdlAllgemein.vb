@@ -316,6 +316,13 @@ Module mdlAllgemein
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Anzahl der noch nicht zugewiesenen Adressdubletten (Einträge in USER_DUBLETTE).
+    ''' </summary>
+    Public Function DublettenPruefung() As Integer
+        Return FBGetRecordcount("USER_DUBLETTE", "", Nothing)
+    End Function
+
 #End Region
 
 #Region "Dateien und Ordner"
