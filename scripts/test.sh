@@ -21,7 +21,7 @@ cd tests/bin/Debug/net48
 set +e
 export BRARENO_TESTORDNER="$T" BPNT_DATEN="$T/bpnt" BRARENO_FDB="$T/fb/BRARENO.FDB" BRARENO_SHOP_FDB="$T/fb/SHOP.FDB"
 export LANG=de_DE.UTF-8 MONO_IOMAP=all
-unshare -m bash -c "mkdir -p /usr/share/BrareNo && mount --bind '$T/appdata' /usr/share/BrareNo && exec xvfb-run -a -s '-screen 0 1280x1024x24' mono runner/xunit.console.exe BrareNo.Tests.dll -noappdomain -parallel none" 2>&1 | tee /tmp/brareno-tests.log
+unshare -m bash -c "mkdir -p /usr/share/BrareNo && mount --bind '$T/appdata' /usr/share/BrareNo && exec timeout -k 10 2400 xvfb-run -a -s '-screen 0 1280x1024x24' mono runner/xunit.console.exe BrareNo.Tests.dll -noappdomain -parallel none" 2>&1 | tee /tmp/brareno-tests.log
 rc=${PIPESTATUS[0]}
 set -e
 python3 - <<'PY'

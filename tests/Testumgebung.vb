@@ -1,4 +1,9 @@
-' Gemeinsame Werte der Tests: wo scripts/firebird.sh die Datenbanken anlegt.
+Imports BrareNo
+
+' Gemeinsame Schritte der Tests. scripts/test.sh legt für jeden Lauf frische Daten an: die eigene
+' Datenbank und die Shop-Datenbank (BRARENO_FDB, BRARENO_SHOP_FDB), die ERP-Daten (BPNT_DATEN)
+' und CommonAppDataFolder mit BrareNo.INI. Die Tests laufen nacheinander in einem Prozess; die
+' Schritte hier laufen je einmal, so wie das Programm sie beim Start und Anmelden aufruft.
 Public Module Testumgebung
 
     Public ReadOnly Property EigeneDatenbank As String
@@ -6,5 +11,48 @@ Public Module Testumgebung
             Return If(Environment.GetEnvironmentVariable("BRARENO_FDB"), "/var/lib/firebird/3.0/data/BRARENO.FDB")
         End Get
     End Property
+
+    Public ReadOnly Property ShopDatenbank As String
+        Get
+            Return If(Environment.GetEnvironmentVariable("BRARENO_SHOP_FDB"), "/var/lib/firebird/3.0/data/SHOP.FDB")
+        End Get
+    End Property
+
+    Public ReadOnly Property ErpDaten As String
+        Get
+            Return Environment.GetEnvironmentVariable("BPNT_DATEN")
+        End Get
+    End Property
+
+    ''' <summary>Wie frmLogin_Load: die eigene Datenbank über BrareNo.INI öffnen.</summary>
+    Public Sub EigeneDatenbankOeffnen()
+        If FB_Tabellen IsNot Nothing AndAlso FB_Tabellen.State = ConnectionState.Open Then Exit Sub
+        FB_Tabellen = Nothing
+        FB_Database_Connectionstring()
+        Assert.True(FBConnectToDatabase(FBcsb.ToString), Meldung)
+        Global.BrareNo.My.MyProject.Forms.frmLogin.Startparameter()
+    End Sub
+
+    ''' <summary>Die Werte der Seite „Datenbankzugriff“ für die Shop-Datenbank, dann ASDatenbankOeffnen.</summary>
+    Public Sub ShopDatenbankOeffnen()
+        EigeneDatenbankOeffnen()
+        FBSetProgrammParameter("ASFBSQLServerIP", FBProgramParameterType.STRING, "localhost", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("ASFBSQLPort", FBProgramParameterType.STRING, "3050", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("ASFBSQLUserID", FBProgramParameterType.STRING, "SYSDBA", "APPPARAMETER", Nothing)
+        ' Kennwortfelder speichert die Seite verschlüsselt (Pure_Formularfelder_Schreiben).
+        FBSetProgrammParameter("ASFBSQLPassword", FBProgramParameterType.PASSWORD, Text_Verschluesseln(FBPROTECTIONKEY, "masterkey"), "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("ASFBSQLAlias", FBProgramParameterType.STRING, ShopDatenbank, "APPPARAMETER", Nothing)
+        Assert.True(ASDatenbankOeffnen(), Meldung)
+    End Sub
+
+    ''' <summary>Was cmdOK_Click vor der Lizenzprüfung aufruft, ohne die Lizenzprüfung selbst;
+    ''' danach wie cmdOK_Click: ERP anmelden und alle Tabellen öffnen.</summary>
+    Public Sub ErpAnmelden()
+        EigeneDatenbankOeffnen()
+        If BPapp IsNot Nothing Then Exit Sub
+        Assert.True(BPCheckIfClientisInstalled())
+        Assert.True(BPInitialisieren("Supervisor", "geheim", "MANDANT1", "Musterfirma GmbH", "NEXT"), Meldung)
+        Assert.True(BP_Tabellen_Initialisieren(), Meldung)
+    End Sub
 
 End Module
