@@ -2,7 +2,9 @@
 # Installiert, was fehlt, baut BrareNo mit den Stand-ins und führt alle Tests aus.
 # Die Tests laufen auf eigenen, frischen Daten: eigene Datenbank und Shop-Datenbank, ERP-Daten
 # und CommonAppDataFolder (/usr/share/BrareNo, in einem eigenen Mount-Namensraum überblendet),
-# so bleiben die Daten des Anwenders unberührt.
+# so bleiben die Daten des Anwenders unberührt. Ebenso bekommt der Lauf eine eigene /etc/hosts, in
+# der der Host-Name des Update-Servers auf eine eigene Loopback-Adresse zeigt (UPDATE_ADRESSE);
+# Tests starten den Update-Server-Stand-in dort selbst. BRARENO_REPO nennt den Checkout.
 # Letzte Zeile: "N passed, N failed" aus der Zusammenfassung des xunit-Runners.
 set -e
 cd "$(dirname "$0")/.."
@@ -19,20 +21,21 @@ BRARENO_FB_DATA="$T/fb" BRARENO_INI_DIR="$T/appdata/Datenbank" bash scripts/fire
 
 cd tests/bin/Debug/net48
 set +e
+export UPDATE_ADRESSE="127.0.$((RANDOM % 250 + 1)).$((RANDOM % 250 + 2))" BRARENO_REPO="$repo"
+{ grep -v "updates.example" /etc/hosts; echo "$UPDATE_ADRESSE updates.example"; } > "$T/hosts"
 export BRARENO_TESTORDNER="$T" BPNT_DATEN="$T/bpnt" BRARENO_FDB="$T/fb/BRARENO.FDB" BRARENO_SHOP_FDB="$T/fb/SHOP.FDB"
 export LANG=de_DE.UTF-8 MONO_IOMAP=all
-unshare -m bash -c "mkdir -p /usr/share/BrareNo && mount --bind '$T/appdata' /usr/share/BrareNo && exec timeout -k 10 2400 xvfb-run -a -s '-screen 0 1280x1024x24' mono runner/xunit.console.exe BrareNo.Tests.dll -noappdomain -parallel none" 2>&1 | tee /tmp/brareno-tests.log
+unshare -m bash -c "mkdir -p /usr/share/BrareNo && mount --bind '$T/appdata' /usr/share/BrareNo && mount --bind '$T/hosts' /etc/hosts && exec timeout -k 10 2400 xvfb-run -a -s '-screen 0 1280x1024x24' mono runner/xunit.console.exe BrareNo.Tests.dll -noappdomain -parallel none" 2>&1 | tee "$T/tests.log"
 rc=${PIPESTATUS[0]}
 set -e
-python3 - <<'PY'
-import re
-t=open('/tmp/brareno-tests.log',encoding='utf-8',errors='replace').read()
+python3 - "$T/tests.log" <<'PY'
+import re,sys
+t=open(sys.argv[1],encoding='utf-8',errors='replace').read()
 m=re.findall(r'Total: (\d+), Errors: (\d+), Failed: (\d+), Skipped: (\d+)',t)
 if not m:
-    print("0 passed, 1 failed"); open('/tmp/brareno-summary.txt','w').write("0 passed, 1 failed\n"); raise SystemExit
+    print("0 passed, 1 failed"); raise SystemExit
 tot,err,fail,skip=map(int,m[-1])
 line=f"{tot-fail-skip-err} passed, {fail+err} failed"+(f", {skip} skipped" if skip else "")
 print(line)
-open('/tmp/brareno-summary.txt','w').write(line+"\n")
 PY
 exit $rc

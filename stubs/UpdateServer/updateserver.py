@@ -18,6 +18,7 @@ ap = argparse.ArgumentParser()
 ap.add_argument("--version", type=int, default=os.environ.get("UPDATE_VERSION"))
 ap.add_argument("--changes", default=os.environ.get("UPDATE_CHANGES",
                 os.path.join(os.path.dirname(os.path.abspath(__file__)), "BrareNoChange.txt")))
+ap.add_argument("--adresse", default=os.environ.get("UPDATE_ADRESSE", "127.0.0.1"))
 args = ap.parse_args()
 
 
@@ -55,4 +56,4 @@ class Handler(BaseHTTPRequestHandler):
         self.antwort(404, "Nicht gefunden")
 
 
-ThreadingHTTPServer(("127.0.0.1", 80), Handler).serve_forever()
+ThreadingHTTPServer((args.adresse, 80), Handler).serve_forever()
