@@ -297,6 +297,10 @@ Namespace PureComponents.EntrySet.Controls
 
     Public Class SystemProgressBar
         Inherits System.Windows.Forms.ProgressBar
+
+        Public Sub New()
+            Me.SetStyle(System.Windows.Forms.ControlStyles.SupportsTransparentBackColor, True)
+        End Sub
     End Class
 
 End Namespace
