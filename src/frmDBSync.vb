@@ -189,7 +189,7 @@ Fehler:
             ' The timer is stopped first so a later tick cannot trigger the close path again.
             TimerAutoSchliessen.Stop()
             TimerAutoSchliessen.Enabled = False
-            frmAbgleich.DBSyncCheck()
+            CType(AnzeigeFormular, frmAbgleich).DBSyncCheck()
             Me.Close()
         Catch ex As Exception
             Protokoll.WriteErrorEntry("Ein Fehler ist aufgetreten beim Versuch das Synchronisationsfenster zu schließen: " & vbCrLf & ex.Message)
@@ -211,7 +211,7 @@ Fehler:
                 'Programm beenden
                 Programm_beenden()
             Else
-                frmAbgleich.DBSyncCheck()
+                CType(AnzeigeFormular, frmAbgleich).DBSyncCheck()
                 ' Closing goes through the click handler so the sync form's controls are
                 ' re-enabled there as well.
                 cmdSchliessen.PerformClick()
