@@ -53,7 +53,10 @@ Namespace BpNT
 
         Public Property Value As Object
             Get
-                Return If(DS.Lese(Def), DBNull.Value)
+                Dim w = DS.Lese(Def)
+                ' Ein gefülltes Bildfeld zeigt als Wert nur "(BLOB)" (so prüfen es die Bildzuweisungen).
+                If w IsNot Nothing AndAlso Feldtypen.IstBild(Def.Typ) Then Return "(BLOB)"
+                Return If(w, DBNull.Value)
             End Get
             Set(value As Object)
                 DS.Schreibe(Def, value)
