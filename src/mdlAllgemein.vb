@@ -384,16 +384,19 @@ Module mdlAllgemein
                     g.DrawImage(Original, 0, 0, Breite, Hoehe)
                 End Using
                 Original.Dispose()
-                If Format.Equals(ImageFormat.Jpeg) OrElse Ziel.ToLower.EndsWith(".jpg") OrElse Ziel.ToLower.EndsWith(".jpeg") Then
-                    Dim Parameter As New EncoderParameters(1)
-                    Parameter.Param(0) = New EncoderParameter(Encoder.Quality, CLng(Qualitaet))
-                    Dim Codec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders.First(Function(c) c.FormatID = ImageFormat.Jpeg.Guid)
-                    Bild.Save(Ziel, Codec, Parameter)
-                ElseIf Format.Equals(ImageFormat.MemoryBmp) Then
-                    Bild.Save(Ziel, ImageFormat.Png)
-                Else
-                    Bild.Save(Ziel, Format)
-                End If
+                ' Über einen FileStream gespeichert: so gilt der Pfad wie bei den übrigen Dateizugriffen (auch mit "\" unter Mono).
+                Using Datei As New FileStream(Ziel, FileMode.Create)
+                    If Format.Equals(ImageFormat.Jpeg) OrElse Ziel.ToLower.EndsWith(".jpg") OrElse Ziel.ToLower.EndsWith(".jpeg") Then
+                        Dim Parameter As New EncoderParameters(1)
+                        Parameter.Param(0) = New EncoderParameter(Encoder.Quality, CLng(Qualitaet))
+                        Dim Codec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders.First(Function(c) c.FormatID = ImageFormat.Jpeg.Guid)
+                        Bild.Save(Datei, Codec, Parameter)
+                    ElseIf Format.Equals(ImageFormat.MemoryBmp) Then
+                        Bild.Save(Datei, ImageFormat.Png)
+                    Else
+                        Bild.Save(Datei, Format)
+                    End If
+                End Using
             End Using
         End Using
     End Sub

@@ -104,13 +104,13 @@ Partial Module mdlBrareNo
 				Select Case BPBild.GET_Endung.ToLower
 					Case "jpg"
 						Protokoll.WriteEntryProcedure("Endung: jpg, Dateiname: " & BPBild.GET_Bildname_mit_Endung, 999)
-						PictBox.Image.Save(BPBild.GET_Bildname_mit_Endung, System.Drawing.Imaging.ImageFormat.Jpeg)
+						Using Datei As New FileStream(BPBild.GET_Bildname_mit_Endung, FileMode.Create) : PictBox.Image.Save(Datei, System.Drawing.Imaging.ImageFormat.Jpeg) : End Using
 					Case "png"
 						Protokoll.WriteEntryProcedure("Endung: png, Dateiname: " & BPBild.GET_Bildname_mit_Endung, 999)
-						PictBox.Image.Save(BPBild.GET_Bildname_mit_Endung, System.Drawing.Imaging.ImageFormat.Png)
+						Using Datei As New FileStream(BPBild.GET_Bildname_mit_Endung, FileMode.Create) : PictBox.Image.Save(Datei, System.Drawing.Imaging.ImageFormat.Png) : End Using
 					Case Else
 						Protokoll.WriteEntryProcedure("Endung: ???, Dateiname: " & BPBild.GET_Bildname_mit_Endung, 999)
-						PictBox.Image.Save(BPBild.GET_Bildname_mit_Endung, System.Drawing.Imaging.ImageFormat.Jpeg)
+						Using Datei As New FileStream(BPBild.GET_Bildname_mit_Endung, FileMode.Create) : PictBox.Image.Save(Datei, System.Drawing.Imaging.ImageFormat.Jpeg) : End Using
 				End Select
 				PictBox.Dispose()
 
