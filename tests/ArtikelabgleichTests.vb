@@ -76,6 +76,27 @@ Public Class ArtikelabgleichTests
     Private Shared Sub Vorbereiten()
         ErpAnmelden()
         ShopDatenbankOeffnen()
+        ' wie cmdOK_Click: Ordner für die Artikelbilder auf dem Weg in den Shop
+        TempOrdner_Artikel = CommonAppDataFolder & "\TEMP_ARTIKEL"
+        Directory.CreateDirectory(TempOrdner_Artikel)
+    End Sub
+
+
+    ''' <summary>Feldzuweisungen für den Artikel-Upload: Feldliste aktualisieren wie die Seiten
+    ''' „Artikel Upload“ und „Marktplatz Upload“, die ASCF_ Zeilen (das Programm legt sie nicht an,
+    ''' es setzt nur ihre Vorgaben) und die Formeln, wie die Seiten sie speichern.</summary>
+    Private Shared Sub Zuweisungen(marktplatz As String, formeln As Dictionary(Of String, String))
+        Assert.True(Feldzuweisungsliste_AS_aktualisieren(New List(Of String) From {"StockItem"}, "ARTIKELUPLOAD", ""))
+        Assert.True(Feldzuweisungsliste_AS_aktualisieren(New List(Of String) From {"StockItemDetail"}, "MARKTPLATZUPLOAD", marktplatz))
+        For Each f In formeln
+            Dim teile = f.Key.Split("."c)
+            If CInt(EigenerWert("select count(*) from FELDZUWEISUNGEN where ZIELTABELLE=@p0 and FELDNAME=@p1", teile(0), teile(1))) = 0 Then
+                EigenerWert("insert into FELDZUWEISUNGEN (FELDNAME,FELDTYP,ZIELTABELLE,QUELLTABELLE,FELDZUWEISUNG,VORGABE,FELDNOUPDATE,HTML,HTML_SCHRIFTART,PFLICHT,UPORDOWN,INAKTIV,GESPERRT,PROTOKOLLSTUFE,INVISIBLE) " &
+                            "values (@p0,'VARCHAR',@p1,'ARTIKELUPLOAD','','','False','False','False','False','UP','False','False',0,0)", teile(1), teile(0))
+            End If
+            EigenerWert("update FELDZUWEISUNGEN set FELDZUWEISUNG=@p0, USEDIDENTIFIERS=@p1, INVISIBLE=0 where ZIELTABELLE=@p2 and FELDNAME=@p3",
+                        f.Value, LL19.LL_Get_UsedIdentifierslist(f.Value), teile(0), teile(1))
+        Next
     End Sub
 
     <Fact>
@@ -111,6 +132,120 @@ Public Class ArtikelabgleichTests
             Assert.False(Formular.cmdDBSync.Visible)
             Assert.True(Formular.cmdSyncUpload.Enabled)
             Assert.True(Formular.cmdPlayUpload.Enabled)
+            AnzeigeFormular.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Artikelabgleich_schreibt_neue_und_geaenderte_Artikel_in_den_Shop()
+        Vorbereiten()
+        ' Stand des Programms: DBSync erledigt, Voraussetzungen geprüft, Marktplatz 77, Standardlager des Shops
+        FBSetProgrammParameter("DBSyncDatum", FBProgramParameterType.DATE, Now, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("INTERVALLDBSYNCTAGE", FBProgramParameterType.DOUBLE, 7, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("PRECHECKOK", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("UsedSiteID", FBProgramParameterType.STRING, "*77*", "APPPARAMETER", Nothing)
+        ShopWert("update or insert into ""Stock"" (""ID"",""Name"") values (5,'Hauptlager') matching (""ID"")")
+        FBSetProgrammParameter("ASSTANDARDLAGER", FBProgramParameterType.STRING, "5", "APPPARAMETER", Nothing)
+        ' Bilderordner des Shops (mit seinem Unterordner pictures)
+        Dim bilderordner = Path.Combine(Environment.GetEnvironmentVariable("BRARENO_TESTORDNER"), "shopbilder")
+        Directory.CreateDirectory(Path.Combine(bilderordner, "pictures"))
+        FBSetProgrammParameter("ASBILDERPFAD", FBProgramParameterType.STRING, bilderordner, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("ASPICMAXWIDTH", FBProgramParameterType.DOUBLE, 200, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("ASPICMAXHEIGHT", FBProgramParameterType.DOUBLE, 200, "APPPARAMETER", Nothing)
+        ' Wasserzeichen (Seite „Wasserzeichen“): roter Text in der Bildmitte
+        FBSetProgrammParameter("WASSERZEICHEN_USE_TEXT", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_TEXT", FBProgramParameterType.STRING, "MUSTER", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_TEXT_POSITION", FBProgramParameterType.STRING, "5", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_TEXT_TRANSPARENCY", FBProgramParameterType.STRING, "100%", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_TEXT_SCHRIFT", FBProgramParameterType.STRING, "Arial, 48pt, style=Bold", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_TEXT_FARBE", FBProgramParameterType.STRING, "#FF0000", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_USE_GRAPHIC", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
+        Zuweisungen("77", New Dictionary(Of String, String) From {
+            {"StockItem.RefCode", "ARTIKEL.ArtNr"},
+            {"StockItem.Brand", "ARTIKEL.Bez1"},
+            {"StockItem.LastModified", "ARTIKEL.LtzAend"},
+            {"StockItem.ASCF_LAGERBESTAND", "ARTIKEL.VerfMge"},
+            {"StockItem.ASCF_MANUFACTURER", "if(ARTIKEL.HstAdrNr='','<STANDARD>',if(ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg='','<STANDARD>',ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg))"},
+            {"StockItem.ASCF_WARENGRUPPE", "ARTIKEL.WgrNr"},
+            {"StockItem.ASCF_IST_HAUPTARTIKEL", "ARTIKEL.VariantenKz"},
+            {"StockItem.ASCF_IST_VARIANTENARTIKEL", "ARTIKEL.ArtNrAMV<>''"},
+            {"StockItem.ASCF_HAUPTARTIKELNUMMER", "ARTIKEL.ArtNrAMV"},
+            {"StockItem.ASCF_VAR_AUSPRAEGUNG1", "'Farbe'"},
+            {"StockItem.ASCF_VAR_VARIANTE1", "ARTIKEL.ArtAusPVarBez1"},
+            {"StockItem.ASCF_BILD1", "ARTIKEL.Bild+ARTIKEL.ArtNr+""-1"""},
+            {"StockItemDetail.CurrencyCode", "'EUR'"}})
+
+        ' büro+: Herstelleradresse, Artikel (einer mit Bild, ein Hauptartikel mit Variante); einer ist schon im Shop
+        If BPAdressen.IsRanged Then BPAdressen.CancelRange()
+        BPAdressen.Indices("Nr").Select()
+        BPAdressen.SetKey()
+        BPAdressen.Fields("AdrNr").AsString = "J15AH"
+        If Not BPAdressen.GotoKey() Then
+            BPAdressen.Append()
+            BPAdressen.Fields("AdrNr").AsString = "J15AH"
+            BPAdressen.Fields("Suchbeg").AsString = "J15A-HERSTELLER"
+            BPAdressen.Post()
+        End If
+        FBSetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, Now.AddSeconds(-2), "APPPARAMETER", Nothing)
+        ErpArtikel("J15A-A1", "Tasse blau", hersteller:="J15AH", warengruppe:="GESCHIRR", menge:=12)
+        ErpArtikel("J15A-A2", "Teller mit Bild", bild:=JpegBild(), menge:=3)
+        ErpArtikel("J15A-V", "T-Shirt", variante:=True)
+        ErpArtikel("J15A-V-R", "T-Shirt rot", hauptartikel:="J15A-V", menge:=4)
+        BPArtikel.Edit() : BPArtikel.Fields("ArtAusPVarBez1").AsString = "rot" : BPArtikel.Post()
+        ErpArtikel("J15A-A3", "Kanne (schon im Shop)", menge:=1)
+        ShopWert("delete from ""StockItem"" where ""RefCode"" starting with 'J15A-'")
+        Dim alteID = CInt(ShopWert("insert into ""StockItem"" (""RefCode"") values ('J15A-A3') returning ""ID"""))
+        Dim start = Now
+
+        Using m As New Meldungen()
+            AbgleichfensterOeffnen()
+            Assert.True(Formular.cmdSyncUpload.Enabled, m.ToString)
+            Formular.cmdSyncUpload.PerformClick()
+            Application.DoEvents()
+            Dim status = String.Join(vbLf, DGVStatusDataset.Tables("ARTIKEL").Rows.Cast(Of DataRow).Select(Function(r) r("EREIGNIS").ToString))
+            Assert.True(Formular.cmdSyncUpload.Text = "jetzt abgleichen", status & vbLf & m.ToString)
+            Assert.True(status.Contains("Alle Artikel abgeglichen."), status & vbLf & m.ToString)
+            Assert.Contains("Alle Lager und Umsätze angepasst.", status)
+
+            ' StockItem über die Formeln, Hersteller und Warengruppe angelegt, Bestand je Lager
+            Dim id1 = CInt(ShopWert("select ""ID"" from ""StockItem"" where ""RefCode""='J15A-A1'"))
+            Assert.Equal("Tasse blau", ShopWert("select ""Brand"" from ""StockItem"" where ""ID""=@p0", id1))
+            Assert.Equal(ShopWert("select ""ID"" from ""Manufacturer"" where ""Name""='J15A-HERSTELLER'"), ShopWert("select ""ManufacturerDBID"" from ""StockItem"" where ""ID""=@p0", id1))
+            Assert.Equal(ShopWert("select ""ID"" from ""CommodityGroup"" where ""Groupname""='GESCHIRR'"), ShopWert("select ""GroupDBID"" from ""StockItem"" where ""ID""=@p0", id1))
+            Assert.Equal(12, CInt(ShopWert("select ""Stock"" from ""StockItemStockMapping"" where ""StockItemDBID""=@p0 and ""StockLocationDBID""=5", id1)))
+            Assert.Equal(12, CInt(ShopWert("select ""Stock"" from ""StockItem"" where ""ID""=@p0", id1)))
+            ' je Marktplatz ein StockItemDetail
+            Assert.Equal("EUR", ShopWert("select ""CurrencyCode"" from ""StockItemDetail"" where ""StockItemDBID""=@p0 and ""SiteID""=77", id1))
+            ' Bild: apImages mit Zuordnung, Pic1RelPath
+            Dim id2 = CInt(ShopWert("select ""ID"" from ""StockItem"" where ""RefCode""='J15A-A2'"))
+            Dim bildID = ShopWert("select ""ApImageDBID"" from ""StockItemImagesMapping"" where ""StockItemDBID""=@p0", id2)
+            Assert.NotNull(bildID)
+            Assert.Equal(200, CInt(ShopWert("select ""Width"" from ""apImages"" where ""ApImageId""=@p0", bildID)))
+            Using ms As New MemoryStream(CType(ShopWert("select ""ImageData"" from ""apImages"" where ""ApImageId""=@p0", bildID), Byte())), bild As New Bitmap(ms)
+                Dim rot = 0
+                For x = 0 To bild.Width - 1 Step 2
+                    For y = 0 To bild.Height - 1 Step 2
+                        Dim c = bild.GetPixel(x, y)
+                        If c.R > 180 AndAlso c.G < 90 AndAlso c.B < 90 Then rot += 1
+                    Next
+                Next
+                Assert.True(rot > 20, "Wasserzeichen fehlt: " & rot.ToString)
+            End Using
+            Assert.Equal("Pictures\j15a-a2-1.jpg", ShopWert("select ""Pic1RelPath"" from ""StockItem"" where ""ID""=@p0", id2))
+            Assert.True(File.Exists(Path.Combine(bilderordner, "pictures", "j15a-a2-1.jpg")))
+            ' Variante am Hauptartikel
+            Dim idV = CInt(ShopWert("select ""ID"" from ""StockItem"" where ""RefCode""='J15A-V'"))
+            Assert.Equal(idV, CInt(ShopWert("select ""ParentStockItemDBID"" from ""StockItem"" where ""RefCode""='J15A-V-R'")))
+            Assert.Equal("rot", ShopWert("select ""VariationName"" from ""StockItem"" where ""RefCode""='J15A-V-R'"))
+            Assert.Equal(1, CInt(ShopWert("select ""VariationsCount"" from ""StockItem"" where ""ID""=@p0", idV)))
+            ' der schon vorhandene Shopartikel: geändert, seine ID steht in büro+ (AucWebID, auch in der Datei)
+            Assert.Equal("Kanne (schon im Shop)", ShopWert("select ""Brand"" from ""StockItem"" where ""ID""=@p0", alteID))
+            BPArtikel.Indices("Nr").Select() : BPArtikel.SetKey() : BPArtikel.Fields("ArtNr").AsString = "J15A-A3"
+            Assert.True(BPArtikel.GotoKey())
+            Assert.Equal(alteID.ToString, BPArtikel.Fields("AucWebID").Text)
+            Assert.Contains("AucWebID=""" & alteID.ToString & """", File.ReadAllText(Path.Combine(ErpDaten, "Mandant1", "Artikel.xml")))
+            Dim erfolg As Date = FBGetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, "APPPARAMETER", Nothing)
+            Assert.True(erfolg >= start.AddSeconds(-1), erfolg.ToString)
             AnzeigeFormular.Close()
         End Using
     End Sub
