@@ -99,6 +99,47 @@ Public Class ArtikelabgleichTests
         Next
     End Sub
 
+    ''' <summary>Stand des Programms für den Artikelabgleich: DBSync erledigt, Voraussetzungen geprüft,
+    ''' Marktplatz 77, Standardlager und Bilderordner des Shops, Wasserzeichen, Feldzuweisungen.</summary>
+    Private Shared Function ArtikelabgleichEinstellen() As String
+        FBSetProgrammParameter("DBSyncDatum", FBProgramParameterType.DATE, Now, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("INTERVALLDBSYNCTAGE", FBProgramParameterType.DOUBLE, 7, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("PRECHECKOK", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("UsedSiteID", FBProgramParameterType.STRING, "*77*", "APPPARAMETER", Nothing)
+        ShopWert("update or insert into ""Stock"" (""ID"",""Name"") values (5,'Hauptlager') matching (""ID"")")
+        FBSetProgrammParameter("ASSTANDARDLAGER", FBProgramParameterType.STRING, "5", "APPPARAMETER", Nothing)
+        ' Bilderordner des Shops (mit seinem Unterordner pictures)
+        Dim bilderordner = Path.Combine(Environment.GetEnvironmentVariable("BRARENO_TESTORDNER"), "shopbilder")
+        Directory.CreateDirectory(Path.Combine(bilderordner, "pictures"))
+        FBSetProgrammParameter("ASBILDERPFAD", FBProgramParameterType.STRING, bilderordner, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("ASPICMAXWIDTH", FBProgramParameterType.DOUBLE, 200, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("ASPICMAXHEIGHT", FBProgramParameterType.DOUBLE, 200, "APPPARAMETER", Nothing)
+        ' Wasserzeichen (Seite „Wasserzeichen“): roter Text in der Bildmitte
+        FBSetProgrammParameter("WASSERZEICHEN_USE_TEXT", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_TEXT", FBProgramParameterType.STRING, "MUSTER", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_TEXT_POSITION", FBProgramParameterType.STRING, "5", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_TEXT_TRANSPARENCY", FBProgramParameterType.STRING, "100%", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_TEXT_SCHRIFT", FBProgramParameterType.STRING, "Arial, 48pt, style=Bold", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_TEXT_FARBE", FBProgramParameterType.STRING, "#FF0000", "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("WASSERZEICHEN_USE_GRAPHIC", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
+        Zuweisungen("77", New Dictionary(Of String, String) From {
+            {"StockItem.RefCode", "ARTIKEL.ArtNr"},
+            {"StockItem.Brand", "ARTIKEL.Bez1"},
+            {"StockItem.LastModified", "ARTIKEL.LtzAend"},
+            {"StockItem.ASCF_LAGERBESTAND", "ARTIKEL.VerfMge"},
+            {"StockItem.ASCF_MANUFACTURER", "if(ARTIKEL.HstAdrNr='','<STANDARD>',if(ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg='','<STANDARD>',ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg))"},
+            {"StockItem.ASCF_WARENGRUPPE", "ARTIKEL.WgrNr"},
+            {"StockItem.ASCF_IST_HAUPTARTIKEL", "ARTIKEL.VariantenKz"},
+            {"StockItem.ASCF_IST_VARIANTENARTIKEL", "ARTIKEL.ArtNrAMV<>''"},
+            {"StockItem.ASCF_HAUPTARTIKELNUMMER", "ARTIKEL.ArtNrAMV"},
+            {"StockItem.ASCF_VAR_AUSPRAEGUNG1", "'Farbe'"},
+            {"StockItem.ASCF_VAR_VARIANTE1", "ARTIKEL.ArtAusPVarBez1"},
+            {"StockItem.ASCF_BILD1", "ARTIKEL.Bild+ARTIKEL.ArtNr+""-1"""},
+            {"StockItemDetail.CurrencyCode", "'EUR'"}})
+
+        Return bilderordner
+    End Function
+
     <Fact>
     Public Sub DBSync_liest_Artikel_beider_Seiten_ein_und_gibt_die_Abgleichknoepfe_frei()
         Vorbereiten()
@@ -139,41 +180,7 @@ Public Class ArtikelabgleichTests
     <Fact>
     Public Sub Artikelabgleich_schreibt_neue_und_geaenderte_Artikel_in_den_Shop()
         Vorbereiten()
-        ' Stand des Programms: DBSync erledigt, Voraussetzungen geprüft, Marktplatz 77, Standardlager des Shops
-        FBSetProgrammParameter("DBSyncDatum", FBProgramParameterType.DATE, Now, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("INTERVALLDBSYNCTAGE", FBProgramParameterType.DOUBLE, 7, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("PRECHECKOK", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("UsedSiteID", FBProgramParameterType.STRING, "*77*", "APPPARAMETER", Nothing)
-        ShopWert("update or insert into ""Stock"" (""ID"",""Name"") values (5,'Hauptlager') matching (""ID"")")
-        FBSetProgrammParameter("ASSTANDARDLAGER", FBProgramParameterType.STRING, "5", "APPPARAMETER", Nothing)
-        ' Bilderordner des Shops (mit seinem Unterordner pictures)
-        Dim bilderordner = Path.Combine(Environment.GetEnvironmentVariable("BRARENO_TESTORDNER"), "shopbilder")
-        Directory.CreateDirectory(Path.Combine(bilderordner, "pictures"))
-        FBSetProgrammParameter("ASBILDERPFAD", FBProgramParameterType.STRING, bilderordner, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("ASPICMAXWIDTH", FBProgramParameterType.DOUBLE, 200, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("ASPICMAXHEIGHT", FBProgramParameterType.DOUBLE, 200, "APPPARAMETER", Nothing)
-        ' Wasserzeichen (Seite „Wasserzeichen“): roter Text in der Bildmitte
-        FBSetProgrammParameter("WASSERZEICHEN_USE_TEXT", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("WASSERZEICHEN_TEXT", FBProgramParameterType.STRING, "MUSTER", "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("WASSERZEICHEN_TEXT_POSITION", FBProgramParameterType.STRING, "5", "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("WASSERZEICHEN_TEXT_TRANSPARENCY", FBProgramParameterType.STRING, "100%", "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("WASSERZEICHEN_TEXT_SCHRIFT", FBProgramParameterType.STRING, "Arial, 48pt, style=Bold", "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("WASSERZEICHEN_TEXT_FARBE", FBProgramParameterType.STRING, "#FF0000", "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("WASSERZEICHEN_USE_GRAPHIC", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
-        Zuweisungen("77", New Dictionary(Of String, String) From {
-            {"StockItem.RefCode", "ARTIKEL.ArtNr"},
-            {"StockItem.Brand", "ARTIKEL.Bez1"},
-            {"StockItem.LastModified", "ARTIKEL.LtzAend"},
-            {"StockItem.ASCF_LAGERBESTAND", "ARTIKEL.VerfMge"},
-            {"StockItem.ASCF_MANUFACTURER", "if(ARTIKEL.HstAdrNr='','<STANDARD>',if(ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg='','<STANDARD>',ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg))"},
-            {"StockItem.ASCF_WARENGRUPPE", "ARTIKEL.WgrNr"},
-            {"StockItem.ASCF_IST_HAUPTARTIKEL", "ARTIKEL.VariantenKz"},
-            {"StockItem.ASCF_IST_VARIANTENARTIKEL", "ARTIKEL.ArtNrAMV<>''"},
-            {"StockItem.ASCF_HAUPTARTIKELNUMMER", "ARTIKEL.ArtNrAMV"},
-            {"StockItem.ASCF_VAR_AUSPRAEGUNG1", "'Farbe'"},
-            {"StockItem.ASCF_VAR_VARIANTE1", "ARTIKEL.ArtAusPVarBez1"},
-            {"StockItem.ASCF_BILD1", "ARTIKEL.Bild+ARTIKEL.ArtNr+""-1"""},
-            {"StockItemDetail.CurrencyCode", "'EUR'"}})
+        Dim bilderordner = ArtikelabgleichEinstellen()
 
         ' büro+: Herstelleradresse, Artikel (einer mit Bild, ein Hauptartikel mit Variante); einer ist schon im Shop
         If BPAdressen.IsRanged Then BPAdressen.CancelRange()
@@ -246,6 +253,51 @@ Public Class ArtikelabgleichTests
             Assert.Contains("AucWebID=""" & alteID.ToString & """", File.ReadAllText(Path.Combine(ErpDaten, "Mandant1", "Artikel.xml")))
             Dim erfolg As Date = FBGetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, "APPPARAMETER", Nothing)
             Assert.True(erfolg >= start.AddSeconds(-1), erfolg.ToString)
+            AnzeigeFormular.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Nach_dem_Artikelabgleich_gehen_Lagerbuchungen_in_den_Shop_und_geloeschte_Artikel_in_die_Loeschliste()
+        Vorbereiten()
+        ArtikelabgleichEinstellen()
+        ' büro+: Artikel, schon im Shop mit Bestand 5; dann eine Lagerbuchung auf 8 (ändert den Artikel selbst nicht)
+        ErpArtikel("J15A-L1", "Lagerartikel", menge:=5)
+        Dim geaendert = BPArtikel.Fields("LtzAend").AsDateTime
+        ShopWert("delete from ""StockItem"" where ""RefCode"" in ('J15A-L1','J15A-WEG')")
+        Dim idL = CInt(ShopWert("insert into ""StockItem"" (""RefCode"",""Stock"") values ('J15A-L1',5) returning ""ID"""))
+        ' im Shop ein Artikel, den es im büro+ nicht gibt (so wie ihn der DBSync eingelesen hat)
+        Dim idWeg = CInt(ShopWert("insert into ""StockItem"" (""RefCode"",""LastModified"") values ('J15A-WEG',current_timestamp) returning ""ID"""))
+        EigenerWert("delete from SYNC_A_ARTIKEL where ASARTNR in ('J15A-L1','J15A-WEG')")
+        EigenerWert("insert into SYNC_A_ARTIKEL (ASID,ASARTNR,LTZAEND,CHANGE) values (@p0,'J15A-WEG',current_timestamp,'0')", idWeg)
+        EigenerWert("update or insert into SYNC_N_ARTIKEL (ARTNR,LTZAEND,CHANGE,AUCWEBKZ) values ('J15A-L1',@p0,'0',1) matching (ARTNR)", geaendert)
+        EigenerWert("update or insert into SYNC_A_ARTIKEL (ASID,ASARTNR,LTZAEND,CHANGE) values (@p0,'J15A-L1',@p1,'0') matching (ASID)", idL, geaendert)
+        FBSetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, Now.AddSeconds(1), "APPPARAMETER", Nothing)
+        System.Threading.Thread.Sleep(1100)
+        BPArtikel.Edit()
+        BPArtikel.Fields("VerfMge").AsFloat = 8
+        BPArtikel.SetupLtzAendDat(geaendert)
+        BPArtikel.Post()
+        If BPLager.IsRanged Then BPLager.CancelRange()
+        BPLager.Append()
+        BPLager.Fields("LagNr").AsString = "1"
+        BPLager.Fields("ArtNr").AsString = "J15A-L1"
+        BPLager.Fields("Mge").AsFloat = 8
+        BPLager.Post()
+
+        Using m As New Meldungen()
+            AbgleichfensterOeffnen()
+            Formular.cmdSyncUpload.PerformClick()
+            Application.DoEvents()
+            Dim status = String.Join(vbLf, DGVStatusDataset.Tables("ARTIKEL").Rows.Cast(Of DataRow).Select(Function(r) r("EREIGNIS").ToString))
+            Assert.True(status.Contains("Alle Lager und Umsätze angepasst."), status & vbLf & m.ToString)
+            Assert.Equal(8, CInt(ShopWert("select ""Stock"" from ""StockItem"" where ""ID""=@p0", idL)))
+            Assert.Equal(3, CInt(ShopWert("select ""StockChange"" from ""StockItemHistory"" where ""StockItemDBID""=@p0 and ""Hint""='Durch BrareNo geändert'", idL)))
+            ' Löschliste: der Shopartikel ohne büro+ Artikel ist mit D markiert, das Fenster meldet es
+            Assert.Equal("D", EigenerWert("select CHANGE from SYNC_A_ARTIKEL where ASID=@p0", idWeg))
+            Assert.Equal("0", EigenerWert("select CHANGE from SYNC_A_ARTIKEL where ASID=@p0", idL))
+            ' (das Hauptfenster ist hier nicht gezeigt: Available ist der gesetzte Stand des Menüpunkts)
+            Assert.True(Global.BrareNo.My.MyProject.Forms.frmHauptForm.ToolStripMenuItemLöschliste.Available)
             AnzeigeFormular.Close()
         End Using
     End Sub
