@@ -302,4 +302,66 @@ Public Class ArtikelabgleichTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Zeitsteuerung_startet_nach_dem_Intervall_wartet_auf_den_Bestellabgleich_und_laesst_sich_abbrechen()
+        Vorbereiten()
+        ArtikelabgleichEinstellen()
+        FBSetProgrammParameter("IntervallArtikelabgleich", FBProgramParameterType.DOUBLE, 5, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("AutoStartArtikelabgleich", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("AutoStartBestellungabgleich", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, Now, "APPPARAMETER", Nothing)
+
+        Using m As New Meldungen()
+            AbgleichfensterOeffnen()
+            Dim status = Function() String.Join(vbLf, DGVStatusDataset.Tables("ARTIKEL").Rows.Cast(Of DataRow).Select(Function(r) r("EREIGNIS").ToString))
+            ' Play: Intervall aus den Einstellungen, der nächste Abgleich zur vollen Minute
+            Formular.cmdPlayUpload.PerformClick()
+            Assert.Equal(0, Formular.cmdPlayUpload.ImageIndex)
+            Assert.Equal(Abgleich_Status.WARTEND, Status_Artikelabgleich)
+            Dim naechster = CDate(Formular.lblNächsterSyncUpload.Text)
+            Assert.Equal(0, naechster.Second)
+            Assert.InRange(naechster, Now.AddMinutes(4), Now.AddMinutes(5).AddSeconds(1))
+
+            ' Countdown abgelaufen: der Tick startet den Abgleich, danach wartet die Automatik wieder
+            Formular.lblNächsterSyncUpload.Text = Now.AddSeconds(-2).ToString
+            Formular.Uhrzeit_einstellen("ARTIKEL")
+            Assert.True(status().Contains("Artikelabgleich beendet"), status() & vbLf & m.ToString)
+            Assert.Equal(Abgleich_Status.WARTEND, Status_Artikelabgleich)
+            Assert.Equal("jetzt abgleichen", Formular.cmdSyncUpload.Text)
+            ' Stop: die Automatik ist aus, kein nächster Abgleich
+            Formular.cmdPlayUpload.PerformClick()
+            Assert.Equal(1, Formular.cmdPlayUpload.ImageIndex)
+            Assert.Equal("---", Formular.lblNächsterSyncUpload.Text)
+            Assert.Equal(Abgleich_Status.AUS, Status_Artikelabgleich)
+            Formular.cmdPlayUpload.PerformClick()
+
+            ' „jetzt abgleichen“, während der Bestellabgleich läuft: der Artikelabgleich wartet
+            Status_BestellungAbgleich = Abgleich_Status.GESTARTET
+            Formular.cmdSyncUpload.PerformClick()
+            Assert.Equal("warten...", Formular.cmdSyncUpload.Text)
+            Assert.Contains("Bestellungabgleich abwarten...", status())
+            Status_BestellungAbgleich = Abgleich_Status.AUS
+            Formular.cmdSyncUpload.Text = "jetzt abgleichen"
+
+            ' ABBRUCH: ein zweiter Klick, während der Abgleich läuft
+            Dim geklickt = False
+            AddHandler Formular.BGWUP_Artikel.ProgressChanged,
+                Sub()
+                    If geklickt Then Exit Sub
+                    geklickt = True
+                    Assert.Equal("ABBRUCH", Formular.cmdSyncUpload.Text)
+                    Formular.cmdSyncUpload.PerformClick()
+                End Sub
+            Formular.cmdSyncUpload.PerformClick()
+            Assert.True(geklickt)
+            Assert.Contains("Abbruch geklickt (1)", status())
+            Assert.Equal("jetzt abgleichen", Formular.cmdSyncUpload.Text)
+            Assert.Equal(1, Formular.cmdPlayUpload.ImageIndex)
+            Assert.Equal("---", Formular.lblNächsterSyncUpload.Text)
+            Assert.Equal(Abgleich_Status.AUS, Status_Artikelabgleich)
+            Assert.Equal(0, Abbruch_Angefordert_Counter)
+            AnzeigeFormular.Close()
+        End Using
+    End Sub
+
 End Class
