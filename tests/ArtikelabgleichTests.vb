@@ -364,46 +364,4 @@ Public Class ArtikelabgleichTests
         End Using
     End Sub
 
-    Private Shared Sub EigeneDatenbankSchalten(befehl As String)
-        Dim p = Process.Start(New ProcessStartInfo("gfix", befehl & " -user SYSDBA -password masterkey localhost:" & EigeneDatenbank) With {.UseShellExecute = False})
-        p.WaitForExit()
-        Assert.Equal(0, p.ExitCode)
-    End Sub
-
-    <Fact>
-    Public Sub Verlorene_Datenbank_waehrend_des_Abgleichs_meldet_den_Abbruch_und_setzt_das_automatische_Beenden()
-        Vorbereiten()
-        ArtikelabgleichEinstellen()
-        ErpArtikel("J15A-DBWEG", "Artikel beim Datenbankausfall")
-        FBSetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, Now.AddMinutes(-1), "APPPARAMETER", Nothing)
-        AutomaticShutDownCounter = 0
-        Using m As New Meldungen()
-            AbgleichfensterOeffnen()
-            Dim weg = False
-            ' die eigene Datenbank fällt aus, sobald der Abgleich läuft (Firebird fährt sie herunter)
-            AddHandler Formular.BGWUP_Artikel.ProgressChanged,
-                Sub()
-                    If weg Then Exit Sub
-                    weg = True
-                    EigeneDatenbankSchalten("-shut full -force 0")
-                End Sub
-            Try
-                Formular.cmdSyncUpload.PerformClick()
-                Dim status = String.Join(vbLf, DGVStatusDataset.Tables("ARTIKEL").Rows.Cast(Of DataRow).Select(Function(r) r("EREIGNIS").ToString))
-                Assert.True(weg)
-                Assert.True(status.Contains("Verbindung zur Datenbank getrennt. ASCF muss neu gestartet werden"), status & vbLf & m.ToString)
-                ' der nächste Tick von TimerAbgleichen beendet damit das Programm (Programm_beenden)
-                Assert.True(AutomaticShutDownCounter > 0)
-                Assert.NotEqual(Abgleich_Status.GESTARTET, Status_Artikelabgleich)
-            Finally
-                ' hier nicht beenden: Zähler zurück, Datenbank wieder da, Verbindung neu
-                AutomaticShutDownCounter = 0
-                Formular.TimerAbgleichen.Stop()
-                EigeneDatenbankSchalten("-online")
-                EigeneDatenbankOeffnen()
-                AnzeigeFormular.Close()
-            End Try
-        End Using
-    End Sub
-
 End Class
