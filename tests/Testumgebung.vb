@@ -46,10 +46,11 @@ Public Module Testumgebung
     End Sub
 
     ''' <summary>Was cmdOK_Click vor der Lizenzprüfung aufruft, ohne die Lizenzprüfung selbst;
-    ''' danach wie cmdOK_Click: ERP anmelden und alle Tabellen öffnen.</summary>
-    Public Sub ErpAnmelden()
+    ''' danach wie cmdOK_Click: ERP anmelden und alle Tabellen öffnen. Neu: auch wenn schon
+    ''' angemeldet (das ERP liest seine Daten dabei neu aus BPNT_DATEN).</summary>
+    Public Sub ErpAnmelden(Optional neu As Boolean = False)
         EigeneDatenbankOeffnen()
-        If BPapp IsNot Nothing Then Exit Sub
+        If BPapp IsNot Nothing AndAlso Not neu Then Exit Sub
         Assert.True(BPCheckIfClientisInstalled())
         Assert.True(BPInitialisieren("Supervisor", "geheim", "MANDANT1", "Musterfirma GmbH", "NEXT"), Meldung)
         Assert.True(BP_Tabellen_Initialisieren(), Meldung)
