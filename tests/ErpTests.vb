@@ -31,14 +31,10 @@ Public Class ErpTests
 
     <Fact>
     Public Sub Artikel_Schluesselsuche_Bereich_und_Aendern_landen_in_der_Datendatei()
-        ' Drei Artikel in der Datendatei des Mandanten; zwei mit Änderungsdatum im Jahr 2001.
-        Dim datei = Path.Combine(ErpDaten, "Mandant1", "Artikel.xml")
-        Dim xml = If(File.Exists(datei), XDocument.Load(datei), New XDocument(New XElement("Artikel")))
-        xml.Root.Elements("Satz").Where(Function(s) CStr(s.@ArtNr).StartsWith("FT-")).Remove()
-        xml.Root.Add(<Satz ArtNr="FT-A1" Bez1="Erster" LtzAend="2001-05-01T10:00:00"/>,
-                     <Satz ArtNr="FT-A2" Bez1="Zweiter" LtzAend="2001-06-01T10:00:00"/>,
-                     <Satz ArtNr="FT-A3" Bez1="Dritter" LtzAend="2002-01-01T10:00:00"/>)
-        xml.Save(datei)
+        ' Drei Artikel in der Datendatei des Mandanten, zwei mit Änderungsdatum im Jahr 2001.
+        ErpSaetzeEinspielen("Artikel", <Satz ArtNr="FT-A1" Bez1="Erster" LtzAend="2001-05-01T10:00:00"/>,
+                            <Satz ArtNr="FT-A2" Bez1="Zweiter" LtzAend="2001-06-01T10:00:00"/>,
+                            <Satz ArtNr="FT-A3" Bez1="Dritter" LtzAend="2002-01-01T10:00:00"/>)
         ErpAnmelden(True)
 
         ' Schlüsselsuche wie mdlBrareNo.4
@@ -76,7 +72,7 @@ Public Class ErpTests
         BPArtikel.Fields("Bez1").Text = "Erster geändert"
         BPArtikel.Post()
 
-        Dim saetze = XDocument.Load(datei).Root.Elements("Satz").Where(Function(s) CStr(s.@ArtNr).StartsWith("FT-")).ToDictionary(Function(s) CStr(s.@ArtNr))
+        Dim saetze = XDocument.Load(Path.Combine(ErpDaten, "Mandant1", "Artikel.xml")).Root.Elements("Satz").Where(Function(s) CStr(s.@ArtNr).StartsWith("FT-")).ToDictionary(Function(s) CStr(s.@ArtNr))
         Assert.Equal("Erster geändert", saetze("FT-A1").@Bez1)
         ' AutoSetSatzDatum: Post setzt das Änderungsdatum.
         Assert.Equal(Today, Date.Parse(saetze("FT-A1").@LtzAend, Globalization.CultureInfo.InvariantCulture).Date)

@@ -1,3 +1,4 @@
+Imports System.Xml.Linq
 Imports BrareNo
 
 ' Gemeinsame Schritte der Tests. scripts/test.sh legt für jeden Lauf frische Daten an: die eigene
@@ -54,6 +55,19 @@ Public Module Testumgebung
         Assert.True(BPCheckIfClientisInstalled())
         Assert.True(BPInitialisieren("Supervisor", "geheim", "MANDANT1", "Musterfirma GmbH", "NEXT"), Meldung)
         Assert.True(BP_Tabellen_Initialisieren(), Meldung)
+    End Sub
+
+    ''' <summary>Legt Sätze in die Datendatei einer ERP-Tabelle des Mandanten (Sätze mit gleichem
+    ''' erstem Attribut werden ersetzt). Das ERP liest sie bei der nächsten Anmeldung: ErpAnmelden(True).</summary>
+    Public Sub ErpSaetzeEinspielen(tabelle As String, ParamArray saetze As XElement())
+        Dim datei = Path.Combine(ErpDaten, "Mandant1", tabelle & ".xml")
+        Dim xml = If(File.Exists(datei), XDocument.Load(datei), New XDocument(New XElement(tabelle)))
+        For Each satz In saetze
+            Dim schluessel = satz.Attributes.First()
+            xml.Root.Elements("Satz").Where(Function(s) CStr(s.Attribute(schluessel.Name)) = schluessel.Value).Remove()
+            xml.Root.Add(satz)
+        Next
+        xml.Save(datei)
     End Sub
 
 End Module
