@@ -297,6 +297,11 @@ Namespace PureComponents.EntrySet.Controls
 
     Public Class SystemProgressBar
         Inherits System.Windows.Forms.ProgressBar
+
+        Public Sub New()
+            ' Der Designer von frmDBSync setzt BackColor = Transparent.
+            SetStyle(System.Windows.Forms.ControlStyles.SupportsTransparentBackColor, True)
+        End Sub
     End Class
 
 End Namespace
