@@ -1,5 +1,6 @@
-' Ersatz für Chilkat.Ftp2 der Chilkat-.NET-Bibliothek: FTP über FluentFTP (Verbindung, entfernte Ordner,
+' Ersatz für Chilkat.Ftp2 der Chilkat-.NET-Bibliothek: FTP über FluentFTP (entfernte Ordner,
 ' Hoch-/Herunterladen mit Fortschritts-, Raten- und Abbruch-Ereignissen, Löschen, Umbenennen, Größen, Ordnerliste).
+' Eine Verbindung baut src/ nicht auf (mdlBrareNo.9 ChilkatFtp_Verbindung_Aufbauen ist leer), daher kein Connect.
 Imports FluentFTP
 
 Namespace Chilkat
@@ -22,12 +23,6 @@ Namespace Chilkat
         Public Event OnVerifyUploadDir(sender As Object, args As FtpTreeEventArgs)
         Public Event OnTaskCompleted(sender As Object, args As TaskCompletedEventArgs)
 
-        ' Verbindungsdaten für Connect (src/mdlBrareNo.9.vb ChilkatFtp_Verbindung_Aufbauen baut noch keine Verbindung auf).
-        Public Property Hostname As String = ""
-        Public Property Port As Integer = 21
-        Public Property Username As String = ""
-        Public Property Password As String = ""
-
         Public Property EnableEvents As Boolean
         ''' <summary>Abstand der OnAbortCheck-Aufrufe während einer Übertragung in ms (0 = keine).</summary>
         Public Property HeartbeatMs As Integer
@@ -45,12 +40,6 @@ Namespace Chilkat
         ''' <summary>Schaltet die Bibliothek frei, nicht das Programm: jeder übergebene Text wird angenommen.</summary>
         Public Function UnlockComponent(unlockCode As String) As Boolean
             Return True
-        End Function
-
-        Public Function Connect() As Boolean
-            If m_Client IsNot Nothing Then m_Client.Dispose()
-            m_Client = New FtpClient(Hostname, Username, Password, Port)
-            Return Ausfuehren(Sub() m_Client.Connect())
         End Function
 
         Public ReadOnly Property IsConnected As Boolean
@@ -94,7 +83,7 @@ Namespace Chilkat
             Return CInt(GetSizeByName64(filename))
         End Function
 
-        Public Function GetSizeByName64(filename As String) As Long
+        Private Function GetSizeByName64(filename As String) As Long
             Dim groesse As Long = -1
             Ausfuehren(Sub() groesse = m_Client.GetFileSize(filename, -1), False)
             If groesse < 0 AndAlso _LastErrorText = "" Then _LastErrorText = "Die Datei " & filename & " wurde nicht gefunden."
@@ -203,7 +192,7 @@ Namespace Chilkat
         Private Function Ausfuehren(aktion As Action, Optional ordnerGeaendert As Boolean = True) As Boolean
             _LastErrorText = ""
             Try
-                If m_Client Is Nothing Then Throw New InvalidOperationException("Keine Verbindung zum FTP-Server (Connect wurde nicht aufgerufen).")
+                If m_Client Is Nothing Then Throw New InvalidOperationException("Keine Verbindung zum FTP-Server.")
                 aktion()
                 Return True
             Catch ex As Exception
