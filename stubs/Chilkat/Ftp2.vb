@@ -83,7 +83,7 @@ Namespace Chilkat
             Return CInt(GetSizeByName64(filename))
         End Function
 
-        Private Function GetSizeByName64(filename As String) As Long
+        Public Function GetSizeByName64(filename As String) As Long
             Dim groesse As Long = -1
             Ausfuehren(Sub() groesse = m_Client.GetFileSize(filename, -1), False)
             If groesse < 0 AndAlso _LastErrorText = "" Then _LastErrorText = "Die Datei " & filename & " wurde nicht gefunden."
