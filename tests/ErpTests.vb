@@ -72,7 +72,7 @@ Public Class ErpTests
         BPArtikel.Fields("Bez1").Text = "Erster geändert"
         BPArtikel.Post()
 
-        Dim saetze = XDocument.Load(Path.Combine(ErpDaten, "Mandant1", "Artikel.xml")).Root.Elements("Satz").Where(Function(s) CStr(s.@ArtNr).StartsWith("FT-")).ToDictionary(Function(s) CStr(s.@ArtNr))
+        Dim saetze = XDocument.Load(Path.Combine(ErpDaten, "Mandant1", "Artikel.xml")).Root.Elements("Satz").Where(Function(s) CStr(s.@ArtNr).StartsWith("FT-A")).ToDictionary(Function(s) CStr(s.@ArtNr))
         Assert.Equal("Erster geändert", saetze("FT-A1").@Bez1)
         ' AutoSetSatzDatum: Post setzt das Änderungsdatum.
         Assert.Equal(Today, Date.Parse(saetze("FT-A1").@LtzAend, Globalization.CultureInfo.InvariantCulture).Date)
