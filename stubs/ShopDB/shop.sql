@@ -94,6 +94,7 @@ CREATE TABLE "StockItem" (
   "PicturesLastModified"     TIMESTAMP
 );
 CREATE INDEX STOCKITEM_REFCODE ON "StockItem" ("RefCode");
+ALTER TABLE "StockItem" ADD "SmartCategoryID" INTEGER; /* Seite Artikel Upload: Knopf zum Kategoriebaum (frmSmartCategory) */
 CREATE SEQUENCE GEN_STOCKITEM_ID;
 
 /* Artikeldaten je Marktplatz (SiteID) */
