@@ -697,6 +697,7 @@ Public Class frmEinstSyncVorgangposition
             sql += " ""transactions"".""" & str111 & """ as transactions_" & str111 & "," & vbNewLine
         Next
         For Each str111 In ASapOrdersFeldnamenListe
+            If ("apOrders_" & str111).Length > 31 Then Continue For ' Firebird 3: Namen höchstens 31 Zeichen
             sql += " ""apOrders"".""" & str111 & """ as apOrders_" & str111 & "," & vbNewLine
         Next
         ' Cuts the trailing comma and line break of the last column.

@@ -527,9 +527,9 @@ Public Class frmEinstSyncArtikMarktplatzUpload
         Result = MessageBox.Show("Soll die Feldliste aktualisiert werden?", "Feldliste aktualisieren?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
         If Result = System.Windows.Forms.DialogResult.No Then Exit Sub
 
-        ' Builds a delete of every row whose marketplace is none of the listed ones. Example:
-        ' sites 77 and 3 give "... Marktplatz <> '77' AND Marktplatz <> '3'".
-        SQLStr = "Delete from Feldzuweisungen where "
+        ' Builds a delete of every marketplace row whose marketplace is none of the listed ones.
+        ' Example: sites 77 and 3 give "... Marktplatz <> '77' AND Marktplatz <> '3'".
+        SQLStr = "Delete from Feldzuweisungen where Quelltabelle='MARKTPLATZUPLOAD' AND "
         'Für jede Site einen Datensatz hizufügen
         For Zaehler = 0 To ComboMarktplatzUpload.Items.Count - 1
             st = CStr(Val(ComboMarktplatzUpload.Items(Zaehler).ToString()))

@@ -648,6 +648,7 @@ Public Class frmEinstSyncVorgang
 
         'Auftragsdaten
         For Each wert In ASapOrdersFeldnamenListe
+            If ("apOrders_" & wert).Length > 31 Then Continue For ' Firebird 3: Namen höchstens 31 Zeichen
             Feldinhalt = Feldinhalt & " ""apOrders"".""" & wert & """ as apOrders_" & wert & "," & vbCrLf
         Next
         'Versandadress
