@@ -173,7 +173,8 @@ Module mdlBP_LL_Felder
     ''' <summary>
     ''' Trägt die Felder der büro+ Tabellen zu den Zieltabellen (ADRESSE, ANSCHRIFT_RE/_LI,
     ''' ANSPRECHPARTNER_RE/_LI, VORGANG, VORGANGPOSITION) in FELDZUWEISUNGEN ein (UPORDOWN DOWN):
-    ''' neue Felder werden angelegt, vorhandene wieder sichtbar, nicht mehr vorhandene unsichtbar.
+    ''' neue Felder werden angelegt (Feldname in Großbuchstaben, so wie Datenbank_auf_updates_pruefen
+    ''' und die Seiten sie suchen), vorhandene wieder sichtbar, nicht mehr vorhandene unsichtbar.
     ''' False, wenn eine Zieltabelle unbekannt ist.
     ''' </summary>
     Public Function Feldzuweisungsliste_BP_aktualisieren(ByVal Zieltabellen As List(Of String), ByVal Quelltabelle As String) As Boolean
@@ -205,7 +206,7 @@ Module mdlBP_LL_Felder
                     Kommando = New FbCommand("Insert into FELDZUWEISUNGEN (Feldname, Feldtyp, Feldbeschreibung, Quelltabelle, Zieltabelle, Feldlaenge, Feldzuweisung, " &
                         "Vorgabe, FeldNoUpdate, HTML, HTML_Schriftart, Pflicht, UpOrDown, Inaktiv, Invisible) values " &
                         "(@Feldname, @Feldtyp, @Feldbeschreibung, @Quelltabelle, @Zieltabelle, @Feldlaenge, '', '', 'False', 'False', 'False', 'False', 'DOWN', 'False', 0);")
-                    Kommando.Parameters.AddWithValue("@Feldname", Feld.Name)
+                    Kommando.Parameters.AddWithValue("@Feldname", Feld.Name.ToUpper)
                     Kommando.Parameters.AddWithValue("@Zieltabelle", Zieltabelle)
                     Kommando.Parameters.AddWithValue("@Quelltabelle", Quelltabelle.ToUpper)
                     Kommando.Parameters.AddWithValue("@Feldlaenge", Feld.FieldInfo.Size)

@@ -24,6 +24,7 @@ Public Class FeldzuweisungTests
         seite.FormBorderStyle = FormBorderStyle.None
         seite.Show()
         Application.DoEvents()
+        Einstform = seite
         Return seite
     End Function
 
@@ -46,9 +47,9 @@ Public Class FeldzuweisungTests
         If BPArtikel.IsRanged Then BPArtikel.CancelRange()
         BPArtikel.Indices("Nr").Select()
         BPArtikel.SetKey()
-        BPArtikel.Fields("ArtNr").AsString = "J13T-1"
+        BPArtikel.Fields("ARTNR").AsString = "J13T-1"
         If BPArtikel.GotoKey() Then BPArtikel.Edit() Else BPArtikel.Append()
-        BPArtikel.Fields("ArtNr").AsString = "J13T-1"
+        BPArtikel.Fields("ARTNR").AsString = "J13T-1"
         BPArtikel.Fields("Suchbeg").AsString = "J13T-1"
         BPArtikel.Fields("Bez1").AsString = "Testschraube"
         BPArtikel.Post()
@@ -126,12 +127,12 @@ Public Class FeldzuweisungTests
         Dim s = Oeffnen(Of frmEinstSyncAdresseDownload)("frmEinstSyncAdresseDownload")
         Try
             FeldlisteAktualisieren(s.cmdFeldListeAktualisieren)
-            Assert.Equal("DOWN", CStr(Wert("select first 1 UpOrDown from Feldzuweisungen where Feldname='Na1' and Zieltabelle='ANSCHRIFT_RE'")))
-            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "Na1", "ANSCHRIFT_RE"))
+            Assert.Equal("DOWN", CStr(Wert("select first 1 UpOrDown from Feldzuweisungen where Feldname='NA1' and Zieltabelle='ANSCHRIFT_RE'")))
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "NA1", "ANSCHRIFT_RE"))
             s.txtFeldzuweisung.Text = "asaddress.ADDRESS_NAME_RE+"", ""+asaddress.EBAYUSER_EMAIL"
             Assert.Equal("Erika Muster, kunde9131@example.org", s.lblVorschau.Text)
-            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "Ort", "ANSCHRIFT_RE"))
-            Assert.Equal("asaddress.ADDRESS_NAME_RE+"", ""+asaddress.EBAYUSER_EMAIL | asaddress.ADDRESS_NAME_RE,asaddress.EBAYUSER_EMAIL", Gespeichert("Na1", "ANSCHRIFT_RE"))
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "ORT", "ANSCHRIFT_RE"))
+            Assert.Equal("asaddress.ADDRESS_NAME_RE+"", ""+asaddress.EBAYUSER_EMAIL | asaddress.ADDRESS_NAME_RE,asaddress.EBAYUSER_EMAIL", Gespeichert("NA1", "ANSCHRIFT_RE"))
         Finally
             s.Close()
         End Try
@@ -144,11 +145,11 @@ Public Class FeldzuweisungTests
         Dim s = Oeffnen(Of frmEinstSyncVorgang)("frmEinstSyncVorgang")
         Try
             FeldlisteAktualisieren(s.cmdFeldListeAktualisieren)
-            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "AucWebId"))
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "AUCWEBID"))
             s.txtFeldzuweisung.Text = "asorder.APORDERS_ORDERNR+"" / ""+asorder.ADDRESS_NAME_RE"
             Assert.Equal("B-9131 / Erika Muster", s.lblVorschau.Text)
-            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "Sel1"))
-            Assert.Equal("asorder.APORDERS_ORDERNR+"" / ""+asorder.ADDRESS_NAME_RE | asorder.APORDERS_ORDERNR,asorder.ADDRESS_NAME_RE", Gespeichert("AucWebId", "VORGANG"))
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "SEL1"))
+            Assert.Equal("asorder.APORDERS_ORDERNR+"" / ""+asorder.ADDRESS_NAME_RE | asorder.APORDERS_ORDERNR,asorder.ADDRESS_NAME_RE", Gespeichert("AUCWEBID", "VORGANG"))
         Finally
             s.Close()
         End Try
@@ -161,14 +162,152 @@ Public Class FeldzuweisungTests
         Dim s = Oeffnen(Of frmEinstSyncVorgangposition)("frmEinstSyncVorgangposition")
         Try
             FeldlisteAktualisieren(s.cmdFeldListeAktualisieren)
-            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "Bez"))
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "BEZ"))
             s.txtFeldzuweisung.Text = "astransactions.TRANSACTIONS_ITEMTITLE+"" ""+astransactions.APORDERS_ORDERNR"
             Assert.Equal("Testschraube B-9131", s.lblVorschau.Text)
-            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "ArtNr"))
-            Assert.Equal("astransactions.TRANSACTIONS_ITEMTITLE+"" ""+astransactions.APORDERS_ORDERNR | astransactions.TRANSACTIONS_ITEMTITLE,astransactions.APORDERS_ORDERNR", Gespeichert("Bez", "VORGANGPOSITION"))
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "ARTNR"))
+            Assert.Equal("astransactions.TRANSACTIONS_ITEMTITLE+"" ""+astransactions.APORDERS_ORDERNR | astransactions.TRANSACTIONS_ITEMTITLE,astransactions.APORDERS_ORDERNR", Gespeichert("BEZ", "VORGANGPOSITION"))
         Finally
             s.Close()
         End Try
+    End Sub
+
+    ''' <summary>Beantwortet ein modales Fenster der Klasse Fenstername: merkt sich den Text seines Textfelds,
+    ''' setzt Neu hinein (wenn nicht Nothing) und schließt es mit OK.</summary>
+    Private Class Dialogantwort
+        Implements IDisposable
+        Public Gezeigt As String
+        Private ReadOnly Fenstername As String, Neu As String
+        Private WithEvents Uhr As New Timer With {.Interval = 100}
+
+        Public Sub New(fenstername As String, neu As String)
+            Me.Fenstername = fenstername : Me.Neu = neu
+            Uhr.Start()
+        End Sub
+
+        Private Sub Uhr_Tick(sender As Object, e As EventArgs) Handles Uhr.Tick
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If f.GetType().Name <> Fenstername OrElse Not f.Visible Then Continue For
+                Dim feld = Textfeld(f)
+                Gezeigt = feld.Text
+                If Neu IsNot Nothing Then feld.Text = Neu
+                f.DialogResult = DialogResult.OK
+            Next
+        End Sub
+
+        Private Shared Function Textfeld(c As Control) As TextBox
+            For Each k As Control In c.Controls
+                If TypeOf k Is TextBox Then Return CType(k, TextBox)
+                Dim t = Textfeld(k)
+                If t IsNot Nothing Then Return t
+            Next
+            Return Nothing
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Uhr.Stop() : Uhr.Dispose()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub Formeldialog_und_Feldlupe_F2_schreiben_zurueck_F3_zeigt_die_Vorschau()
+        ErpAnmelden() : ShopDatenbankOeffnen() : Demodaten()
+        Dim s = Oeffnen(Of frmEinstSyncArtikUpload)("frmEinstSyncArtikUpload")
+        Try
+            FeldlisteAktualisieren(s.cmdFeldListeAktualisieren)
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "RefCode"))
+            s.txtFeldzuweisung.Text = "ARTIKEL.Bez1"
+            Using d As New Dialogantwort("FormelDialog", "ARTIKEL.ArtNr")
+                s.cmdLL_FX.PerformClick()
+                Assert.Equal("ARTIKEL.Bez1", d.Gezeigt)
+            End Using
+            Assert.Equal("ARTIKEL.ArtNr", s.txtFeldzuweisung.Text)
+            Assert.Equal("J13T-1", s.lblVorschau.Text)
+            Using d As New Dialogantwort("FrmFeldlupe", "ARTIKEL.ArtNr+""/""+ARTIKEL.Bez1")
+                Formular_Lupe(s.txtFeldzuweisung, New KeyEventArgs(Keys.F2))
+                Assert.Equal("ARTIKEL.ArtNr", d.Gezeigt)
+            End Using
+            Assert.Equal("J13T-1/Testschraube", s.lblVorschau.Text)
+            Using d As New Dialogantwort("FrmFeldlupe", "geändert")
+                Formular_Lupe(s.txtFeldzuweisung, New KeyEventArgs(Keys.F3))
+                Assert.Equal("J13T-1/Testschraube", d.Gezeigt)
+            End Using
+            Assert.Equal("ARTIKEL.ArtNr+""/""+ARTIKEL.Bez1", s.txtFeldzuweisung.Text)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Alle_pruefen_nennt_fehlerhafte_Felder_und_Standardansicht_2_Zeilen_laedt_das_Layout()
+        ErpAnmelden() : ShopDatenbankOeffnen() : Demodaten()
+        FBSetProgrammParameter("LAYOUT_ARTIKEL_UPLOAD_VORGABE2", FBProgramParameterType.STRING, "Text:Vorgabe@@@Width:333@@@BandVerticalIndex:1@@@BandHorizontalIndex:0", "APPPARAMETER", Nothing)
+        Dim s = Oeffnen(Of frmEinstSyncArtikUpload)("frmEinstSyncArtikUpload")
+        Try
+            FeldlisteAktualisieren(s.cmdFeldListeAktualisieren)
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "Condition"))
+            s.txtFeldzuweisung.Text = "ARTIKEL.ArtNr+"
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "RefCode"))
+            s.txtFeldzuweisung.Text = "ARTIKEL.ArtNr"
+            Using m As New Meldungen()
+                s.cmdCheckAllForErrors.PerformClick()
+                Assert.Contains("Folgende Felder enthalten Fehler:", m.ToString())
+                Assert.Contains("Condition", m.ToString())
+                Assert.DoesNotContain("RefCode", m.ToString())
+            End Using
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "Condition"))
+            s.txtFeldzuweisung.Text = ""
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "RefCode"))
+            Using m As New Meldungen(DialogResult.Yes)
+                s.cmdLoadDefaultLayout.Text = "2 Zeilen"
+                Assert.Contains("Standardansicht (2 Zeilen)", m.ToString())
+            End Using
+            Assert.Equal(333, s.DGVFelder.Columns(6).Width)
+            Assert.Equal(1, s.DGVFelder.Columns(6).BandVerticalIndex)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Artikel_Upload_zeigt_Steuerklassen_und_Kategoriebaum_des_Shops()
+        ErpAnmelden() : ShopDatenbankOeffnen() : Demodaten()
+        Shop("update or insert into ""TaxClasses"" (""ID"",""VatPercent"") values (9131,19) matching (""ID"")")
+        Shop("update or insert into ""categories"" (""SiteID"",""CategoryID"",""CategoryParentID"",""CategoryName"") values (1000,9131,0,'Werkzeug') matching (""SiteID"",""CategoryID"")")
+        Shop("update or insert into ""categories"" (""SiteID"",""CategoryID"",""CategoryParentID"",""CategoryName"") values (1000,9132,9131,'Schrauben') matching (""SiteID"",""CategoryID"")")
+        Dim F = Global.BrareNo.My.MyProject.Forms
+        Dim s = Oeffnen(Of frmEinstSyncArtikUpload)("frmEinstSyncArtikUpload")
+        Try
+            FeldlisteAktualisieren(s.cmdFeldListeAktualisieren)
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "TaxClassDBID"))
+            s.cmdRelations.PerformClick()
+            Assert.True(F.frmRelationenFB.Visible)
+            Assert.Contains(F.frmRelationenFB.DGVRelationen.Rows.Cast(Of Object), Function(r) r.Cells(0).Text = "9131")
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "SmartCategoryID"))
+            Assert.True(s.cmdSmartCategories.Visible)
+            s.cmdSmartCategories.PerformClick()
+            Dim knoten = F.frmSmartCategory.TVSmartCategory.Nodes("9131")
+            Assert.Equal("(9131) Werkzeug", knoten.Text)
+            Assert.Equal("(9132) Schrauben", knoten.Nodes("9132").Text)
+        Finally
+            s.Close()
+            F.frmSmartCategory.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Feldliste_aus_dem_ERP_in_Grossbuchstaben_bekommt_die_Vorgaben_der_Datenbankanpassung()
+        ErpAnmelden() : ShopDatenbankOeffnen()
+        Feldzuweisungsliste_AS_aktualisieren(New List(Of String) From {"StockItem"}, "ARTIKELUPLOAD", "")
+        Assert.True(Feldzuweisungsliste_BP_aktualisieren(New List(Of String) From {"ANSCHRIFT_RE", "VORGANG"}, ""))
+        Assert.Equal(1, CInt(Wert("select count(*) from Feldzuweisungen where Feldname='EMAIL1' and Zieltabelle='ANSCHRIFT_RE'")))
+        FBSetProgrammParameter("DBVERSION", FBProgramParameterType.INTEGER, 1, "APPPARAMETER", Nothing)
+        Using m As New Meldungen()
+            Datenbank_auf_updates_pruefen()
+        End Using
+        Assert.Equal("asaddress.EBAYUSER_EMAIL", CStr(Wert("select Vorgabe from Feldzuweisungen where Feldname='EMAIL1' and Zieltabelle='ANSCHRIFT_RE'")))
+        Assert.StartsWith("bei uns immer eine Bestellung", CStr(Wert("select Vorgabebez from Feldzuweisungen where Feldname='ART' and Zieltabelle='VORGANG'")))
+        Assert.Equal(13, CInt(FBGetProgrammParameter("DBVERSION", FBProgramParameterType.INTEGER, "APPPARAMETER", Nothing)))
     End Sub
 
 End Class
