@@ -101,10 +101,11 @@ CREATE INDEX SYNC_A_ARTIKEL_INDEX02 ON SYNC_A_ARTIKEL (ASID);
 CREATE SEQUENCE GEN_SYNC_A_ARTIKEL_ID;
 
 /* Gefundene Adressdubletten: AS_USER = "ebayuser-ID,Rechnungsadress-ID,Lieferadress-ID",
-   BPADRNR = Liste der passenden büro+ AdrNr/AnsNr. */
+   BPADRNR = Liste der passenden büro+ AdrNr/AnsNr. Breite wie vor Datenbankversion 3:
+   Datenbank_auf_updates_pruefen setzt beide auf 500, dann BPADRNR auf 5000. */
 CREATE TABLE USER_DUBLETTE (
   AS_USER  VARCHAR(500),
-  BPADRNR  VARCHAR(5000)
+  BPADRNR  VARCHAR(500)
 );
 
 SET TERM ^ ;
@@ -158,5 +159,9 @@ AS BEGIN
 END^
 
 SET TERM ; ^
+
+/* Eine neue Datenbank steht auf Version 1: von dort aus führt Datenbank_auf_updates_pruefen
+   (mdlBrareNo.9.vb) sie beim ersten Anmelden Schritt für Schritt auf den neuesten Stand. */
+INSERT INTO APPPARAMETER (PARANAME, INTVALUE) VALUES ('DBVERSION', 1);
 
 COMMIT;
