@@ -54,7 +54,7 @@ Public Class frmLogin
 
         'Schauen ob die Datenbank ordnungsgemäß geladen werden kann.
         If FBConnectToDatabase(FBcsb.ToString) = False Then
-            Meldung = "Fehler beim Versuch die Datenbank zu initialisieren."
+            Meldung = "Fehler beim Versuch die Datenbank zu initialisieren." & vbNewLine
             ' Reading these connection values is guarded so that the error message can still be
             ' built and shown.
             Try
@@ -160,7 +160,8 @@ Public Class frmLogin
             cmdOK.Enabled = False
 
             ' Both buttons are disabled first, so the user cannot click them while autologon runs.
-            cmdOK.PerformClick()
+            ' PerformClick tut bei einem gesperrten Button nichts, daher der Aufruf direkt.
+            cmdOK_Click(cmdOK, EventArgs.Empty)
         Else
             ' Outside autologon the password is always typed again; the field is cleared before it
             ' gets focus.
@@ -242,7 +243,11 @@ Public Class frmLogin
             Meldung = Meldung & "Möchten Sie das Programm nur testen fordern Sie bitte unverbindlich eine Testlizenz an." & vbNewLine
             myProcessStartInfo.FileName = CommonAppDataFolder & "\Lizenz"
             myProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
-            Process.Start(myProcessStartInfo)
+            ' Wie beim Label und im Hauptmenü: lässt sich der Ordner nicht öffnen, folgt trotzdem die Meldung.
+            Try
+                Process.Start(myProcessStartInfo)
+            Catch ex As Exception
+            End Try
             Protokoll.WriteEntry("frmlogin_cmdOK: " & Meldung, 999)
             MessageBox.Show(Meldung, "Ungültige Lizenz", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, 0, False)
             Programm_beenden()

@@ -325,8 +325,16 @@ Fehler:
 
     End Sub
 
+    ''' <summary>
+    ''' Nach einem schweren Fehler, den der Aufrufer schon gemeldet hat (Datenbankserver nicht
+    ''' erreichbar, Verbindung zur eigenen Datenbank verloren): das Programm sofort beenden.
+    ''' </summary>
     Public Sub Programm_Abbruch()
-
+        Try
+            Protokoll.WriteEntry("Das Programm wurde nach einem schweren Fehler abgebrochen.", 999)
+        Catch ex As Exception
+        End Try
+        End
     End Sub
 #End Region
 #Region "ComObjekt laden"
