@@ -49,10 +49,61 @@ Public Module Testumgebung
     ''' danach wie cmdOK_Click: ERP anmelden und alle Tabellen öffnen.</summary>
     Public Sub ErpAnmelden()
         EigeneDatenbankOeffnen()
-        If BPapp IsNot Nothing Then Exit Sub
+        ' Nicht BPapp prüfen: der Knopf „...“ des Anmeldefensters legt es schon vor der Anmeldung an.
+        If ErpAngemeldet Then Exit Sub
         Assert.True(BPCheckIfClientisInstalled())
         Assert.True(BPInitialisieren("Supervisor", "geheim", "MANDANT1", "Musterfirma GmbH", "NEXT"), Meldung)
         Assert.True(BP_Tabellen_Initialisieren(), Meldung)
+        ErpAngemeldet = True
+    End Sub
+
+    Private ErpAngemeldet As Boolean
+
+    ''' <summary>Der Rest von cmdOK_Click nach der Lizenzprüfung (ASLizenzcheck selbst nie), mit den
+    ''' Aufrufen des Programms in derselben Reihenfolge: ERP anmelden (ErpAnmelden), Ablaufdatum,
+    ''' Mandantenwechsel, Mandantenliste, Datenbank-Updates, QuickUpload, Datensicherungsskript, dann
+    ''' das Hauptfenster mit seiner Statusleiste. Läuft einmal; die Meldungen der Datenbank-Updates
+    ''' werden beantwortet. Das Hauptfenster nie schließen (FormClosing beendet das Programm).</summary>
+    Public Sub NachDerLizenzpruefung()
+        ErpAnmelden()
+        Dim hf = Global.BrareNo.My.MyProject.Forms.frmHauptForm
+        If hf.Visible Then Exit Sub
+        Dim login = Global.BrareNo.My.MyProject.Forms.frmLogin
+        Const Mandant As String = "MANDANT1"
+        Using New Meldungen()
+            Assert.True(CheckAblaufdatum(#10/31/2040#))
+            If BPAnzahl_freigeschalteter_Preise > 9 Then BPAnzahl_freigeschalteter_Preise = 9
+            ' Mandantenwechsel: BisherigerMandant setzt frmLogin_Load aus einer Mandantenliste.
+            Dim bisher = CStr(GetType(frmLogin).GetField("BisherigerMandant", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(login))
+            If bisher.ToUpper <> "" AndAlso bisher <> Mandant Then
+                FBSetProgrammParameter("PRECHECKOK", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
+                FBSetProgrammParameter("DBSYNCDATUM", FBProgramParameterType.DATE, CDate("01.01.1900"), "APPPARAMETER", Nothing)
+            End If
+            FBSetProgrammParameter("BPMANDANT", FBProgramParameterType.STRING, BPMandanten_Auflisten(Mandant), "APPPARAMETER", Nothing)
+            Datenbank_auf_updates_pruefen()
+            ResetQuickUpload()
+            Protokoll_Protokollierstufe = 0
+            FBExecuteSQLNonQuery("Update Feldzuweisungen set Protokollstufe=0;", Nothing)
+            Dim DaSiScript As FBDasiScriptStruct
+            DaSiScript.Datenbankdateiname = "BRARENO"
+            DaSiScript.ProgrammName = "BRARENO"
+            FBDaSiScript_erstellen(DaSiScript)
+            IntervallBestellungAbgleich = FBGetProgrammParameter("IntervallBestellungabgleich", FBProgramParameterType.DOUBLE, "APPPARAMETER", Nothing)
+            IntervallArtikelAbgleich = FBGetProgrammParameter("IntervallArtikelabgleich", FBProgramParameterType.DOUBLE, "APPPARAMETER", Nothing)
+            FBSetProgrammParameter("ReDoArtikelupload", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
+            FBSetProgrammParameter("ReDoArtikelkategorienupload", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
+            Global.BrareNo.My.MyProject.Forms.frmSplashScreen.Hide()
+            Dim recht = BPBenutzer_Berechtigungsbezeichnung("Supervisor")
+            hf.Show()
+            hf.Text = "BrareNo - Mandant: " & Mandant
+            hf.lblToolStripStatusLizenzende.Text = "Lizenz bis: " & Trim(BrareNoLizenz.LizenzEndeDatum.ToShortDateString)
+            hf.lblToolStripStatusAnmeldestatus.Text = If(recht.Length > 0, "ANGEMELDET," & recht, "ANGEMELDET")
+            hf.ToolStripStatusAmpelGelb.Visible = False
+            hf.ToolStripStatusAmpelGrün.Visible = True
+            hf.ToolStripStatusAmpelRot.Visible = False
+            hf.lblToolStripStatusBPversion.Text = CType(BPapp, BpNT.IAutoApplication18).GetVersionEx()
+            hf.lblStatus_ASCFlexProgrammversion.Text = "BrareNo: " & GetProgrammversion(False)
+        End Using
     End Sub
 
 End Module
