@@ -106,8 +106,7 @@ Public Class LoginTests
         AnmeldedatenSpeichern("Mandant1")
         Setzen("AUTOLOGON", FBProgramParameterType.BOOLEAN, False)
         Setzen("DBSYNCDATUM", FBProgramParameterType.DATE, Today)
-        Dim protokoll = Path.Combine("/usr/share/BrareNo/Protokoll", Now.ToString("yyyy-MM-dd") & ".log")
-        Dim vorher = If(File.Exists(protokoll), New FileInfo(protokoll).Length, 0)
+        Dim vorher = ProtokollAb(0).Length
         Using kind = KindStarten(Nothing, "/dbsync")
             ' Die automatische Anmeldung kommt bis zur Lizenzprüfung (ohne Lizenzdatei ihr Ende).
             Assert.True(FensterSchliessen(kind, "ltige Lizenz"), "Meldung Ungültige Lizenz erscheint nicht")
@@ -115,11 +114,7 @@ Public Class LoginTests
         End Using
         Assert.Equal(#1/1/1900#, CDate(Parameter("DBSYNCDATUM", FBProgramParameterType.DATE)))
         ' Das Protokoll ist eingeschaltet: Programm_beenden schreibt seine Schlusszeile.
-        Dim neu As String
-        Using s As New FileStream(protokoll, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-            s.Seek(vorher, SeekOrigin.Begin)
-            neu = New StreamReader(s).ReadToEnd()
-        End Using
+        Dim neu = ProtokollAb(vorher)
         Assert.Contains("Das Programm wurde beendet.", neu)
     End Sub
 
@@ -157,8 +152,7 @@ Public Class LoginTests
         ' AUTOLOGON klickt OK mit den gespeicherten Feldern; der Mandant kommt groß geschrieben zurück.
         AnmeldedatenSpeichern("mandant1")
         Setzen("AUTOLOGON", FBProgramParameterType.BOOLEAN, True)
-        Dim protokoll = Path.Combine("/usr/share/BrareNo/Protokoll", Now.ToString("yyyy-MM-dd") & ".log")
-        Dim vorher = If(File.Exists(protokoll), New FileInfo(protokoll).Length, 0)
+        Dim vorher = ProtokollAb(0).Length
         Try
             Using kind = KindStarten(Nothing)
                 Assert.True(FensterSchliessen(kind, "ltige Lizenz"), "Meldung Ungültige Lizenz erscheint nicht")
@@ -168,11 +162,7 @@ Public Class LoginTests
             Setzen("AUTOLOGON", FBProgramParameterType.BOOLEAN, False)
         End Try
         Assert.Equal("MANDANT1", CStr(Parameter("BPMANDANT", FBProgramParameterType.STRING)))
-        Dim neu As String
-        Using s As New FileStream(protokoll, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-            s.Seek(vorher, SeekOrigin.Begin)
-            neu = New StreamReader(s).ReadToEnd()
-        End Using
+        Dim neu = ProtokollAb(vorher)
         Assert.Contains("keine gültige Lizenzdatei gefunden", neu)
         ' Nach der Lizenzprüfung geht es nicht weiter.
         Assert.DoesNotContain("wurde erfolgreich initialisiert", neu)
@@ -216,6 +206,15 @@ Public Class LoginTests
 
     ' ---- Hilfen: Kindprozess von BrareNo.exe, Meldungsfenster darin finden und schließen ----
 
+    ''' <summary>Das heutige Programmprotokoll (CommonAppDataFolder\Protokoll) ab Zeichen ab.</summary>
+    Private Shared Function ProtokollAb(ab As Integer) As String
+        Dim datei = Path.Combine("/usr/share/BrareNo/Protokoll", Now.ToString("yyyy-MM-dd") & ".log")
+        If Not File.Exists(datei) Then Return ""
+        Using s As New FileStream(datei, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            Return New StreamReader(s).ReadToEnd().Substring(ab)
+        End Using
+    End Function
+
     Private Shared Sub AnmeldedatenSpeichern(mandant As String)
         EigeneDatenbankOeffnen()
         Setzen("ComputerName", FBProgramParameterType.STRING, "")
@@ -240,7 +239,8 @@ Public Class LoginTests
     End Function
 
     ''' <summary>Wartet (höchstens 90 s) auf ein Fenster des Kindes, dessen Titel auf titelEnde
-    ''' endet, und schließt es wie der Anwender über den Fensterknopf.</summary>
+    ''' endet, und schließt es wie der Anwender über den Fensterknopf; ohne ein solches
+    ''' Fenster endet das Kind hier.</summary>
     Private Shared Function FensterSchliessen(kind As Process, titelEnde As String) As Boolean
         Dim anzeige = X11.XOpenDisplay(IntPtr.Zero)
         Try
@@ -257,6 +257,7 @@ Public Class LoginTests
                 End If
                 Threading.Thread.Sleep(300)
             End While
+            If Not kind.HasExited Then kind.Kill()
             Return False
         Finally
             X11.XCloseDisplay(anzeige)
