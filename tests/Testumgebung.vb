@@ -60,6 +60,7 @@ Public Module Testumgebung
     End Sub
 
     Private ErpAngemeldet As Boolean
+    Private LizenzpruefungHinter As Boolean
 
     ''' <summary>Der Rest von cmdOK_Click nach der Lizenzprüfung (ASLizenzcheck selbst nie), mit den
     ''' Aufrufen des Programms in derselben Reihenfolge: ERP anmelden (ErpAnmelden), Ablaufdatum,
@@ -68,8 +69,9 @@ Public Module Testumgebung
     ''' werden beantwortet. Das Hauptfenster nie schließen (FormClosing beendet das Programm).</summary>
     Public Sub NachDerLizenzpruefung()
         ErpAnmelden()
+        If LizenzpruefungHinter Then Exit Sub
+        LizenzpruefungHinter = True
         Dim hf = Global.BrareNo.My.MyProject.Forms.frmHauptForm
-        If hf.Visible Then Exit Sub
         Dim login = Global.BrareNo.My.MyProject.Forms.frmLogin
         Const Mandant As String = "MANDANT1"
         Using New Meldungen()
