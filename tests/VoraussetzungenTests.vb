@@ -77,12 +77,12 @@ Public Class VoraussetzungenTests
         BPAPP_ComObject_loeschen(True)
         Environment.SetEnvironmentVariable("BPNT_DATEN", luecke)
         Try
-            ErpAnmelden()
+            ErpAnmelden(True)
             ereignisse = Pruefen(freischaltung)
         Finally
             BPAPP_ComObject_loeschen(True)
             Environment.SetEnvironmentVariable("BPNT_DATEN", daten)
-            ErpAnmelden()
+            ErpAnmelden(True)
         End Try
         Assert.Equal("KEINE FREISCHALTUNG", freischaltung)
         Assert.Contains("eBay Felderweiterung (Adressen) ist NICHT freigeschaltet.", ereignisse)
