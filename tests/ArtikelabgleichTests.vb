@@ -65,16 +65,16 @@ Public Class ArtikelabgleichTests
         End Using
     End Function
 
-    ''' <summary>Das Fenster „Abgleichen“ öffnen wie ToolStripMenuItemAbgleichen_Click (hier als eigenes Fenster).</summary>
+    ''' <summary>„Abgleichen“ im Hauptfenster: frmAbgleich öffnet sich darin (AnzeigeFormular).</summary>
     Private Shared Sub AbgleichfensterOeffnen()
         If FormIsLoaded("frmAbgleich") Then AnzeigeFormular.Close()
-        AnzeigeFormular = New frmAbgleich()
-        AnzeigeFormular.Show()
+        Global.BrareNo.My.MyProject.Forms.frmHauptForm.ToolStripMenuItemAbgleichen.PerformClick()
         Application.DoEvents()
+        Assert.IsType(Of frmAbgleich)(AnzeigeFormular)
     End Sub
 
     Private Shared Sub Vorbereiten()
-        ErpAnmelden()
+        NachDerLizenzpruefung()
         ShopDatenbankOeffnen()
         ' wie cmdOK_Click: Ordner für die Artikelbilder auf dem Weg in den Shop
         TempOrdner_Artikel = CommonAppDataFolder & "\TEMP_ARTIKEL"
@@ -296,8 +296,8 @@ Public Class ArtikelabgleichTests
             ' Löschliste: der Shopartikel ohne büro+ Artikel ist mit D markiert, das Fenster meldet es
             Assert.Equal("D", EigenerWert("select CHANGE from SYNC_A_ARTIKEL where ASID=@p0", idWeg))
             Assert.Equal("0", EigenerWert("select CHANGE from SYNC_A_ARTIKEL where ASID=@p0", idL))
-            ' (das Hauptfenster ist hier nicht gezeigt: Available ist der gesetzte Stand des Menüpunkts)
-            Assert.True(Global.BrareNo.My.MyProject.Forms.frmHauptForm.ToolStripMenuItemLöschliste.Available)
+            Assert.True(Global.BrareNo.My.MyProject.Forms.frmHauptForm.ToolStripMenuItemLöschliste.Visible)
+            Assert.Contains("Es gibt Artikel im byzo, die gelöscht werden müssen!", status)
             AnzeigeFormular.Close()
         End Using
     End Sub
