@@ -57,14 +57,14 @@ Namespace PureComponents.EntrySet.Controls
         End Sub
     End Class
 
-    ''' <summary>Lässt ein Steuerelement blinken: Flash(Anzahl, Millisekunden) blendet es so oft aus und ein.</summary>
+    ''' <summary>Lässt ein Steuerelement blinken: Flash(Anzahl, Millisekunden) blendet es so oft aus und ein;
+    ''' danach ist es sichtbar (die Aufrufer zeigen damit eine Meldung, die sie erst danach sichtbar schalten).</summary>
     Public Class ControlFlash
         Inherits Component
         Implements ISupportInitialize
 
         Private WithEvents Takt As System.Windows.Forms.Timer
         Private Wechsel As Integer
-        Private WarSichtbar As Boolean
 
         Public Sub New()
         End Sub
@@ -79,9 +79,7 @@ Namespace PureComponents.EntrySet.Controls
             If Control Is Nothing OrElse Anzahl <= 0 Then Return
             If Takt IsNot Nothing AndAlso Takt.Enabled Then
                 Takt.Stop()
-                Control.Visible = WarSichtbar
             End If
-            WarSichtbar = Control.Visible
             Wechsel = Anzahl * 2
             If Takt Is Nothing Then Takt = New System.Windows.Forms.Timer
             Takt.Interval = Math.Max(1, Millisekunden)
@@ -92,7 +90,7 @@ Namespace PureComponents.EntrySet.Controls
             Wechsel -= 1
             If Wechsel <= 0 OrElse Control Is Nothing OrElse Control.IsDisposed Then
                 Takt.Stop()
-                If Control IsNot Nothing AndAlso Not Control.IsDisposed Then Control.Visible = WarSichtbar
+                If Control IsNot Nothing AndAlso Not Control.IsDisposed Then Control.Visible = True
                 Return
             End If
             Control.Visible = Not Control.Visible
