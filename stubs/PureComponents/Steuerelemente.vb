@@ -126,23 +126,105 @@ Namespace PureComponents.EntrySet.Controls
         Inherits System.Windows.Forms.ComboBox
         Implements ISupportInitialize
 
-        ''' <summary>Die Einträge, dazu Sort() nach dem angezeigten Text.</summary>
+        ''' <summary>Die Einträge, dazu Sort() nach dem angezeigten Text. Reicht alles an die Einträge des
+        ''' ComboBox-Steuerelements weiter (eine eigene ObjectCollection hätte eine eigene, nie angezeigte Liste).</summary>
         Public Class ItemCollection
-            Inherits System.Windows.Forms.ComboBox.ObjectCollection
+            Implements IList
+
+            Private ReadOnly Liste As System.Windows.Forms.ComboBox.ObjectCollection
 
             Public Sub New(owner As ComboBox)
-                MyBase.New(owner)
+                Liste = CType(owner, System.Windows.Forms.ComboBox).Items
             End Sub
 
             Public Sub Sort()
-                Dim Liste As New List(Of Object)
-                For Each Eintrag As Object In Me
-                    Liste.Add(Eintrag)
+                Dim Eintraege As New List(Of Object)
+                For Each Eintrag As Object In Liste
+                    Eintraege.Add(Eintrag)
                 Next
-                Liste.Sort(Function(a, b) String.Compare(Convert.ToString(a), Convert.ToString(b), StringComparison.CurrentCulture))
-                Me.Clear()
-                Me.AddRange(Liste.ToArray())
+                Eintraege.Sort(Function(a, b) String.Compare(Convert.ToString(a), Convert.ToString(b), StringComparison.CurrentCulture))
+                Liste.Clear()
+                Liste.AddRange(Eintraege.ToArray())
             End Sub
+
+            Public Sub AddRange(items As Object())
+                Liste.AddRange(items)
+            End Sub
+
+            Default Public Property Item(index As Integer) As Object Implements IList.Item
+                Get
+                    Return Liste(index)
+                End Get
+                Set(value As Object)
+                    Liste(index) = value
+                End Set
+            End Property
+
+            Public ReadOnly Property Count As Integer Implements ICollection.Count
+                Get
+                    Return Liste.Count
+                End Get
+            End Property
+
+            Public ReadOnly Property IsReadOnly As Boolean Implements IList.IsReadOnly
+                Get
+                    Return False
+                End Get
+            End Property
+
+            Public ReadOnly Property IsFixedSize As Boolean Implements IList.IsFixedSize
+                Get
+                    Return False
+                End Get
+            End Property
+
+            Public ReadOnly Property SyncRoot As Object Implements ICollection.SyncRoot
+                Get
+                    Return Liste
+                End Get
+            End Property
+
+            Public ReadOnly Property IsSynchronized As Boolean Implements ICollection.IsSynchronized
+                Get
+                    Return False
+                End Get
+            End Property
+
+            Public Function Add(value As Object) As Integer Implements IList.Add
+                Return Liste.Add(value)
+            End Function
+
+            Public Sub Clear() Implements IList.Clear
+                Liste.Clear()
+            End Sub
+
+            Public Function Contains(value As Object) As Boolean Implements IList.Contains
+                Return Liste.Contains(value)
+            End Function
+
+            Public Function IndexOf(value As Object) As Integer Implements IList.IndexOf
+                Return Liste.IndexOf(value)
+            End Function
+
+            Public Sub Insert(index As Integer, value As Object) Implements IList.Insert
+                Liste.Insert(index, value)
+            End Sub
+
+            Public Sub Remove(value As Object) Implements IList.Remove
+                Liste.Remove(value)
+            End Sub
+
+            Public Sub RemoveAt(index As Integer) Implements IList.RemoveAt
+                Liste.RemoveAt(index)
+            End Sub
+
+            Public Sub CopyTo(array As Array, index As Integer) Implements ICollection.CopyTo
+                CType(Liste, ICollection).CopyTo(array, index)
+            End Sub
+
+            Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+                Return Liste.GetEnumerator()
+            End Function
         End Class
 
         Private ReadOnly _Items As ItemCollection
