@@ -80,13 +80,14 @@ Public Class frmEinstSyncArtikAllgemein
         ' Must follow the fill loop so the stored ID can be matched to an item.
         Comboseleintragen()
 
-        If nudASPicMaxHeight.Value = 0 Then
+        ' Noch nie gespeichert: der Parameter ist 0 (das Feld selbst zeigt dann sein Minimum 1).
+        If DoubleNOTDBNull(FBGetProgrammParameter("ASPicMaxHeight", FBProgramParameterType.DOUBLE, "APPPARAMETER", Nothing), 0) = 0 Then
 
             nudASPicMaxHeight.Value = 1600
 
         End If
 
-        If nudASPicMaxWidth.Value = 0 Then
+        If DoubleNOTDBNull(FBGetProgrammParameter("ASPicMaxWidth", FBProgramParameterType.DOUBLE, "APPPARAMETER", Nothing), 0) = 0 Then
 
             nudASPicMaxWidth.Value = 1600
 
