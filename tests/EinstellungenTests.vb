@@ -1,0 +1,306 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports BrareNo
+Imports FirebirdSql.Data.FirebirdClient
+
+' Das Einstellungsfenster (frmEinstAllgemein) und seine einfachen Seiten: Datenbankzugriff,
+' Automatik, Mail, Artikel/Adresse/Vorgang allgemein, Wasserzeichen, Sonderartikelnummern,
+' Versand und die Wartung. Jede Seite wird wie im Programm über den Navigator geöffnet
+' (Open_Form_by_Name); was ein Test an APPPARAMETER ändert, stellt er am Ende wieder her.
+Public Class EinstellungenTests
+    Implements IDisposable
+
+    Private ReadOnly Fenster As frmEinstAllgemein
+    Private ReadOnly Parameter As DataTable
+
+    Public Sub New()
+        ErpAnmelden()
+        ShopDatenbankOeffnen()
+        Parameter = Abfrage("select * from APPPARAMETER", FB_Tabellen)
+        Fenster = New frmEinstAllgemein()
+        AnzeigeFormular = Fenster
+        Fenster.Show()
+        Warten(200)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Fenster.IsDisposed Then Fenster.Close()
+        ' Die Einstellungen wie vor dem Test, damit die übrigen Tests ihre Vorgaben vorfinden.
+        Dim neu = Abfrage("select PARANAME from APPPARAMETER", FB_Tabellen)
+        For Each r As DataRow In neu.Rows
+            If Parameter.Select("PARANAME = '" & CStr(r("PARANAME")).Replace("'", "''") & "'").Length = 0 Then
+                Ausfuehren("delete from APPPARAMETER where PARANAME = @p0", r("PARANAME"))
+            End If
+        Next
+        Dim spalten = Parameter.Columns.Cast(Of DataColumn).Where(Function(c) c.ColumnName <> "PARANAME" AndAlso c.ColumnName <> "ID").ToList()
+        Dim sql = "update APPPARAMETER set " & String.Join(", ", spalten.Select(Function(c, i) c.ColumnName & " = @p" & (i + 1))) & " where PARANAME = @p0"
+        For Each r As DataRow In Parameter.Rows
+            Ausfuehren(sql, {r("PARANAME")}.Concat(spalten.Select(Function(c) r(c))).ToArray())
+        Next
+        FBHashProgrammParameter.Clear()
+    End Sub
+
+#Region "Hilfen"
+
+    Private Shared Sub Warten(ms As Integer)
+        Dim ende = Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Now < ende
+    End Sub
+
+    Private Shared Function WartenBis(bedingung As Func(Of Boolean), Optional sekunden As Integer = 20) As Boolean
+        Dim ende = Now.AddSeconds(sekunden)
+        Do
+            Application.DoEvents()
+            If bedingung() Then Return True
+            Threading.Thread.Sleep(20)
+        Loop While Now < ende
+        Return bedingung()
+    End Function
+
+    Private Shared Function Abfrage(sql As String, con As FbConnection, ParamArray werte() As Object) As DataTable
+        Dim t As New DataTable
+        Using cmd As New FbCommand(sql, con)
+            For i = 0 To werte.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, werte(i))
+            Next
+            Using da As New FbDataAdapter(cmd)
+                da.Fill(t)
+            End Using
+        End Using
+        Return t
+    End Function
+
+    Private Shared Sub Ausfuehren(sql As String, ParamArray werte() As Object)
+        AusfuehrenAuf(FB_Tabellen, sql, werte)
+    End Sub
+
+    Private Shared Sub AusfuehrenAuf(con As FbConnection, sql As String, ParamArray werte() As Object)
+        Using cmd As New FbCommand(sql, con)
+            For i = 0 To werte.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, werte(i))
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>Öffnet eine Seite wie ein Klick im Navigator.</summary>
+    Private Function Seite(Of T As Form)(name As String) As T
+        Fenster.Open_Form_by_Name(name)
+        Warten(300)
+        Return Assert.IsAssignableFrom(Of T)(Einstform)
+    End Function
+
+    ''' <summary>Die Seite verlassen (eine andere öffnen) und wieder öffnen.</summary>
+    Private Function Wiederoeffnen(Of T As Form)(name As String) As T
+        Fenster.Open_Form_by_Name("frmEinstAllgASFBSQL")
+        Warten(200)
+        Return Seite(Of T)(name)
+    End Function
+
+    Private Shared Function Feld(seite As Form, name As String) As Control
+        Return PureAllControls(seite).Cast(Of Control).First(Function(c) c.Name = name)
+    End Function
+
+    Private Shared Function Protokolltext() As String
+        Using s As New FileStream(Protokoll.Datei.Replace("\", "/"), FileMode.Open, FileAccess.Read, FileShare.ReadWrite Or FileShare.Delete)
+            Using r As New StreamReader(s)
+                Return r.ReadToEnd()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Beantwortet ein Fenster des Typs typname, sobald es offen ist (z. B. den Formeldialog).</summary>
+    Private Shared Function FensterBeantworten(typname As String, aktion As Action(Of Form)) As Timer
+        Dim uhr As New Timer With {.Interval = 100}
+        AddHandler uhr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                     If f.GetType().Name = typname AndAlso f.Visible Then
+                                         uhr.Stop()
+                                         aktion(f)
+                                     End If
+                                 Next
+                             End Sub
+        uhr.Start()
+        Return uhr
+    End Function
+
+    ''' <summary>Zwei Lager im Shop (Tabelle Stock), die Auswahl für das Standardlager; gibt ihre IDs.</summary>
+    Private Shared Function LagerAnlegen() As Integer()
+        For Each n In {"J13-Hauptlager", "J13-Aussenlager"}
+            If Abfrage("select ""ID"" from ""Stock"" where ""Name"" = @p0", FB_CON_byzo, n).Rows.Count = 0 Then
+                AusfuehrenAuf(FB_CON_byzo, "insert into ""Stock"" (""Name"") values (@p0)", n)
+            End If
+        Next
+        Return Abfrage("select ""ID"" from ""Stock"" where ""Name"" starting with 'J13-' order by ""Name"" desc", FB_CON_byzo).Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).ToArray()
+    End Function
+
+    ''' <summary>Die Zeilen ASCF_VERSANDART/-TYP in FELDZUWEISUNGEN legt das Programm beim Schritt auf
+    ''' Datenbankversion 13 an (Datenbank_auf_updates_pruefen); fehlen sie, diesen Schritt ausführen.</summary>
+    Private Shared Sub VersandzuweisungenAnlegen()
+        If FBGetIDVALUE("Select ID from Feldzuweisungen where Feldzuweisungen.Feldname='ASCF_VERSANDART';", Nothing) <> 0 Then Exit Sub
+        FBSetProgrammParameter("DBVERSION", FBProgramParameterType.INTEGER, 12, "APPPARAMETER", Nothing)
+        Datenbank_auf_updates_pruefen()
+    End Sub
+
+#End Region
+
+    <Fact>
+    Public Sub Einstellungen_nur_mit_Supervisor_ausser_NoSuperVisorNeeded()
+        Dim h = Global.BrareNo.My.MyProject.Forms.frmHauptForm
+        Fenster.Close()
+        h.lblToolStripStatusAnmeldestatus.Text = "ANGEMELDET,BENUTZER"
+        FBSetProgrammParameter("NoSuperVisorNeeded", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
+        AnzeigeFormular = Nothing
+        Using m As New Meldungen()
+            h.ToolStripMenuItemKonfigurationEinstellungen.PerformClick()
+            Warten(300)
+            Assert.Contains("Kein Supervisor...: Sie benötigen einen büro+ Supervisor Account", m.ToString)
+        End Using
+        Assert.Null(AnzeigeFormular)
+
+        FBSetProgrammParameter("NoSuperVisorNeeded", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
+        h.ToolStripMenuItemKonfigurationEinstellungen.PerformClick()
+        Warten(300)
+        Dim einst = Assert.IsType(Of frmEinstAllgemein)(AnzeigeFormular)
+        Assert.IsType(Of frmEinstAllgASFBSQL)(Einstform)
+        einst.Close()
+        einst.Dispose()
+
+        h.lblToolStripStatusAnmeldestatus.Text = "ANGEMELDET,SUPERVISOR"
+        FBSetProgrammParameter("NoSuperVisorNeeded", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
+        h.ToolStripMenuItemKonfigurationEinstellungen.PerformClick()
+        Warten(300)
+        Assert.IsType(Of frmEinstAllgemein)(AnzeigeFormular)
+        AnzeigeFormular.Close()
+        AnzeigeFormular.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Datenbankzugriff_verbindet_legt_BRARENO_an_und_gibt_den_Navigator_frei()
+        Dim s = Seite(Of frmEinstAllgASFBSQL)("frmEinstAllgASFBSQL")
+        s.chkASAutoConnectOnOpenSettings.Checked = False
+        s.txtASFBSQLServerIP.Text = "localhost"
+        s.txtASFBSQLPort.Text = "3050"
+        s.txtASFBSQLUserID.Text = "SYSDBA"
+        s.txtASFBSQLAlias.Text = ShopDatenbank
+
+        ' falsches Kennwort: Meldung des Programms, Navigator gesperrt
+        s.txtASFBSQLPassword.Text = "falsch"
+        Using m As New Meldungen()
+            s.cmdASFBSQLTest.PerformClick()
+            Warten(200)
+            Assert.Contains("Beim Versuch, eine Verbindung zur byzo Datenbank herzustellen, ist ein Fehler aufgetreten", m.ToString)
+        End Using
+        Assert.Equal("Die Datenbank konnte nicht geöffnet werden!", s.lblASFBSQLVerbindung.Text)
+        Assert.False(Fenster.Navigator.Enabled)
+        Assert.Equal("AS-DB getrennt", Fenster.lblFB_ASVerbindungsstatus.Text)
+
+        s.txtASFBSQLPassword.Text = "masterkey"
+        s.cmdASFBSQLTest.PerformClick()
+        Assert.Equal("Verbindung erfolgreich", s.lblASFBSQLVerbindung.Text)
+        Assert.True(Fenster.Navigator.Enabled)
+        Assert.Equal("AS-DB verbunden", Fenster.lblFB_ASVerbindungsstatus.Text)
+        Assert.True(FBExistsTable("BRARENO", FB_CON_byzo))
+        For Each spalte In {"ASUSERID", "ASORDERID", "ASORDERPOSID", "ASORDERSPECIALID", "ASCFREFERENCE"}
+            Assert.True(FBExistsField("BRARENO", spalte, FB_CON_byzo, True), spalte)
+        Next
+        ' die Werte stehen in APPPARAMETER, das Kennwort verschlüsselt
+        Assert.Equal(ShopDatenbank, FBGetProgrammParameter("ASFBSQLAlias", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+        Assert.Equal("masterkey", FBGetProgrammParameter("ASFBSQLPassword", FBProgramParameterType.PASSWORD, "APPPARAMETER", Nothing))
+    End Sub
+
+    ''' <summary>
+    ''' Jede Seite: jedes Feld bekommt einen neuen Wert, nach dem Verlassen und Wiederöffnen steht er
+    ''' wieder da und in APPPARAMETER. Hilfsfelder ohne Größe folgen ihren Auswahllisten.
+    ''' </summary>
+    <Theory>
+    <InlineData("frmEinstAllgAutomatik")>
+    <InlineData("frmEinstAllgMail")>
+    <InlineData("frmEinstSyncArtikAllgemein")>
+    <InlineData("frmEinstSyncArtikWasserzeichen")>
+    <InlineData("frmEinstSyncAdresseAllgemein")>
+    <InlineData("frmEinstSyncVorgangAllgemein")>
+    <InlineData("frmEinstSyncVorgangSonderArtNr")>
+    <InlineData("frmEinstSyncVorgangVersand")>
+    <InlineData("frmEinstReorgAllgemein")>
+    Public Sub Seite_behaelt_jeden_geaenderten_Wert(name As String)
+        LagerAnlegen()
+        VersandzuweisungenAnlegen()
+        Dim formeln = Abfrage("select Feldname, Feldzuweisung, UsedIdentifiers from Feldzuweisungen where Feldname in ('ASCF_VERSANDART', 'ASCF_VERSANDARTTYP')", FB_Tabellen)
+        Dim s = Seite(Of Form)(name)
+        Dim erwartet As New Dictionary(Of String, String)
+        Dim n = 0
+        Dim indirekt As New List(Of String)
+        For Each c As Control In PureAllControls(s)
+            ' Hilfsfelder hinter einer Auswahlliste (gleicher Name mit Combo/LBox) setzt die Liste selbst.
+            If c.Name.StartsWith("txt") AndAlso PureAllControls(s).Cast(Of Control).Any(Function(x) x.Name = "Combo" & Mid(c.Name, 4) OrElse x.Name = "LBox" & Mid(c.Name, 4)) Then Continue For
+            If InStr(StringNotNothing(c.Tag, "").ToLower, "indirekt") > 0 Then indirekt.Add(c.Name)
+            n += 1
+            If c.Name.StartsWith("txt", StringComparison.OrdinalIgnoreCase) AndAlso TypeOf c Is TextBox Then
+                ' indirekte Textfelder sind Formeln (Versand): ein Textliteral
+                c.Text = If(indirekt.Contains(c.Name), """J13-" & n & """", "J13-" & n)
+            ElseIf c.Name.StartsWith("chk", StringComparison.OrdinalIgnoreCase) AndAlso TypeOf c Is CheckBox Then
+                CType(c, CheckBox).Checked = Not CType(c, CheckBox).Checked
+            ElseIf c.Name.StartsWith("combo", StringComparison.OrdinalIgnoreCase) AndAlso TypeOf c Is ComboBox Then
+                Dim cb = CType(c, ComboBox)
+                If cb.Items.Count > 1 Then cb.SelectedIndex = If(cb.SelectedIndex = 1, 0, 1) Else cb.Text = "J13-" & n
+            ElseIf c.Name.StartsWith("nud", StringComparison.OrdinalIgnoreCase) AndAlso TypeOf c Is NumericUpDown Then
+                Dim nud = CType(c, NumericUpDown)
+                nud.Value = If(nud.Value < nud.Maximum, nud.Value + 1, nud.Value - 1)
+            ElseIf c.Name.StartsWith("dtp", StringComparison.OrdinalIgnoreCase) AndAlso TypeOf c Is DateTimePicker Then
+                CType(c, DateTimePicker).Value = New Date(2020, 2, 3, 4, 5, 6)
+            Else
+                Continue For
+            End If
+            erwartet(c.Name) = Wert(c)
+        Next
+        Assert.NotEmpty(erwartet)
+
+        Using New Meldungen()
+            s = Wiederoeffnen(Of Form)(name)
+        End Using
+        For Each e In erwartet
+            Dim c = Feld(s, e.Key)
+            Assert.Equal(e.Key & "=" & e.Value, e.Key & "=" & Wert(c))
+            If indirekt.Contains(e.Key) Then Continue For
+            Dim p = If(e.Key.StartsWith("combo", StringComparison.OrdinalIgnoreCase), Mid(e.Key, 6), Mid(e.Key, 4))
+            Dim gespeichert As Object
+            If TypeOf c Is CheckBox Then
+                gespeichert = CBool(FBGetProgrammParameter(p, FBProgramParameterType.BOOLEAN, "APPPARAMETER", Nothing)).ToString
+            ElseIf TypeOf c Is NumericUpDown Then
+                gespeichert = CDec(FBGetProgrammParameter(p, FBProgramParameterType.DOUBLE, "APPPARAMETER", Nothing)).ToString
+            ElseIf TypeOf c Is DateTimePicker Then
+                gespeichert = CDate(FBGetProgrammParameter(p, FBProgramParameterType.DATE, "APPPARAMETER", Nothing)).ToString("yyyy-MM-dd")
+            ElseIf TypeOf c Is TextBox AndAlso (CType(c, TextBox).PasswordChar <> vbNullChar OrElse CType(c, TextBox).UseSystemPasswordChar) Then
+                gespeichert = FBGetProgrammParameter(p, FBProgramParameterType.PASSWORD, "APPPARAMETER", Nothing)
+            Else
+                ' ein Auswahlfeld und sein Hilfsfeld teilen sich den Parameter: gespeichert ist der Text eines der beiden
+                Dim hilfsfeld = PureAllControls(s).Cast(Of Control).FirstOrDefault(Function(x) x IsNot c AndAlso x.Name.ToUpper = "TXT" & p.ToUpper)
+                gespeichert = FBGetProgrammParameter(p, FBProgramParameterType.STRING, "APPPARAMETER", Nothing)
+                If hilfsfeld IsNot Nothing AndAlso CStr(gespeichert) = hilfsfeld.Text Then gespeichert = e.Value
+            End If
+            Assert.Equal(e.Key & "=" & e.Value, e.Key & "=" & CStr(gespeichert))
+        Next
+        ' Die Versandformeln stehen außerdem in FELDZUWEISUNGEN.
+        If name = "frmEinstSyncVorgangVersand" Then
+            Assert.Equal(erwartet("txtASCF_Versandart"), FBGetOneStringValue("Select Feldzuweisung from Feldzuweisungen where Feldname='ASCF_VERSANDART';", "", Nothing))
+        End If
+        Using New Meldungen()
+            Fenster.Open_Form_by_Name("frmEinstAllgASFBSQL")
+        End Using
+        For Each r As DataRow In formeln.Rows
+            Ausfuehren("update Feldzuweisungen set Feldzuweisung = @p1, UsedIdentifiers = @p2 where Feldname = @p0", r(0), r(1), r(2))
+        Next
+    End Sub
+
+    Private Shared Function Wert(c As Control) As String
+        If TypeOf c Is CheckBox Then Return CType(c, CheckBox).Checked.ToString
+        If TypeOf c Is NumericUpDown Then Return CType(c, NumericUpDown).Value.ToString
+        If TypeOf c Is DateTimePicker Then Return CType(c, DateTimePicker).Value.ToString("yyyy-MM-dd")
+        Return c.Text
+    End Function
+
+End Class
