@@ -59,6 +59,17 @@ Partial Module mdlbpkonstArtikel
 
         BPSelFeldArtikelLaden()
 
+        ' Freigeschaltete Variantenausprägungen: so viele Felder VgbAusPVar1..10 hat der Artikel.
+        BPAnzahl_freigeschalteter_Artikelvarianten = 0
+        For i As Integer = 1 To 10
+            Try
+                If BPArtikel.Fields("VgbAusPVar" & i.ToString) Is Nothing Then Exit For
+                BPAnzahl_freigeschalteter_Artikelvarianten = i
+            Catch ex As Exception
+                Exit For
+            End Try
+        Next
+
         Try
             BPSpecialObjectsoAppObject = BPapp.GetSpecialObject(BpNT.SpecialObjects.soAppObject)
             anzBPMA = BPSpecialObjectsoAppObject.GetAppVar(BpNT.AppVariablen.Var6_AnzahlVerwendeterMA)
