@@ -12,11 +12,14 @@ Public Class EinstellungenTests
 
     Private ReadOnly Fenster As frmEinstAllgemein
     Private ReadOnly Parameter As DataTable
+    Private ReadOnly Formeln As DataTable
 
     Public Sub New()
         ErpAnmelden()
         ShopDatenbankOeffnen()
+        VersandzuweisungenAnlegen()
         Parameter = Abfrage("select * from APPPARAMETER", FB_Tabellen)
+        Formeln = Abfrage("select Feldname, Feldzuweisung, UsedIdentifiers from Feldzuweisungen where Feldname in ('ASCF_VERSANDART', 'ASCF_VERSANDARTTYP')", FB_Tabellen)
         Fenster = New frmEinstAllgemein()
         AnzeigeFormular = Fenster
         Fenster.Show()
@@ -36,6 +39,9 @@ Public Class EinstellungenTests
         Dim sql = "update APPPARAMETER set " & String.Join(", ", spalten.Select(Function(c, i) c.ColumnName & " = @p" & (i + 1))) & " where PARANAME = @p0"
         For Each r As DataRow In Parameter.Rows
             Ausfuehren(sql, {r("PARANAME")}.Concat(spalten.Select(Function(c) r(c))).ToArray())
+        Next
+        For Each r As DataRow In Formeln.Rows
+            Ausfuehren("update Feldzuweisungen set Feldzuweisung = @p1, UsedIdentifiers = @p2 where Feldname = @p0", r(0), r(1), r(2))
         Next
         FBHashProgrammParameter.Clear()
     End Sub
@@ -228,8 +234,6 @@ Public Class EinstellungenTests
     <InlineData("frmEinstReorgAllgemein")>
     Public Sub Seite_behaelt_jeden_geaenderten_Wert(name As String)
         LagerAnlegen()
-        VersandzuweisungenAnlegen()
-        Dim formeln = Abfrage("select Feldname, Feldzuweisung, UsedIdentifiers from Feldzuweisungen where Feldname in ('ASCF_VERSANDART', 'ASCF_VERSANDARTTYP')", FB_Tabellen)
         Dim s = Seite(Of Form)(name)
         Dim erwartet As New Dictionary(Of String, String)
         Dim n = 0
@@ -291,9 +295,6 @@ Public Class EinstellungenTests
         Using New Meldungen()
             Fenster.Open_Form_by_Name("frmEinstAllgASFBSQL")
         End Using
-        For Each r As DataRow In formeln.Rows
-            Ausfuehren("update Feldzuweisungen set Feldzuweisung = @p1, UsedIdentifiers = @p2 where Feldname = @p0", r(0), r(1), r(2))
-        Next
     End Sub
 
     Private Shared Function Wert(c As Control) As String
@@ -302,5 +303,164 @@ Public Class EinstellungenTests
         If TypeOf c Is DateTimePicker Then Return CType(c, DateTimePicker).Value.ToString("yyyy-MM-dd")
         Return c.Text
     End Function
+
+    <Fact>
+    Public Sub Testmail_geht_an_den_Mailserver_ein_Fehler_bleibt_zu_sehen()
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Dim s = Seite(Of frmEinstAllgMail)("frmEinstAllgMail")
+        s.txtSMTPServer.Text = "127.0.0.1"
+        s.txtSMTPPort.Text = port.ToString
+        s.txtSMTPAuthUser.Text = ""
+        s.txtSMTPAuthPassword.Text = ""
+        s.txtSMTPAbsender.Text = "brareno@firma.example"
+        s.txtSMTPEmpfaenger.Text = "anwender@firma.example"
+
+        ' noch kein Mailserver: die Fehlermeldung ist nach dem Blinken zu sehen
+        s.cmdMailTest.PerformClick()
+        Warten(1500)
+        Assert.StartsWith("FEHLER", s.lblSMTPVerbindungMeldung.Text)
+        Assert.True(s.lblSMTPVerbindungMeldung.Visible)
+
+        Dim ausgabe As New Text.StringBuilder
+        Dim psi As New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        psi.EnvironmentVariables("PYTHONUNBUFFERED") = "1"
+        Using server = Process.Start(psi)
+            AddHandler server.OutputDataReceived, Sub(o, e)
+                                                       SyncLock ausgabe
+                                                           ausgabe.AppendLine(e.Data)
+                                                       End SyncLock
+                                                   End Sub
+            server.BeginOutputReadLine()
+            Try
+                Assert.True(WartenBis(Function()
+                                          Try
+                                              Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
+                                              End Using
+                                              Return True
+                                          Catch ex As Exception
+                                              Return False
+                                          End Try
+                                      End Function), "Mailserver startet nicht")
+                s.cmdMailTest.PerformClick()
+                Assert.Equal("Mail wurde verschickt.", s.lblSMTPVerbindungMeldung.Text)
+                Assert.True(WartenBis(Function() ausgabe.ToString.Contains("Testnachricht von BrareNo") AndAlso ausgabe.ToString.Contains("END MESSAGE")), ausgabe.ToString)
+            Finally
+                server.Kill()
+            End Try
+        End Using
+        Dim mail = ausgabe.ToString
+        Assert.Contains("From: brareno@firma.example", mail)
+        Assert.Contains("To: anwender@firma.example", mail)
+        Assert.Contains("Subject: Testnachricht von BrareNo", mail)
+        Assert.Equal(port.ToString, FBGetProgrammParameter("SMTPPort", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub Artikel_allgemein_Standardlager_aus_dem_Shop_Marktplaetze_und_Bildgroesse()
+        Dim lager = LagerAnlegen()
+        ' noch nie gespeicherte Bildgröße: 1600 x 1600
+        FBSetProgrammParameter("ASPicMaxHeight", FBProgramParameterType.DOUBLE, 0, "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("ASPicMaxWidth", FBProgramParameterType.DOUBLE, 0, "APPPARAMETER", Nothing)
+        Dim s = Seite(Of frmEinstSyncArtikAllgemein)("frmEinstSyncArtikAllgemein")
+        Assert.Equal(1600D, s.nudASPicMaxHeight.Value)
+        Assert.Equal(1600D, s.nudASPicMaxWidth.Value)
+
+        ' die Lager des Shops stehen zur Auswahl; gespeichert wird die ID
+        Dim eintrag = lager(1) & " - J13-Aussenlager"
+        Assert.Contains(eintrag, s.ComboASStandardlager.Items.Cast(Of Object).Select(Function(x) CStr(x)))
+        Assert.Contains(lager(0) & " - J13-Hauptlager", s.ComboASStandardlager.Items.Cast(Of Object).Select(Function(x) CStr(x)))
+        s.ComboASStandardlager.SelectedItem = eintrag
+        Assert.Equal(lager(1).ToString, s.txtASStandardlager.Text)
+
+        ' Marktplätze Deutschland (77) und Grossbritannien (3) ankreuzen, wie mit Maus oder Leertaste
+        For i = 0 To s.LBoxUsedSiteID.Items.Count - 1
+            s.LBoxUsedSiteID.SetItemChecked(i, i = 0 Or i = 3)
+        Next
+        s.CheckChecked()
+        Assert.Equal("*77**3*", s.txtUsedSiteID.Text)
+
+        s = Wiederoeffnen(Of frmEinstSyncArtikAllgemein)("frmEinstSyncArtikAllgemein")
+        Assert.Equal(eintrag, s.ComboASStandardlager.Text)
+        Assert.Equal(lager(1).ToString, FBGetProgrammParameter("ASStandardlager", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+        Assert.Equal({"77 - Deutschland", "3 - Grossbritannien"}, s.LBoxUsedSiteID.CheckedItems.Cast(Of Object).Select(Function(x) CStr(x)).ToArray())
+        Assert.Equal("*77**3*", FBGetProgrammParameter("UsedSiteID", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub Adresse_allgemein_Klangdatei_wird_abgespielt_eine_fehlende_gemeldet()
+        Dim ordner = If(Environment.GetEnvironmentVariable("BRARENO_TESTORDNER"), Path.GetTempPath())
+        Dim wav = Path.Combine(ordner, "j13-klang.wav"), roh = Path.Combine(ordner, "j13-klang.raw"), conf = Path.Combine(ordner, "j13-asound.conf")
+        ' 1 s Ton, 8000 Hz, 16 bit mono
+        Using w As New BinaryWriter(File.Create(wav))
+            Dim daten = Enumerable.Range(0, 8000).SelectMany(Function(i) BitConverter.GetBytes(CShort(8000 * Math.Sin(i * 2 * Math.PI * 440 / 8000)))).ToArray()
+            w.Write(Text.Encoding.ASCII.GetBytes("RIFF")) : w.Write(36 + daten.Length) : w.Write(Text.Encoding.ASCII.GetBytes("WAVEfmt "))
+            w.Write(16) : w.Write(CShort(1)) : w.Write(CShort(1)) : w.Write(8000) : w.Write(16000) : w.Write(CShort(2)) : w.Write(CShort(16))
+            w.Write(Text.Encoding.ASCII.GetBytes("data")) : w.Write(daten.Length) : w.Write(daten)
+        End Using
+        ' Ohne Soundkarte: ALSA schreibt, was abgespielt wird, in eine Datei.
+        File.WriteAllText(conf, "</usr/share/alsa/alsa.conf>" & vbLf & "pcm.!default { type file; slave.pcm ""null""; file """ & roh & """; format ""raw"" }" & vbLf)
+        File.Delete(roh)
+        Environment.SetEnvironmentVariable("ALSA_CONFIG_PATH", conf)
+        Try
+            Dim s = Seite(Of frmEinstSyncAdresseAllgemein)("frmEinstSyncAdresseAllgemein")
+            s.txtDublettenKlangdatei.Text = wav
+            s.cmdDubletten_PlaySound.PerformClick()
+            Assert.True(WartenBis(Function() File.Exists(roh) AndAlso New FileInfo(roh).Length > 0), "nichts abgespielt")
+
+            s.txtDublettenKlangdatei.Text = wav & ".fehlt"
+            Using m As New Meldungen()
+                s.cmdDubletten_PlaySound.PerformClick()
+                Warten(200)
+                Assert.Contains("FEHLER: Kann die angegebene Klangdatei nicht finden.", m.ToString)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("ALSA_CONFIG_PATH", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Versand_Vorschau_auf_dem_Demosatz_und_Formeldialog()
+        BPVersandArchiv.Append()
+        BPVersandArchiv.Fields("BelegNr").AsString = "J13-LS1"
+        BPVersandArchiv.Fields("Na1").AsString = "J13 Kunde"
+        BPVersandArchiv.Fields("Ort").AsString = "Köln"
+        BPVersandArchiv.Fields("VsdArtInfo").AsString = "J13 Paket"
+        BPVersandArchiv.Post()
+        Ausfuehren("update Feldzuweisungen set Feldzuweisung = Vorgabe where Feldname in ('ASCF_VERSANDART', 'ASCF_VERSANDARTTYP')")
+
+        Dim s = Seite(Of frmEinstSyncVorgangVersand)("frmEinstSyncVorgangVersand")
+        s.chkVersandstatus_uebermitteln.Checked = True
+        Assert.Equal("VERSANDARCHIV.VsdArtInfo", s.txtASCF_Versandart.Text)
+        ' Belegnummer des Demosatzes eintippen: nach einer Sekunde steht die Vorschau da
+        s.ComboBPVorschauDemoVersandarchiv.Text = "J13-LS1"
+        Assert.True(WartenBis(Function() s.lblASCF_Versandart_Vorschau.Text = "J13 Paket", 5), s.lblASCF_Versandart_Vorschau.Text)
+        Assert.Equal("J13 Paket", s.lblASCF_Versandarttyp_Vorschau.Text)
+        Assert.True(s.cmdASCF_Versandart.Enabled)
+
+        ' Formeldialog: neue Formel, Vorschau rechnet sie auf dem Demosatz
+        Using uhr = FensterBeantworten("FormelDialog", Sub(f)
+                                                          PureAllControls(f).OfType(Of TextBox).First().Text = "VERSANDARCHIV.Na1 + "" / "" + VERSANDARCHIV.Ort"
+                                                          f.DialogResult = DialogResult.OK
+                                                      End Sub)
+            s.cmdASCF_Versandart.PerformClick()
+        End Using
+        Assert.Equal("VERSANDARCHIV.Na1 + "" / "" + VERSANDARCHIV.Ort", s.txtASCF_Versandart.Text)
+        Assert.Equal("J13 Kunde / Köln", s.lblASCF_Versandart_Vorschau.Text)
+
+        ' eine unbekannte Belegnummer: Vorschau rot, Formelknöpfe gesperrt
+        s.ComboBPVorschauDemoVersandarchiv.Text = "J13-GIBTSNICHT"
+        Assert.True(WartenBis(Function() s.lblASCF_Versandart_Vorschau.Text = "<Versandarchiv Belegnr falsch>", 5))
+        Assert.False(s.cmdASCF_Versandart.Enabled)
+
+        ' beim Verlassen: Formel und benutzte Bezeichner in FELDZUWEISUNGEN
+        Fenster.Open_Form_by_Name("frmEinstAllgASFBSQL")
+        Dim zeile = Abfrage("select Feldzuweisung, UsedIdentifiers from Feldzuweisungen where Feldname = 'ASCF_VERSANDART'", FB_Tabellen).Rows(0)
+        Assert.Equal("VERSANDARCHIV.Na1 + "" / "" + VERSANDARCHIV.Ort", CStr(zeile(0)))
+        Assert.Contains("VERSANDARCHIV.NA1", CStr(zeile(1)).ToUpper)
+        Assert.Contains("VERSANDARCHIV.ORT", CStr(zeile(1)).ToUpper)
+    End Sub
 
 End Class
