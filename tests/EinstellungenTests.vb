@@ -118,12 +118,12 @@ Public Class EinstellungenTests
         End Using
     End Function
 
-    ''' <summary>Beantwortet ein Fenster des Typs typname, sobald es offen ist (z. B. den Formeldialog).</summary>
-    Private Shared Function FensterBeantworten(typname As String, aktion As Action(Of Form)) As Timer
+    ''' <summary>Beantwortet ein Fenster, sobald es offen ist (Formeldialog, Kennwort, InputBox).</summary>
+    Private Shared Function FensterBeantworten(welches As Func(Of Form, Boolean), aktion As Action(Of Form)) As Timer
         Dim uhr As New Timer With {.Interval = 100}
         AddHandler uhr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                     If f.GetType().Name = typname AndAlso f.Visible Then
+                                     If f.Visible AndAlso welches(f) Then
                                          uhr.Stop()
                                          aktion(f)
                                      End If
@@ -132,6 +132,25 @@ Public Class EinstellungenTests
         uhr.Start()
         Return uhr
     End Function
+
+    Private Shared Function FensterBeantworten(typname As String, aktion As Action(Of Form)) As Timer
+        Return FensterBeantworten(Function(f) f.GetType().Name = typname, aktion)
+    End Function
+
+    Private Shared Sub ArtikelLoeschen(ParamArray nummern() As String)
+        If BPArtikel.IsRanged Then BPArtikel.CancelRange()
+        For Each nr In nummern
+            If ArtikelDa(nr) Then BPArtikel.Delete()
+        Next
+    End Sub
+
+    Private Shared Function ArtikelDa(nr As String) As Boolean
+        BPArtikel.Indices("Nr").Select()
+        BPArtikel.SetKey()
+        BPARTIKEL_ARTNR.AsString = nr
+        Return BPArtikel.GotoKey()
+    End Function
+
 
     ''' <summary>Zwei Lager im Shop (Tabelle Stock), die Auswahl für das Standardlager; gibt ihre IDs.</summary>
     Private Shared Function LagerAnlegen() As Integer()
@@ -461,6 +480,245 @@ Public Class EinstellungenTests
         Assert.Equal("VERSANDARCHIV.Na1 + "" / "" + VERSANDARCHIV.Ort", CStr(zeile(0)))
         Assert.Contains("VERSANDARCHIV.NA1", CStr(zeile(1)).ToUpper)
         Assert.Contains("VERSANDARCHIV.ORT", CStr(zeile(1)).ToUpper)
+    End Sub
+
+    <Fact>
+    Public Sub Wartung_Allgemein_Vollabgleich_Artikelupload_zuruecksetzen_Varianten_reparieren()
+        Ausfuehren("insert into SYNC_N_ARTIKEL (ID, ARTNR, LTZSYNC) values (gen_id(GSNA_ID, 1), 'J13-SYNC', current_timestamp)")
+        ' Hauptartikel mit Ausprägungen, seine Variante noch ohne
+        BPArtikel.Append()
+        BPArtikel.Fields("ArtNr").AsString = "J13-HAUPT"
+        BPArtikel.Fields("VariantenKz").AsBoolean = True
+        BPArtikel.Fields("VgbAusPVar1").AsInteger = 5
+        BPArtikel.Fields("VgbAusPVar2").AsInteger = 7
+        BPArtikel.Post()
+        BPArtikel.Append()
+        BPArtikel.Fields("ArtNr").AsString = "J13-HAUPT-V1"
+        BPArtikel.Fields("ArtNrAMV").AsString = "J13-HAUPT"
+        BPArtikel.Post()
+        Try
+            Dim s = Seite(Of frmEinstReorgAllgemein)("frmEinstReorgAllgemein")
+            s.cmdDBSync.PerformClick()
+            Assert.Equal(#1/1/1900#, CDate(FBGetProgrammParameter("DBSYNCDATUM", FBProgramParameterType.DATE, "APPPARAMETER", Nothing)))
+
+            s.cmdReDoArtikelupload.PerformClick()
+            Assert.Equal(0, FBGetRecordcount("SYNC_N_ARTIKEL", "where LTZSYNC is not null", Nothing))
+            Assert.Equal(#1/1/1901#, CDate(FBGetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, "APPPARAMETER", Nothing)))
+            Assert.True(s.chkReDoArtikelupload.Checked)
+
+            ' zweimal Ja: Varianten bekommen die Ausprägungen ihres Hauptartikels
+            Using m As New Meldungen(DialogResult.Yes)
+                s.cmdBPAuspraegungprüfen.PerformClick()
+                Warten(200)
+                Assert.Contains("Alles abgearbeitet.", m.ToString)
+            End Using
+            Assert.True(ArtikelDa("J13-HAUPT-V1"))
+            Assert.Equal(5, BPArtikel.Fields("VgbAusPVar1").AsInteger)
+            Assert.Equal(7, BPArtikel.Fields("VgbAusPVar2").AsInteger)
+
+            Fenster.Open_Form_by_Name("frmEinstAllgASFBSQL")
+            Assert.True(CBool(FBGetProgrammParameter("ReDoArtikelupload", FBProgramParameterType.BOOLEAN, "APPPARAMETER", Nothing)))
+        Finally
+            ArtikelLoeschen("J13-HAUPT-V1", "J13-HAUPT")
+            Ausfuehren("delete from SYNC_N_ARTIKEL where ARTNR = 'J13-SYNC'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Diagnose_abweichende_Formeln_Protokoll_Protokollstufe_ERP_Felder()
+        Ausfuehren("update Feldzuweisungen set Feldzuweisung = 'VERSANDARCHIV.Na1' where Feldname = 'ASCF_VERSANDART'")
+        Dim s = Seite(Of frmEinstReorgDiag)("frmEinstReorgDiag")
+        Dim unterschiede = Assert.IsType(Of DataTable)(s.DGVUnterschiede.DataSource)
+        Assert.Contains("ASCF_VERSANDART", unterschiede.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("FELDNAME"))))
+
+        Using m As New Meldungen()
+            s.cmdFeldzuweisungen.PerformClick()
+            Warten(200)
+            Assert.Contains("Alle Daten ins Protokoll geschrieben.", m.ToString)
+        End Using
+        Dim log = Protokolltext()
+        Assert.Contains("ASCF_VERSANDART,VERSAND(UP) --> Zieltabelle: VERSAND" & vbCrLf & "Ist:VERSANDARCHIV.Na1" & vbCrLf & "Vgb:VERSANDARCHIV.VsdArtInfo", log)
+
+        s.chkProtokollstufeMax.Checked = True
+        Assert.Equal(10, Protokoll_Protokollierstufe)
+        Assert.Equal(0, FBGetRecordcount("Feldzuweisungen", "where Protokollstufe <> 10", Nothing))
+        s.chkProtokollstufeMax.Checked = False
+        Assert.Equal(0, Protokoll_Protokollierstufe)
+        Assert.Equal(0, FBGetRecordcount("Feldzuweisungen", "where Protokollstufe <> 0", Nothing))
+
+        Using m As New Meldungen()
+            s.cmdBPFelder.PerformClick()
+            Warten(200)
+            Assert.Contains("Routine abgearbeitet - alle Daten ins Protokoll geschrieben.", m.ToString)
+        End Using
+        log = Protokolltext()
+        For Each tabelle In {"ARTIKEL", "ADRESSEN", "ANSCHRIFTEN", "ANSPRECHPARTNER", "VORGANG", "VORGANGPOSITION"}
+            Assert.Contains("DATENFELDER TABELLE " & tabelle, log)
+        Next
+        Assert.Contains("  ArtNr - ", log)
+    End Sub
+
+    <Fact>
+    Public Sub Korrekturen_Bestellung_Position_Sonderartikelnummer_als_abgeholt_markieren()
+        If Not FBExistsTable("BRARENO", FB_CON_byzo) Then
+            Dim a = Seite(Of frmEinstAllgASFBSQL)("frmEinstAllgASFBSQL")
+            a.cmdASFBSQLTest.PerformClick()
+        End If
+        Dim bestellung As Integer, position As Integer
+        Using cmd As New FbCommand("insert into ""apOrders"" (""OrderNr"", ""OrderTime"", ""AppShipped"", ""Archived"", ""IsCanceled"") values ('J13-B1', current_timestamp, 0, 0, 0) returning ""ID""", FB_CON_byzo)
+            bestellung = CInt(cmd.ExecuteScalar())
+        End Using
+        Using cmd As New FbCommand("insert into ""transactions"" (""OrderDBID"", ""Sku"", ""ItemTitle"") values (@p0, 'J13-SKU', 'J13 Artikel') returning ""ID""", FB_CON_byzo)
+            cmd.Parameters.AddWithValue("@p0", bestellung)
+            position = CInt(cmd.ExecuteScalar())
+        End Using
+        FBSetProgrammParameter("SONDERARTNR1", FBProgramParameterType.STRING, """J13-VERSAND""", "APPPARAMETER", Nothing)
+        Dim markiert = Function(spalte As String, id As Integer) Abfrage("select ASCFREFERENCE from BRARENO where " & spalte & " = @p0", FB_CON_byzo, id).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToList()
+        Try
+            ' Bestellung
+            Dim o = Seite(Of frmEinstReorgOrderKorrektur)("frmEinstReorgOrderKorrektur")
+            Zeile_markieren(o, o.DGVKorrekturen, bestellung)
+            Using m As New Meldungen(DialogResult.Yes)
+                o.cmdKorrektur.PerformClick()
+                Warten(200)
+                Assert.Contains("Sind Sie sicher, dass die markierten Bestellungen: " & bestellung & " als bereits abgeholt", m.ToString)
+            End Using
+            Assert.Equal({"<manuell_ausgebucht>"}, markiert("ASORDERID", bestellung))
+            Assert.DoesNotContain(bestellung.ToString, Zeilen(o.DGVKorrekturen))
+
+            ' Bestellung neu einlesen: die Markierung ist wieder weg
+            Using uhr = FensterBeantworten(Function(f) f.Text = "Bestellung neu einlesen", Sub(f)
+                                                                                              PureAllControls(f).OfType(Of TextBox).First().Text = "J13-B1"
+                                                                                              PureAllControls(f).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                                                                          End Sub),
+                  m As New Meldungen()
+                o.cmdRedoOrder.PerformClick()
+                Warten(200)
+                Assert.Contains("Die Bestellung J13-B1 wird beim nächsten Sync neu eingelesen.", m.ToString)
+            End Using
+            Assert.Empty(markiert("ASORDERID", bestellung))
+
+            ' Position
+            Dim p = Seite(Of frmEinstReorgPosKorrektur)("frmEinstReorgPosKorrektur")
+            Zeile_markieren(p, p.DGVKorrekturen, position)
+            Using New Meldungen(DialogResult.Yes)
+                p.cmdKorrektur.PerformClick()
+            End Using
+            Assert.Equal({"<manuell_ausgebucht>"}, markiert("ASORDERPOSID", position))
+            Assert.DoesNotContain(position.ToString, Zeilen(p.DGVKorrekturen))
+
+            ' Sonderartikelnummer 1
+            Dim k = Seite(Of frmEinstReorgSonderArtNrKorrektur)("frmEinstReorgSonderArtNrKorrektur")
+            Assert.Equal("1", k.ComboSonderArtNr.Text)
+            k.cmdRefresh.PerformClick()
+            Zeile_markieren(k, k.DGVKorrekturen, bestellung)
+            Using New Meldungen(DialogResult.Yes)
+                k.cmdKorrektur.PerformClick()
+            End Using
+            Assert.Equal({"sonderartnr1"}, markiert("ASORDERSPECIALID", bestellung))
+            Assert.DoesNotContain(bestellung.ToString, Zeilen(k.DGVKorrekturen))
+        Finally
+            Using New Meldungen()
+                Fenster.Open_Form_by_Name("frmEinstAllgASFBSQL")
+            End Using
+            AusfuehrenAuf(FB_CON_byzo, "delete from BRARENO where ASORDERID = @p0 or ASORDERSPECIALID = @p0 or ASORDERPOSID = @p1", bestellung, position)
+            AusfuehrenAuf(FB_CON_byzo, "delete from ""transactions"" where ""ID"" = @p0", position)
+            AusfuehrenAuf(FB_CON_byzo, "delete from ""apOrders"" where ""ID"" = @p0", bestellung)
+        End Try
+    End Sub
+
+    Private Shared Function Zeilen(grid As PureComponents.EntrySet.Lists.LightGrid) As List(Of String)
+        If Not grid.Visible Then Return New List(Of String)
+        Return Enumerable.Range(0, grid.Rows.Count).Select(Function(i) grid.Rows(i).Cells(0).Text).ToList()
+    End Function
+
+    ''' <summary>Die Zeile mit der ID anklicken: markieren, dann was der Klick in die Liste aufruft.</summary>
+    Private Shared Sub Zeile_markieren(seite As Form, grid As PureComponents.EntrySet.Lists.LightGrid, id As Integer)
+        Dim i = Zeilen(grid).IndexOf(id.ToString)
+        Assert.True(i >= 0, "Zeile " & id & " fehlt")
+        grid.Rows(i).Selected = True
+        seite.GetType().GetMethod("DGVTabellenfelderClick").Invoke(seite, {Nothing})
+    End Sub
+
+    <Fact>
+    Public Sub ERP_Geschwindigkeitstest_legt_an_loescht_protokolliert_und_laesst_sich_abbrechen()
+        Dim s = Seite(Of FrmEinstReorgBPSpeedtest)("FrmEinstReorgBPSpeedtest")
+        s.ComboAnzahlDatensätze.Text = "250"
+        s.CmdTestStart.PerformClick()
+        Assert.True(WartenBis(Function() Not s.BGWSpeedtest.IsBusy AndAlso s.txtAblauf.Text.Contains("beendet"), 120))
+        Assert.Contains("250 Artikeldatensätze angelegt und gleich wieder gelöscht: ", s.txtAblauf.Text)
+        Assert.StartsWith("BPSpeedtest beendet - Testdaten gelöscht.", s.txtAblauf.Text)
+        Dim log = Protokolltext()
+        Assert.Contains("Zeit zum Anlegen: ", log)
+        Assert.Contains("Zeit zum Löschen: ", log)
+        Assert.Contains("BGWBPSpeedtest: FERTIG", log)
+        Assert.False(ArtikelDa("CSSPEEDTEST1"))
+        Assert.False(ArtikelDa("CSSPEEDTEST250"))
+
+        ' Abbruch: die Prüfung kommt alle 100 Datensätze
+        s.ComboAnzahlDatensätze.Text = "20000"
+        s.CmdTestStart.PerformClick()
+        Try
+            Assert.True(WartenBis(Function() s.PBarFortschritt.Visible, 60))
+            s.CmdAbbruch.PerformClick()
+            Assert.True(WartenBis(Function() Not s.BGWSpeedtest.IsBusy, 60))
+            Assert.StartsWith("Abbruch", s.txtAblauf.Text)
+            Assert.Contains("BGWBPSpeedtest: ABBRUCH", Protokolltext())
+            Assert.False(s.CmdAbbruch.Enabled)
+        Finally
+            ' der abgebrochene Lauf lässt seine Testartikel stehen
+            ArtikelLoeschen(Enumerable.Range(1, 20000).Select(Function(i) "CSSPEEDTEST" & i).TakeWhile(Function(nr) ArtikelDa(nr)).ToArray())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SQL_Seite_erst_nach_dem_Kennwort()
+        Dim klick = Sub(tag As String)
+                        Dim knoten = Fenster.TVWartung.Nodes.Cast(Of PureComponents.EntrySet.Lists.Node).First(Function(n) CStr(n.Tag) = tag)
+                        GetType(frmEinstAllgemein).GetMethod("KnotenMausKlick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Fenster, {EventArgs.Empty, knoten})
+                        Warten(300)
+                    End Sub
+        Dim kennwort = Sub(eingabe As String)
+                           Using uhr = FensterBeantworten("FrmPasswordInputBox", Sub(f)
+                                                                                     CType(f, FrmPasswordInputBox).txtKennwort.Text = eingabe
+                                                                                     CType(f, FrmPasswordInputBox).cmdOK.PerformClick()
+                                                                                 End Sub)
+                               GetType(frmEinstAllgemein).GetMethod("PBoxCS_DoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Fenster, {Fenster.PBoxCS, EventArgs.Empty})
+                           End Using
+                       End Sub
+        Using m As New Meldungen()
+            klick("REORG_FBSQL_ASCF")
+            Assert.Contains("Für diesen Zugriff ist eine Freischaltung notwendig", m.ToString)
+            kennwort("falsch")
+            Assert.Contains("Kennwort: Das Kennwort ist nicht richtig.", m.ToString)
+            m.Liste.Clear()
+            klick("REORG_FBSQL_BYZO")
+            Assert.Contains("Für diesen Zugriff ist eine Freischaltung notwendig", m.ToString)
+        End Using
+        Assert.IsNotType(Of frmEinstReorgFBSql)(Einstform)
+
+        kennwort("****")
+        klick("REORG_FBSQL_ASCF")
+        Dim s = Assert.IsType(Of frmEinstReorgFBSql)(Einstform)
+        Assert.Equal("SQL Befehle auf die BrareNo Datenbank", s.lblHeadline.Text)
+        Assert.Contains("APPPARAMETER", s.lstTabellen.Items.Cast(Of String))
+        s.txtReorgFBSQL.Text = "select PARANAME from APPPARAMETER where PARANAME = 'DBVERSION'"
+        s.cmdAusfuehren.PerformClick()
+        Assert.Equal("1 Datensätze", s.lblErgebnis.Text)
+
+        klick("REORG_FBSQL_BYZO")
+        s = Assert.IsType(Of frmEinstReorgFBSql)(Einstform)
+        Assert.Equal("SQL Befehle auf die byzo Datenbank", s.lblHeadline.Text)
+        Assert.Contains("apOrders", s.lstTabellen.Items.Cast(Of String))
+        LagerAnlegen()
+        s.txtReorgFBSQL.Text = "update ""Stock"" set ""Name"" = 'J13-Lager' where ""Name"" = 'J13-Hauptlager'"
+        Using m As New Meldungen(DialogResult.Yes)
+            s.cmdAusfuehren.PerformClick()
+            Assert.Contains("Soll dieser Befehl wirklich ausgeführt werden?", m.ToString)
+        End Using
+        Assert.Equal("Der Befehl wurde ausgeführt.", s.lblErgebnis.Text)
+        Assert.Equal(1, Abfrage("select 1 from ""Stock"" where ""Name"" = 'J13-Lager'", FB_CON_byzo).Rows.Count)
+        AusfuehrenAuf(FB_CON_byzo, "update ""Stock"" set ""Name"" = 'J13-Hauptlager' where ""Name"" = 'J13-Lager'")
     End Sub
 
 End Class
