@@ -453,6 +453,8 @@ Public Class EinstellungenTests
         Dim s = Seite(Of frmEinstSyncVorgangVersand)("frmEinstSyncVorgangVersand")
         s.chkVersandstatus_uebermitteln.Checked = True
         Assert.Equal("VERSANDARCHIV.VsdArtInfo", s.txtASCF_Versandart.Text)
+        ' die Auswahl bietet die ersten Sätze des Versandarchivs an
+        Assert.Contains("J13-LS1 - J13 Kunde,Köln", s.ComboBPVorschauDemoVersandarchiv.Items.Cast(Of Object).Select(Function(x) CStr(x)))
         ' Belegnummer des Demosatzes eintippen: nach einer Sekunde steht die Vorschau da
         s.ComboBPVorschauDemoVersandarchiv.Text = "J13-LS1"
         Assert.True(WartenBis(Function() s.lblASCF_Versandart_Vorschau.Text = "J13 Paket", 5), s.lblASCF_Versandart_Vorschau.Text)
