@@ -15,9 +15,8 @@ Public Class EinstellungenTests
     Private ReadOnly Formeln As DataTable
 
     Public Sub New()
-        ErpAnmelden()
+        NachDerLizenzpruefung()
         ShopDatenbankOeffnen()
-        VersandzuweisungenAnlegen()
         Parameter = Abfrage("select * from APPPARAMETER", FB_Tabellen)
         Formeln = Abfrage("select Feldname, Feldzuweisung, UsedIdentifiers from Feldzuweisungen where Feldname in ('ASCF_VERSANDART', 'ASCF_VERSANDARTTYP')", FB_Tabellen)
         Fenster = New frmEinstAllgemein()
@@ -162,13 +161,6 @@ Public Class EinstellungenTests
         Return Abfrage("select ""ID"" from ""Stock"" where ""Name"" starting with 'J13-' order by ""Name"" desc", FB_CON_byzo).Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).ToArray()
     End Function
 
-    ''' <summary>Die Zeilen ASCF_VERSANDART/-TYP in FELDZUWEISUNGEN legt das Programm beim Schritt auf
-    ''' Datenbankversion 13 an (Datenbank_auf_updates_pruefen); fehlen sie, diesen Schritt ausführen.</summary>
-    Private Shared Sub VersandzuweisungenAnlegen()
-        If FBGetIDVALUE("Select ID from Feldzuweisungen where Feldzuweisungen.Feldname='ASCF_VERSANDART';", Nothing) <> 0 Then Exit Sub
-        FBSetProgrammParameter("DBVERSION", FBProgramParameterType.INTEGER, 12, "APPPARAMETER", Nothing)
-        Datenbank_auf_updates_pruefen()
-    End Sub
 
 #End Region
 
