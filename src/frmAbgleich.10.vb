@@ -193,7 +193,7 @@ Partial Public Class frmAbgleich
                     ' Only an ARCHIV: result writes a link row here. LOCKED: is only reported, and
                     ' any other non-error result writes nothing in this method.
                     If result.StartsWith("ARCHIV:") Then
-                        result = Mid(result, 7)
+                        result = Mid(result, 8)
                         sql = "insert into BRARENO (asorderid,ascfreference) values "
                         sql = sql & " ("
                         sql = sql & row("apOrders_ID").ToString & ","

@@ -22,6 +22,8 @@ Partial Module mdlBrareNo
 
         SQLstr = "Select " & vbCrLf
         For Each fname As String In ASapOrdersFeldnamenListe
+            ' Firebird nimmt Namen bis 31 Zeichen; längere Spalten (AppShippingTrackingNumber) bleiben weg.
+            If ("APORDERS_" & fname).Length > 31 Then Continue For
             SQLstr &= " ""apOrders"".""" & fname & """ as APORDERS_" & fname.ToUpper & "," & vbCrLf
         Next
 

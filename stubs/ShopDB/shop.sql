@@ -41,6 +41,9 @@ CREATE TABLE "transactions" (
   "Sku"        VARCHAR(100),
   "ItemTitle"  VARCHAR(255)
 );
+/* Menge und Preis der Position (Formeln der Vorgangposition) */
+ALTER TABLE "transactions" ADD "QuantityPurchased" INTEGER;
+ALTER TABLE "transactions" ADD "TransactionPrice" DOUBLE PRECISION;
 CREATE INDEX TRANSACTIONS_ORDERDBID ON "transactions" ("OrderDBID");
 CREATE SEQUENCE GEN_TRANSACTIONS_ID;
 
