@@ -141,6 +141,12 @@ Public Class BestellabgleichTests
         FBSetProgrammParameter("Versandstatus_uebermitteln", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
         FBSetProgrammParameter("VersandVorgangartArchiv", FBProgramParameterType.STRING, "4", "APPPARAMETER", Nothing)
         FBHashProgrammParameter.Clear()
+        ' Seite „Versand“: Versanddienst und Versandart aus dem Versandarchiv
+        For Each z In {({"ASCF_VERSANDART", "if(VERSANDARCHIV.VSDART=1,""DHL"",""DPD"")"}), ({"ASCF_VERSANDARTTYP", """Paket"""})}
+            Eigen("delete from FELDZUWEISUNGEN where FELDNAME=@p0", z(0))
+            Eigen("insert into FELDZUWEISUNGEN (FELDNAME,ZIELTABELLE,FELDZUWEISUNG,USEDIDENTIFIERS,UPORDOWN,INAKTIV,INVISIBLE) values (@p0,'VERSAND',@p1,@p2,'DOWN','False',0)",
+                  z(0), z(1), LL_Get_UsedIdentifierslist(z(1)))
+        Next
 
         ' neuer Kunde mit zwei Positionen
         Dim neu = ShopBestellung("Neukunde Anna", "Lindenweg 1", "10115", "Berlin", "anna@example.org", "J15B-A1", 2, 10.0, "J15B-A2", 1, 5.5)
@@ -194,6 +200,8 @@ Public Class BestellabgleichTests
             Assert.Equal("J15B-RE-9", CStr(Shop("select ASCFREFERENCE from BRARENO where ASORDERID=@p0", alt)))
             Assert.Equal(1, CInt(Shop("select ""AppShipped"" from ""apOrders"" where ""ID""=@p0", alt)))
             Assert.Equal("00340434", CStr(Shop("select ""AppShippingTrackingNumber"" from ""apOrders"" where ""ID""=@p0", alt)))
+            Assert.Equal("DHL", CStr(Shop("select ""ShippingCarrierUsed"" from ""apOrders"" where ""ID""=@p0", alt)))
+            Assert.Equal("Paket", CStr(Shop("select ""ShippingTypeUsed"" from ""apOrders"" where ""ID""=@p0", alt)))
             AnzeigeFormular.Close()
         End Using
     End Sub
