@@ -132,6 +132,84 @@ Public Class BestellabgleichTests
         Return tabelle.GotoKey()
     End Function
 
+    Private Shared Sub Warten()
+        For i = 1 To 10
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
+    End Sub
+
+    ''' <summary>Mausklick auf eine Zeile eines LightGrid (sein DataGridView meldet CellClick).</summary>
+    Private Shared Sub Klicken(grid As Control, zeile As Integer)
+        Warten()
+        Dim raster = grid.Controls.OfType(Of DataGridView)().First()
+        Assert.True(zeile < raster.RowCount, grid.Name & ": " & raster.RowCount & " Zeilen")
+        raster.GetType().GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(raster, {New DataGridViewCellEventArgs(0, zeile)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Angezeigte Zeile (ohne gelöschte) mit dieser ID.</summary>
+    Private Shared Function Zeile(tabelle As DataTable, id As Integer) As Integer
+        Return tabelle.Rows.Cast(Of DataRow).Where(Function(r) r.RowState <> DataRowState.Deleted).ToList().FindIndex(Function(r) CInt(r("ID")) = id)
+    End Function
+
+    <Fact>
+    Public Sub Adressdubletten_halten_den_Bestellabgleich_an_und_werden_als_Ansprechpartner_oder_neue_Adresse_zugewiesen()
+        Einrichten()
+        ErpSatz(BPAdressen, "AdrNr", "J15BDUB", "Suchbeg", "DUBLETTENWEG")
+        ErpSatz(BPAnschriften, "AdrNr", "J15BDUB", "AnsNr", 1, "Na1", "Firma Dublette", "Str", "Dublettenweg 7", "PLZ", "33602", "Ort", "Bielefeld", "Land", 49)
+        Dim zuordnen = ShopBestellung("Doppelt Dora", "Dublettenweg 7", "33602", "Bielefeld", "dora@example.org", "J15B-A1", 1, 10.0)
+        Dim neuanlegen = ShopBestellung("Doppelt Dieter", "Dublettenweg 7", "33602", "Bielefeld", "dieter@example.org", "J15B-A2", 1, 5.5)
+        Dim doraAdresse = CInt(Shop("select ""BillingAddressDBID"" from ""apOrders"" where ""ID""=@p0", zuordnen))
+        Dim dieterAdresse = CInt(Shop("select ""BillingAddressDBID"" from ""apOrders"" where ""ID""=@p0", neuanlegen))
+
+        Using m As New Meldungen()
+            AbgleichfensterOeffnen()
+            Formular.cmdSyncBestellungen.PerformClick()
+            Application.DoEvents()
+            ' beide Anschriften gibt es schon: in USER_DUBLETTE, der Bestellabgleich hält an
+            Assert.Equal(2, DublettenPruefung())
+            Assert.Equal("J15BDUB/1", CStr(Eigen("select BPADRNR from USER_DUBLETTE where AS_USER like @p0", "%," & doraAdresse & ",%")))
+            Assert.True(Formular.cmdAdrDublette.Visible)
+            Assert.Equal("2 Dubletten gefunden", Formular.cmdAdrDublette.Text)
+            Assert.False(ErpFinden(BPVorgang, "AucWebId", "AucWebId", "ASCF:" & zuordnen))
+
+            Formular.cmdAdrDublette.PerformClick()
+            Application.DoEvents()
+            Dim fenster = Global.BrareNo.My.MyProject.Forms.frmAdressDubletten
+            Dim links = FBDataset.Tables("Dubletten")
+            ' Dora wird der büro+ Adresse als Ansprechpartner zugewiesen
+            Klicken(fenster.DGVByzo, Zeile(links, doraAdresse))
+            Klicken(fenster.DGVBP, 0)
+            Assert.Equal("J15BDUB/1", fenster.lblBPAdrNr.Text)
+            fenster.cmdNeuerAsp.PerformClick()
+            ' Dieter wird als neue Adresse angelegt
+            Klicken(fenster.DGVByzo, Zeile(links, dieterAdresse))
+            fenster.cmdNeueAdr.PerformClick()
+            Dim text = m.ToString & vbLf & fenster.lblHinweis.Text
+            Assert.Equal(0, DublettenPruefung())
+            Assert.Equal("J15BDUB", CStr(Shop("select ASCFREFERENCE from BRARENO where ASUSERID=@p0", doraAdresse)))
+            Assert.True(ErpFinden(BPAnsprechpartner, "SelRe", "Sel1", doraAdresse.ToString), text)
+            Assert.Equal("J15BDUB", BPAnsprechpartner.Fields("AdrNr").AsString)
+            Assert.Equal("dora@example.org", BPAnsprechpartner.Fields("EMail1").AsString)
+            Dim dieterNr = CStr(Shop("select ASCFREFERENCE from BRARENO where ASUSERID=@p0", dieterAdresse))
+            Assert.NotEqual("J15BDUB", dieterNr)
+            Assert.True(ErpFinden(BPAnschriften, "AdrNrAnsNr", "AdrNr", dieterNr), text)
+            Assert.Equal("Dublettenweg 7", BPAnschriften.Fields("Str").AsString)
+            fenster.cmdExit.PerformClick()
+            Assert.False(Formular.cmdAdrDublette.Visible)
+
+            ' der nächste Bestellabgleich legt beide Vorgänge an
+            Formular.cmdSyncBestellungen.PerformClick()
+            Application.DoEvents()
+            Assert.True(ErpFinden(BPVorgang, "AucWebId", "AucWebId", "ASCF:" & zuordnen), m.ToString & Statusmeldungen())
+            Assert.Equal("J15BDUB", BPVorgang.Fields("AdrNr").AsString)
+            Assert.True(ErpFinden(BPVorgang, "AucWebId", "AucWebId", "ASCF:" & neuanlegen))
+            Assert.Equal(dieterNr, BPVorgang.Fields("AdrNr").AsString)
+            AnzeigeFormular.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Bestellabgleich_legt_Adressen_Vorgaenge_Positionen_und_Sonderartikel_an_und_meldet_den_Versand()
         Einrichten()
