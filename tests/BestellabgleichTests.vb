@@ -211,6 +211,37 @@ Public Class BestellabgleichTests
     End Sub
 
     <Fact>
+    Public Sub Loeschliste_entfernt_Artikel_die_der_Shop_nicht_mehr_hat_kopiert_die_Liste_und_behaelt_das_Spaltenlayout()
+        ShopDatenbankOeffnen()
+        Shop("insert into ""StockItem"" (""ID"",""RefCode"") values (gen_id(GEN_STOCKITEM_ID,1),'J15B-NOCHDA')")
+        For Each artnr In {"J15B-NOCHDA", "J15B-WEG"}
+            Eigen("insert into SYNC_A_ARTIKEL (ID,ASID,ASARTNR,CHANGE) values (gen_id(GEN_SYNC_A_ARTIKEL_ID,1),@p0,@p1,'D')", artnr.Length, artnr)
+        Next
+
+        Using m As New Meldungen()
+            ' wie der Menüpunkt „Löschliste“
+            AnzeigeFormular = New frmDeleteList()
+            AnzeigeFormular.Show()
+            Warten()
+            Assert.Equal(0, CInt(Eigen("select count(*) from SYNC_A_ARTIKEL where ASARTNR='J15B-WEG'")))
+            Assert.Equal(1, CInt(Eigen("select count(*) from SYNC_A_ARTIKEL where ASARTNR='J15B-NOCHDA' and CHANGE='D'")))
+            Assert.Contains("J15B-NOCHDA", Clipboard.GetText())
+            Assert.DoesNotContain("J15B-WEG", Clipboard.GetText())
+            Dim liste = CType(AnzeigeFormular, frmDeleteList).DGVASStockDeleteList
+            Assert.Contains("J15B-NOCHDA", String.Join(",", FBDataset.Tables("Loeschliste").Rows.Cast(Of DataRow).Select(Function(z) z("Artikelnummer"))))
+            liste.Columns(1).Width = 333
+            CType(AnzeigeFormular, frmDeleteList).cmdExit.PerformClick()
+
+            AnzeigeFormular = New frmDeleteList()
+            AnzeigeFormular.Show()
+            Warten()
+            Assert.Equal(333, CType(AnzeigeFormular, frmDeleteList).DGVASStockDeleteList.Columns(1).Width)
+            AnzeigeFormular.Close()
+            Assert.True(m.Liste.Count = 0, m.ToString)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Bestellabgleich_legt_Adressen_Vorgaenge_Positionen_und_Sonderartikel_an_und_meldet_den_Versand()
         Einrichten()
         FBSetProgrammParameter("SONDERARTNR1", FBProgramParameterType.STRING, "if(asorder.APORDERS_SHIPPINGTYPEUSED=""Express"",""J15B-EXPRESS"","""")", "APPPARAMETER", Nothing)
