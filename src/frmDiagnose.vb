@@ -71,7 +71,7 @@ Public Class frmDiagnose
         ' date.
         FBSetProgrammParameter("DBSYNCDATUM", FBProgramParameterType.DATE, "01/01/1900", "APPPARAMETER", Nothing)
         cmdDBSync.BackColor = Color.LightGreen
-        frmAbgleich.cmdDBSync.Visible = True
+        CType(AnzeigeFormular, frmAbgleich).cmdDBSync.Visible = True
 
     End Sub
 
@@ -125,7 +125,9 @@ Public Class frmDiagnose
     End Sub
 
     Private Sub cmdBPHstAdrID_Delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBPHstAdrID_Delete.Click
-
+        ' Hersteller sind im Shop über ihren Namen verknüpft (der Artikelabgleich sucht oder legt sie je Lauf an);
+        ' im büro+ steht keine Hersteller-ID, die zu löschen wäre.
+        cmdBPHstAdrID_Delete.BackColor = Color.LightGreen
     End Sub
 
     Private Sub cmdDeleteAllRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteAllRight.Click

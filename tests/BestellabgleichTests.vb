@@ -242,6 +242,40 @@ Public Class BestellabgleichTests
     End Sub
 
     <Fact>
+    Public Sub Diagnose_setzt_die_Shopseite_zurueck_und_meldet_den_faelligen_DBSync_im_gezeigten_Abgleichfenster()
+        Einrichten()
+        If BPArtikel.IsRanged Then BPArtikel.CancelRange()
+        ErpSatz(BPArtikel, "ArtNr", "J15B-DIAG", "Bez1", "Diagnoseartikel", "AucWebID", "4711")
+        Shop("insert into ""Manufacturer"" (""ID"",""Name"") values (gen_id(GEN_MANUFACTURER_ID,1),'J15B Hersteller')")
+        Shop("insert into ""StockItem"" (""ID"",""RefCode"") values (gen_id(GEN_STOCKITEM_ID,1),'J15B-DIAG')")
+        Eigen("insert into USER_DUBLETTE (AS_USER,BPADRNR) values ('1,2,3','J15BDIAG/1')")
+
+        Using m As New Meldungen()
+            AbgleichfensterOeffnen()
+            Assert.False(Formular.cmdDBSync.Visible)
+            ' im Abgleichfenster „Diagnose“ (nur in der Entwicklungsumgebung sichtbar)
+            Dim diagnose = Global.BrareNo.My.MyProject.Forms.frmDiagnose
+            diagnose.Show()
+            Warten()
+            diagnose.cmdDeleteAllRight.PerformClick()
+            diagnose.cmdDeleteDubletten.PerformClick()
+            Assert.Equal(#1/1/1900#, CDate(FBGetProgrammParameter("DBSYNCDATUM", FBProgramParameterType.DATE, "APPPARAMETER", Nothing)))
+            Assert.True(Formular.cmdDBSync.Visible)
+            Assert.Equal(0, CInt(Shop("select count(*) from ""StockItem""")))
+            Assert.Equal(0, CInt(Shop("select count(*) from ""Manufacturer""")))
+            Assert.True(ErpFinden(BPArtikel, "Nr", "ArtNr", "J15B-DIAG"))
+            Assert.Equal("", BPArtikel.Fields("AucWebID").AsString)
+            Assert.Equal(0, DublettenPruefung())
+            For Each knopf In {diagnose.cmdDBSync, diagnose.cmdDeleteasarticles, diagnose.cmdDeleteManufacturers, diagnose.cmdBPArtID_Delete, diagnose.cmdBPHstAdrID_Delete}
+                Assert.Equal(Drawing.Color.LightGreen, knopf.BackColor)
+            Next
+            diagnose.Close()
+            AnzeigeFormular.Close()
+            Assert.True(m.Liste.Count = 0, m.ToString)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Bestellabgleich_legt_Adressen_Vorgaenge_Positionen_und_Sonderartikel_an_und_meldet_den_Versand()
         Einrichten()
         FBSetProgrammParameter("SONDERARTNR1", FBProgramParameterType.STRING, "if(asorder.APORDERS_SHIPPINGTYPEUSED=""Express"",""J15B-EXPRESS"","""")", "APPPARAMETER", Nothing)
