@@ -53,6 +53,11 @@ Public Module Testumgebung
         EigeneDatenbankOeffnen()
         ' Nicht BPapp prüfen: der Knopf „...“ des Anmeldefensters legt es schon vor der Anmeldung an.
         If ErpAngemeldet AndAlso Not neu Then Exit Sub
+        ' Die Vorgangsarten des Mandanten gibt der Anwender im ERP vor (nicht in den Vorgabedaten).
+        If Not File.Exists(Path.Combine(ErpDaten, "Mandant1", "Vorgangarten.xml")) Then
+            ErpSaetzeEinspielen("Vorgangarten", <Satz Art="1" Bez="Angebot"/>, <Satz Art="2" Bez="Auftragsbestätigung"/>,
+                                <Satz Art="3" Bez="Lieferschein"/>, <Satz Art="4" Bez="Rechnung"/>)
+        End If
         Assert.True(BPCheckIfClientisInstalled())
         Assert.True(BPInitialisieren("Supervisor", "geheim", "MANDANT1", "Musterfirma GmbH", "NEXT"), Meldung)
         Assert.True(BP_Tabellen_Initialisieren(), Meldung)

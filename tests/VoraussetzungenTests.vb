@@ -20,6 +20,9 @@ Public Class VoraussetzungenTests
         FBSetProgrammParameter("BPAnspSelFeld_RE", FBProgramParameterType.STRING, "Sel1", "APPPARAMETER", Nothing)
         FBSetProgrammParameter("BPAnspSelFeld_LI", FBProgramParameterType.STRING, "Sel2", "APPPARAMETER", Nothing)
         FBSetProgrammParameter("Versandstatus_uebermitteln", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
+        ' Pflichtfelder der Feldzuweisung (z. B. ASCF_LAGERBESTAND aus dem Datenbank-Update) trägt
+        ' der Anwender auf den Seiten der Feldzuweisung ein: hier ihre Vorgabe, sonst 0.
+        FBExecuteSQLNonQuery("update FELDZUWEISUNGEN set FELDZUWEISUNG=coalesce(nullif(VORGABE,''),'0') where upper(PFLICHT)='TRUE' and coalesce(FELDZUWEISUNG,'')='';", Nothing)
         For Each ziel In {"ADRESSE", "ANSCHRIFT_RE", "ANSCHRIFT_LI", "ANSPRECHPARTNER_RE", "ANSPRECHPARTNER_LI", "ARTIKEL"}
             Dim feld = If(ziel = "ARTIKEL", "ASCF_MANUFACTURER", "VP_TEST")
             Using zaehlen As New FbCommand("select count(*) from FELDZUWEISUNGEN where FELDNAME=@f and ZIELTABELLE=@z", FB_Tabellen)
