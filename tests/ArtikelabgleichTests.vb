@@ -7,6 +7,20 @@ Imports FirebirdSql.Data.FirebirdClient
 ' (BGWUP_Artikel, BGWUP_LagerUndUmsatz) und Zeitsteuerung. Die Artikel kommen über den
 ' Stand-in der Warenwirtschaft (BPArtikel.Append), die Artikel des Shops in dessen Datenbank.
 Public Class ArtikelabgleichTests
+    Implements IDisposable
+
+    ' Die Marktplätze (UsedSiteID) bestimmen auch, was die Seite „Marktplatz Upload“ beim
+    ' Aktualisieren der Feldliste behält: nach jedem Test gilt wieder der Stand von vorher.
+    Private ReadOnly MarktplaetzeVorher As String
+
+    Public Sub New()
+        EigeneDatenbankOeffnen()
+        MarktplaetzeVorher = CStr(FBGetProgrammParameter("UsedSiteID", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        FBSetProgrammParameter("UsedSiteID", FBProgramParameterType.STRING, MarktplaetzeVorher, "APPPARAMETER", Nothing)
+    End Sub
 
     Private Shared ReadOnly Property Formular As frmAbgleich
         Get
@@ -127,7 +141,7 @@ Public Class ArtikelabgleichTests
             {"StockItem.Brand", "ARTIKEL.Bez1"},
             {"StockItem.LastModified", "ARTIKEL.LtzAend"},
             {"StockItem.ASCF_LAGERBESTAND", "ARTIKEL.VerfMge"},
-            {"StockItem.ASCF_MANUFACTURER", "if(ARTIKEL.HstAdrNr='','<STANDARD>',if(ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg='','<STANDARD>',ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg))"},
+            {"StockItem.ASCF_MANUFACTURER", "if(ARTIKEL.HstAdrNr='','J15A-STANDARD',if(ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg='','J15A-STANDARD',ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg))"},
             {"StockItem.ASCF_WARENGRUPPE", "ARTIKEL.WgrNr"},
             {"StockItem.ASCF_IST_HAUPTARTIKEL", "ARTIKEL.VariantenKz"},
             {"StockItem.ASCF_IST_VARIANTENARTIKEL", "ARTIKEL.ArtNrAMV<>''"},
