@@ -25,7 +25,7 @@ export UPDATE_ADRESSE="127.0.$((RANDOM % 250 + 1)).$((RANDOM % 250 + 2))" BRAREN
 { grep -v "updates.example" /etc/hosts; echo "$UPDATE_ADRESSE updates.example"; } > "$T/hosts"
 export BRARENO_TESTORDNER="$T" BPNT_DATEN="$T/bpnt" BRARENO_FDB="$T/fb/BRARENO.FDB" BRARENO_SHOP_FDB="$T/fb/SHOP.FDB"
 export LANG=de_DE.UTF-8 MONO_IOMAP=all
-unshare -m bash -c "mkdir -p /usr/share/BrareNo && mount --bind '$T/appdata' /usr/share/BrareNo && mount --bind '$T/hosts' /etc/hosts && exec timeout -k 10 2400 xvfb-run -a -s '-screen 0 1280x1024x24' mono runner/xunit.console.exe BrareNo.Tests.dll -noappdomain -parallel none" 2>&1 | tee "$T/tests.log"
+unshare -m bash -c "mkdir -p /usr/share/BrareNo && mount --bind '$T/appdata' /usr/share/BrareNo && mount --bind '$T/hosts' /etc/hosts && exec timeout -k 10 2400 xvfb-run -a -s '-screen 0 1280x1024x24' mono runner/xunit.console.exe BrareNo.Tests.dll -noappdomain -parallel none -verbose" 2>&1 | tee "$T/tests.log"
 rc=${PIPESTATUS[0]}
 set -e
 python3 - "$T/tests.log" <<'PY'

@@ -285,10 +285,10 @@ Public Class BestellabgleichTests
         FBSetProgrammParameter("VersandVorgangartArchiv", FBProgramParameterType.STRING, "4", "APPPARAMETER", Nothing)
         FBHashProgrammParameter.Clear()
         ' Seite „Versand“: Versanddienst und Versandart aus dem Versandarchiv
+        ' (die beiden Zeilen legt das Datenbank-Update nach der Anmeldung an; die Seite ändert nur die Formel)
+        NachDerLizenzpruefung()
         For Each z In {({"ASCF_VERSANDART", "if(VERSANDARCHIV.VSDART=1,""DHL"",""DPD"")"}), ({"ASCF_VERSANDARTTYP", """Paket"""})}
-            Eigen("delete from FELDZUWEISUNGEN where FELDNAME=@p0", z(0))
-            Eigen("insert into FELDZUWEISUNGEN (FELDNAME,ZIELTABELLE,FELDZUWEISUNG,USEDIDENTIFIERS,UPORDOWN,INAKTIV,INVISIBLE) values (@p0,'VERSAND',@p1,@p2,'DOWN','False',0)",
-                  z(0), z(1), LL_Get_UsedIdentifierslist(z(1)))
+            Eigen("update FELDZUWEISUNGEN set FELDZUWEISUNG=@p1, USEDIDENTIFIERS=@p2 where FELDNAME=@p0", z(0), z(1), LL_Get_UsedIdentifierslist(z(1)))
         Next
 
         ' neuer Kunde mit zwei Positionen
