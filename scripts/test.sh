@@ -12,7 +12,8 @@ repo=$(pwd)
 bash scripts/pakete.sh >/tmp/brareno-pakete.log 2>&1 || { cat /tmp/brareno-pakete.log; exit 1; }
 dotnet build tests/BrareNo.Tests.vbproj -nologo -clp:ErrorsOnly
 cd tests/bin/Debug/net48
-export LANG=de_DE.UTF-8 MONO_IOMAP=all BRARENO_REPO="$repo"
+# MONO_DEBUG: ein Absturz von Mono beendet den Lauf gleich, statt im Absturzbericht zu hängen.
+export LANG=de_DE.UTF-8 MONO_IOMAP=all BRARENO_REPO="$repo" MONO_DEBUG=no-gdb-backtrace
 
 # Ein Lauf dauert etwa eine Minute. Bricht Mono selbst ab oder hängt (Zeitgrenze), wird der Lauf
 # einmal auf neuen Daten wiederholt; fehlgeschlagene Tests werden nicht wiederholt.
