@@ -28,7 +28,7 @@ for versuch in 1 2; do
   { grep -v "updates.example" /etc/hosts; echo "$UPDATE_ADRESSE updates.example"; } > "$T/hosts"
   export BRARENO_TESTORDNER="$T" BPNT_DATEN="$T/bpnt" BRARENO_FDB="$T/fb/BRARENO.FDB" BRARENO_SHOP_FDB="$T/fb/SHOP.FDB"
   set +e
-  unshare -m bash -c "mkdir -p /usr/share/BrareNo && mount --bind '$T/appdata' /usr/share/BrareNo && mount --bind '$T/hosts' /etc/hosts && exec timeout -k 10 420 xvfb-run -a -s '-screen 0 1280x1024x24' mono runner/xunit.console.exe BrareNo.Tests.dll -noappdomain -parallel none -verbose" 2>&1 | tee "$T/tests.log"
+  unshare -m bash -c "mkdir -p /usr/share/BrareNo && mount --bind '$T/appdata' /usr/share/BrareNo && mount --bind '$T/hosts' /etc/hosts && exec xvfb-run -a -s '-screen 0 1280x1024x24' timeout -k 10 420 mono runner/xunit.console.exe BrareNo.Tests.dll -noappdomain -parallel none -verbose" 2>&1 | tee "$T/tests.log"
   rc=${PIPESTATUS[0]}
   set -e
   grep -q "=== TEST EXECUTION SUMMARY ===" "$T/tests.log" && break
