@@ -572,52 +572,41 @@ Namespace BpNT
 
     ''' <summary>Die Felder eines AutoDataSet.</summary>
     Public Class AutoFields
-        Implements IEnumerable(Of AutoField)
-
-        Private ReadOnly liste As List(Of AutoField)
+        Inherits BenannteListe(Of AutoField)
 
         Friend Sub New(ds As AutoDataSet)
-            liste = ds.Tab.Def.Felder.Select(Function(fd) New AutoField(ds, fd)).ToList()
+            MyBase.New(ds.Tab.Def.Felder.Select(Function(fd) New AutoField(ds, fd)).ToList(), "Feld", Function(f) f.Name)
         End Sub
-
-        Default Public ReadOnly Property Item(Name As String) As AutoField
-            Get
-                Dim f = liste.FirstOrDefault(Function(x) String.Equals(x.Name, Name, StringComparison.OrdinalIgnoreCase))
-                If f Is Nothing Then Throw New ArgumentException("Feld '" & Name & "' nicht gefunden.")
-                Return f
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return liste.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of AutoField) Implements IEnumerable(Of AutoField).GetEnumerator
-            Return liste.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return liste.GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>Die Indizes eines AutoDataSet.</summary>
     Public Class AutoIndices
-        Implements IEnumerable(Of AutoIndex)
-
-        Private ReadOnly liste As List(Of AutoIndex)
+        Inherits BenannteListe(Of AutoIndex)
 
         Friend Sub New(ds As AutoDataSet)
-            liste = ds.Tab.Def.Indizes.Select(Function(i) New AutoIndex(ds, i)).ToList()
+            MyBase.New(ds.Tab.Def.Indizes.Select(Function(i) New AutoIndex(ds, i)).ToList(), "Index", Function(i) i.Name)
+        End Sub
+    End Class
+
+    ''' <summary>Eine Liste, deren Einträge ihr Name findet (ohne Groß/Klein); ein unbekannter Name wirft.</summary>
+    Public Class BenannteListe(Of T As Class)
+        Implements IEnumerable(Of T)
+
+        Private ReadOnly liste As List(Of T)
+        Private ReadOnly art As String
+        Private ReadOnly nameVon As Func(Of T, String)
+
+        Friend Sub New(liste As List(Of T), art As String, nameVon As Func(Of T, String))
+            Me.liste = liste
+            Me.art = art
+            Me.nameVon = nameVon
         End Sub
 
-        Default Public ReadOnly Property Item(Name As String) As AutoIndex
+        Default Public ReadOnly Property Item(Name As String) As T
             Get
-                Dim i = liste.FirstOrDefault(Function(x) String.Equals(x.Name, Name, StringComparison.OrdinalIgnoreCase))
-                If i Is Nothing Then Throw New ArgumentException("Index '" & Name & "' nicht gefunden.")
-                Return i
+                Dim e = liste.FirstOrDefault(Function(x) String.Equals(nameVon(x), Name, StringComparison.OrdinalIgnoreCase))
+                If e Is Nothing Then Throw New ArgumentException(art & " '" & Name & "' nicht gefunden.")
+                Return e
             End Get
         End Property
 
@@ -627,7 +616,7 @@ Namespace BpNT
             End Get
         End Property
 
-        Public Function GetEnumerator() As IEnumerator(Of AutoIndex) Implements IEnumerable(Of AutoIndex).GetEnumerator
+        Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
             Return liste.GetEnumerator()
         End Function
 

@@ -100,35 +100,11 @@ Namespace BpNT
     End Class
 
     Public Class AutoFieldInfos
-        Implements IEnumerable(Of AutoFieldInfo)
-
-        Private ReadOnly liste As List(Of AutoFieldInfo)
+        Inherits BenannteListe(Of AutoFieldInfo)
 
         Friend Sub New(liste As List(Of AutoFieldInfo))
-            Me.liste = liste
+            MyBase.New(liste, "Feld", Function(x) x.Name)
         End Sub
-
-        Default Public ReadOnly Property Item(Name As String) As AutoFieldInfo
-            Get
-                Dim f = liste.FirstOrDefault(Function(x) String.Equals(x.Name, Name, StringComparison.OrdinalIgnoreCase))
-                If f Is Nothing Then Throw New ArgumentException("Feld '" & Name & "' nicht gefunden.")
-                Return f
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return liste.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of AutoFieldInfo) Implements IEnumerable(Of AutoFieldInfo).GetEnumerator
-            Return liste.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return liste.GetEnumerator()
-        End Function
     End Class
 
     Public Class AutoFieldInfo
@@ -185,35 +161,11 @@ Namespace BpNT
     End Class
 
     Public Class AutoIndexInfos
-        Implements IEnumerable(Of AutoIndexInfo)
-
-        Private ReadOnly liste As List(Of AutoIndexInfo)
+        Inherits BenannteListe(Of AutoIndexInfo)
 
         Friend Sub New(liste As List(Of AutoIndexInfo))
-            Me.liste = liste
+            MyBase.New(liste, "Index", Function(x) x.Name)
         End Sub
-
-        Default Public ReadOnly Property Item(Name As String) As AutoIndexInfo
-            Get
-                Dim i = liste.FirstOrDefault(Function(x) String.Equals(x.Name, Name, StringComparison.OrdinalIgnoreCase))
-                If i Is Nothing Then Throw New ArgumentException("Index '" & Name & "' nicht gefunden.")
-                Return i
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return liste.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of AutoIndexInfo) Implements IEnumerable(Of AutoIndexInfo).GetEnumerator
-            Return liste.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return liste.GetEnumerator()
-        End Function
     End Class
 
     Public Class AutoIndexInfo
