@@ -123,43 +123,33 @@ Module mdlAllgemein
     End Function
 
     Public Function IntegerNotDBNull(ByVal Wert As Object, ByVal Vorgabe As Integer) As Integer
-        If IsNothing(Wert) OrElse IsDBNull(Wert) Then Return Vorgabe
-        Try
-            If TypeOf Wert Is String Then Wert = CStr(Wert).Trim
-            Return CInt(Wert)
-        Catch ex As Exception
-            Return Vorgabe
-        End Try
+        Return Umwandeln(Wert, Vorgabe, Function(w) CInt(w))
     End Function
 
     Public Function LongNotDBnull(ByVal Wert As Object, ByVal Vorgabe As Long) As Long
-        If IsNothing(Wert) OrElse IsDBNull(Wert) Then Return Vorgabe
-        Try
-            If TypeOf Wert Is String Then Wert = CStr(Wert).Trim
-            Return CLng(Wert)
-        Catch ex As Exception
-            Return Vorgabe
-        End Try
+        Return Umwandeln(Wert, Vorgabe, Function(w) CLng(w))
     End Function
 
     Public Function DoubleNOTDBNull(ByVal Wert As Object, ByVal Vorgabe As Double) As Double
-        If IsNothing(Wert) OrElse IsDBNull(Wert) Then Return Vorgabe
-        Try
-            If TypeOf Wert Is String Then Wert = CStr(Wert).Trim
-            Return CDbl(Wert)
-        Catch ex As Exception
-            Return Vorgabe
-        End Try
+        Return Umwandeln(Wert, Vorgabe, Function(w) CDbl(w))
     End Function
 
     ''' <summary>
     ''' Nimmt auch Text ("True"/"False", "1"/"0") und Zahlen (SMALLINT BOOLVALUE).
     ''' </summary>
     Public Function BooleanNotDBnull(ByVal Wert As Object, ByVal Vorgabe As Boolean) As Boolean
+        Return Umwandeln(Wert, Vorgabe, Function(w) CBool(w))
+    End Function
+
+    ''' <summary>
+    ''' DBNull und Nothing geben die Vorgabe; Text wird ohne Leerzeichen umgewandelt; was sich nicht
+    ''' umwandeln lässt, gibt ebenfalls die Vorgabe.
+    ''' </summary>
+    Private Function Umwandeln(Of T)(ByVal Wert As Object, ByVal Vorgabe As T, ByVal Umwandlung As Func(Of Object, T)) As T
         If IsNothing(Wert) OrElse IsDBNull(Wert) Then Return Vorgabe
         Try
             If TypeOf Wert Is String Then Wert = CStr(Wert).Trim
-            Return CBool(Wert)
+            Return Umwandlung(Wert)
         Catch ex As Exception
             Return Vorgabe
         End Try
