@@ -97,19 +97,20 @@ Public Class ArtikelabgleichTests
 
 
     ''' <summary>Feldzuweisungen für den Artikel-Upload: Feldliste aktualisieren wie die Seiten
-    ''' „Artikel Upload“ und „Marktplatz Upload“, die ASCF_ Zeilen (das Programm legt sie nicht an,
-    ''' es setzt nur ihre Vorgaben) und die Formeln, wie die Seiten sie speichern.</summary>
+    ''' „Artikel Upload“ und „Marktplatz Upload“, dann die Formeln, wie die Seiten sie speichern,
+    ''' in die vorhandenen Zeilen (die ASCF_ Zeilen bringt das Schema mit).</summary>
     Private Shared Sub Zuweisungen(marktplatz As String, formeln As Dictionary(Of String, String))
         Assert.True(Feldzuweisungsliste_AS_aktualisieren(New List(Of String) From {"StockItem"}, "ARTIKELUPLOAD", ""))
         Assert.True(Feldzuweisungsliste_AS_aktualisieren(New List(Of String) From {"StockItemDetail"}, "MARKTPLATZUPLOAD", marktplatz))
         For Each f In formeln
             Dim teile = f.Key.Split("."c)
-            If CInt(EigenerWert("select count(*) from FELDZUWEISUNGEN where ZIELTABELLE=@p0 and FELDNAME=@p1", teile(0), teile(1))) = 0 Then
-                EigenerWert("insert into FELDZUWEISUNGEN (FELDNAME,FELDTYP,ZIELTABELLE,QUELLTABELLE,FELDZUWEISUNG,VORGABE,FELDNOUPDATE,HTML,HTML_SCHRIFTART,PFLICHT,UPORDOWN,INAKTIV,GESPERRT,PROTOKOLLSTUFE,INVISIBLE) " &
-                            "values (@p0,'VARCHAR',@p1,'ARTIKELUPLOAD','','','False','False','False','False','UP','False','False',0,0)", teile(1), teile(0))
-            End If
-            EigenerWert("update FELDZUWEISUNGEN set FELDZUWEISUNG=@p0, USEDIDENTIFIERS=@p1, INVISIBLE=0 where ZIELTABELLE=@p2 and FELDNAME=@p3",
-                        f.Value, LL19.LL_Get_UsedIdentifierslist(f.Value), teile(0), teile(1))
+            Using cmd As New FbCommand("update FELDZUWEISUNGEN set FELDZUWEISUNG=@p0, USEDIDENTIFIERS=@p1 where ZIELTABELLE=@p2 and FELDNAME=@p3 and INVISIBLE=0", FB_Tabellen)
+                cmd.Parameters.AddWithValue("@p0", f.Value)
+                cmd.Parameters.AddWithValue("@p1", LL19.LL_Get_UsedIdentifierslist(f.Value))
+                cmd.Parameters.AddWithValue("@p2", teile(0))
+                cmd.Parameters.AddWithValue("@p3", teile(1))
+                Assert.True(cmd.ExecuteNonQuery() > 0, f.Key & " fehlt auf der Seite")
+            End Using
         Next
     End Sub
 
@@ -117,7 +118,6 @@ Public Class ArtikelabgleichTests
     ''' Marktplatz 77, Standardlager und Bilderordner des Shops, Wasserzeichen, Feldzuweisungen.</summary>
     Private Shared Function ArtikelabgleichEinstellen() As String
         FBSetProgrammParameter("DBSyncDatum", FBProgramParameterType.DATE, Now, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("INTERVALLDBSYNCTAGE", FBProgramParameterType.DOUBLE, 7, "APPPARAMETER", Nothing)
         FBSetProgrammParameter("PRECHECKOK", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
         FBSetProgrammParameter("UsedSiteID", FBProgramParameterType.STRING, "*77*", "APPPARAMETER", Nothing)
         ShopWert("update or insert into ""Stock"" (""ID"",""Name"") values (5,'Hauptlager') matching (""ID"")")
@@ -161,7 +161,6 @@ Public Class ArtikelabgleichTests
         ErpArtikel("J15A-DB2", "DBSync Artikel 2")
         ShopWert("insert into ""StockItem"" (""ID"",""RefCode"",""LastModified"") values (gen_id(GEN_STOCKITEM_ID,1), @p0, current_timestamp)", "J15A-SHOP1")
         FBSetProgrammParameter("DBSyncDatum", FBProgramParameterType.DATE, #1/1/1900#, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("INTERVALLDBSYNCTAGE", FBProgramParameterType.DOUBLE, 7, "APPPARAMETER", Nothing)
 
         Using m As New Meldungen()
             AbgleichfensterOeffnen()

@@ -96,9 +96,8 @@ Public Class BestellabgleichTests
         FBSetProgrammParameter("BPAdrNR_Neu_ab", FBProgramParameterType.STRING, "70000", "APPPARAMETER", Nothing)
         FBSetProgrammParameter("DublettenCheckAktiv", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
         FBSetProgrammParameter("PRECHECKOK", FBProgramParameterType.BOOLEAN, True, "APPPARAMETER", Nothing)
-        ' der DBSync ist gelaufen und erst in einer Woche wieder fällig
+        ' der DBSync ist gelaufen (wieder fällig nach dem Abstand, den das Schema vorgibt)
         FBSetProgrammParameter("DBSyncDatum", FBProgramParameterType.DATE, Now, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("INTERVALLDBSYNCTAGE", FBProgramParameterType.DOUBLE, 7, "APPPARAMETER", Nothing)
         FBHashProgrammParameter.Clear()
     End Sub
 

@@ -239,9 +239,8 @@ Public Class FeldzuweisungTests
     End Sub
 
     <Fact>
-    Public Sub Alle_pruefen_nennt_fehlerhafte_Felder_und_Standardansicht_2_Zeilen_laedt_das_Layout()
+    Public Sub Alle_pruefen_nennt_fehlerhafte_Felder()
         ErpAnmelden() : ShopDatenbankOeffnen() : Demodaten()
-        FBSetProgrammParameter("LAYOUT_ARTIKEL_UPLOAD_VORGABE2", FBProgramParameterType.STRING, "Text:Vorgabe@@@Width:333@@@BandVerticalIndex:1@@@BandHorizontalIndex:0", "APPPARAMETER", Nothing)
         Dim s = Oeffnen(Of frmEinstSyncArtikUpload)("frmEinstSyncArtikUpload")
         Try
             FeldlisteAktualisieren(s.cmdFeldListeAktualisieren)
@@ -258,15 +257,39 @@ Public Class FeldzuweisungTests
             s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "Condition"))
             s.txtFeldzuweisung.Text = ""
             s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "RefCode"))
-            Using m As New Meldungen(DialogResult.Yes)
-                s.cmdLoadDefaultLayout.Text = "2 Zeilen"
-                Assert.Contains("Standardansicht (2 Zeilen)", m.ToString())
-            End Using
-            Assert.Equal(333, s.DGVFelder.Columns(6).Width)
-            Assert.Equal(1, s.DGVFelder.Columns(6).BandVerticalIndex)
         Finally
             s.Close()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Standardansicht_2_Zeilen_und_1_Zeile_auf_jeder_Seite_der_Feldzuweisung()
+        ErpAnmelden() : ShopDatenbankOeffnen() : Demodaten()
+        For Each name In {"frmEinstSyncArtikUpload", "frmEinstSyncArtikMarktplatzUpload", "frmEinstSyncAdresseDownload", "frmEinstSyncVorgang", "frmEinstSyncVorgangposition"}
+            Dim s As Object = Oeffnen(Of Form)(name)
+            Try
+                Dim raster = CType(s.Controls.Find("DGVFelder", True)(0), LightGrid)
+                Dim layout = s.Controls.Find("cmdLoadDefaultLayout", True)(0)
+                FeldlisteAktualisieren(s.Controls.Find("cmdFeldListeAktualisieren", True)(0))
+                s.DGVTabellenfelderClick(New LightGrid.CellClickEventArgs(raster.Rows(0).Cells(1)))
+                Dim vorgabe = raster.Columns(6)
+                ' „2 Zeilen“: Feldzuweisung und Vorgabe in einem Band übereinander
+                Using m As New Meldungen(DialogResult.Yes)
+                    layout.Text = "2 Zeilen"
+                    Assert.Contains("Standardansicht (2 Zeilen)", m.ToString())
+                End Using
+                Assert.True(vorgabe.Width = 500 AndAlso vorgabe.BandHorizontalIndex = 1, name)
+                Assert.Equal(vorgabe.BandVerticalIndex, raster.Columns(5).BandVerticalIndex)
+                Using m As New Meldungen(DialogResult.Yes)
+                    layout.Text = "1 Zeile"
+                    Assert.Contains("Standardansicht (1 Zeile)", m.ToString())
+                End Using
+                Assert.True(vorgabe.Width = 300 AndAlso vorgabe.BandHorizontalIndex = 0 AndAlso vorgabe.BandVerticalIndex = 6, name)
+                Assert.False(raster.Columns(13).Visible)
+            Finally
+                s.Close()
+            End Try
+        Next
     End Sub
 
     <Fact>

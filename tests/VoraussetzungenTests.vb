@@ -23,21 +23,18 @@ Public Class VoraussetzungenTests
         ' Pflichtfelder der Feldzuweisung (z. B. ASCF_LAGERBESTAND aus dem Datenbank-Update) trägt
         ' der Anwender auf den Seiten der Feldzuweisung ein: hier ihre Vorgabe, sonst 0.
         FBExecuteSQLNonQuery("update FELDZUWEISUNGEN set FELDZUWEISUNG=coalesce(nullif(VORGABE,''),'0') where upper(PFLICHT)='TRUE' and coalesce(FELDZUWEISUNG,'')='';", Nothing)
-        For Each ziel In {"ADRESSE", "ANSCHRIFT_RE", "ANSCHRIFT_LI", "ANSPRECHPARTNER_RE", "ANSPRECHPARTNER_LI", "ARTIKEL"}
-            Dim feld = If(ziel = "ARTIKEL", "ASCF_MANUFACTURER", "VP_TEST")
-            Using zaehlen As New FbCommand("select count(*) from FELDZUWEISUNGEN where FELDNAME=@f and ZIELTABELLE=@z", FB_Tabellen)
-                zaehlen.Parameters.AddWithValue("@f", feld)
+        For Each ziel In {"ADRESSE", "ANSCHRIFT_RE", "ANSCHRIFT_LI", "ANSPRECHPARTNER_RE", "ANSPRECHPARTNER_LI"}
+            Using zaehlen As New FbCommand("select count(*) from FELDZUWEISUNGEN where FELDNAME='VP_TEST' and ZIELTABELLE=@z", FB_Tabellen)
                 zaehlen.Parameters.AddWithValue("@z", ziel)
                 If CInt(zaehlen.ExecuteScalar()) > 0 Then Continue For
             End Using
-            Using neu As New FbCommand("insert into FELDZUWEISUNGEN (FELDNAME, ZIELTABELLE, FELDZUWEISUNG, UPORDOWN, INAKTIV, PFLICHT, FELDNOUPDATE) values (@f, @z, @w, @r, 'False', 'False', 'False')", FB_Tabellen)
-                neu.Parameters.AddWithValue("@f", feld)
+            Using neu As New FbCommand("insert into FELDZUWEISUNGEN (FELDNAME, ZIELTABELLE, FELDZUWEISUNG, UPORDOWN, INAKTIV, PFLICHT, FELDNOUPDATE) values ('VP_TEST', @z, 'ADDRESS.LASTNAME', 'DOWN', 'False', 'False', 'False')", FB_Tabellen)
                 neu.Parameters.AddWithValue("@z", ziel)
-                neu.Parameters.AddWithValue("@w", If(ziel = "ARTIKEL", "ARTIKEL.HstAdrNr", "ADDRESS.LASTNAME"))
-                neu.Parameters.AddWithValue("@r", If(ziel = "ARTIKEL", "UP", "DOWN"))
                 neu.ExecuteNonQuery()
             End Using
         Next
+        ' Herstellername: die Formel der Zeile ASCF_MANUFACTURER auf der Seite „Artikel Upload“
+        FBExecuteSQLNonQuery("update FELDZUWEISUNGEN set FELDZUWEISUNG='ARTIKEL.HstAdrNr', USEDIDENTIFIERS='ARTIKEL.HstAdrNr' where FELDNAME='ASCF_MANUFACTURER';", Nothing)
     End Sub
 
     ''' <summary>Wie der Menüpunkt: das Formular zeigen, dann „Prüfen“ (wartet, bis der
