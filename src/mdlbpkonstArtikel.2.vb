@@ -59,16 +59,12 @@ Partial Module mdlbpkonstArtikel
 
         BPSelFeldArtikelLaden()
 
-        ' Freigeschaltete Variantenausprägungen: so viele Felder VgbAusPVar1..10 hat der Artikel.
-        BPAnzahl_freigeschalteter_Artikelvarianten = 0
-        For i As Integer = 1 To 10
-            Try
-                If BPArtikel.Fields("VgbAusPVar" & i.ToString) Is Nothing Then Exit For
-                BPAnzahl_freigeschalteter_Artikelvarianten = i
-            Catch ex As Exception
-                Exit For
-            End Try
-        Next
+        ' Freigeschaltete Variantenausprägungen (Felder VgbAusPVar1..10) und Preisgruppen (Vk1..30,
+        ' so weit die Voraussetzungsprüfung sucht), Artikelbilder und Artikelbezeichnungen.
+        BPAnzahl_freigeschalteter_Artikelvarianten = BPArtikel_Feldanzahl("VgbAusPVar", 10)
+        BPAnzahl_freigeschalteter_Preise = BPArtikel_Feldanzahl("Vk", 30)
+        BPAnzahl_freigeschalteter_Artikelbilder = BPAnzahl_Artikelbilder()
+        BPAnzahl_freigeschalteter_Artikelbezeichnungen = BPAnzahl_Artikelbezeichnungen()
 
         Try
             BPSpecialObjectsoAppObject = BPapp.GetSpecialObject(BpNT.SpecialObjects.soAppObject)
@@ -138,6 +134,20 @@ Partial Module mdlbpkonstArtikel
         End If
         'Ende Initialisierung Artikel FTP
         Return True
+    End Function
+
+    ''' <summary>So viele Felder Praefix1, Praefix2, ... (höchstens Bis) hat die Tabelle Artikel, ohne Lücke.</summary>
+    Private Function BPArtikel_Feldanzahl(ByVal Praefix As String, ByVal Bis As Integer) As Integer
+        Dim Anzahl As Integer = 0
+        For i As Integer = 1 To Bis
+            Try
+                If BPArtikel.Fields(Praefix & i.ToString) Is Nothing Then Exit For
+                Anzahl = i
+            Catch ex As Exception
+                Exit For
+            End Try
+        Next
+        Return Anzahl
     End Function
 
     Function BPAnzahl_Artikelbilder() As Integer

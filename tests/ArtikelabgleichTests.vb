@@ -31,7 +31,7 @@ Public Class ArtikelabgleichTests
     ''' <summary>Einen Artikel im büro+ anlegen, wie ihn der Anwender dort erfasst.</summary>
     Private Shared Sub ErpArtikel(artnr As String, bez As String, Optional hersteller As String = "", Optional warengruppe As String = "",
                                   Optional hauptartikel As String = "", Optional variante As Boolean = False, Optional bild As Byte() = Nothing,
-                                  Optional menge As Double = 0)
+                                  Optional menge As Double = 0, Optional bild2 As Byte() = Nothing)
         If BPArtikel.IsRanged Then BPArtikel.CancelRange()
         BPArtikel.Indices("Nr").Select()
         BPArtikel.SetKey()
@@ -49,6 +49,7 @@ Public Class ArtikelabgleichTests
         BPArtikel.Fields("ArtNrAMV").AsString = hauptartikel
         BPArtikel.Fields("VariantenKz").AsBoolean = variante
         If bild IsNot Nothing Then BPArtikel.Fields("Bild").Value = bild
+        If bild2 IsNot Nothing Then BPArtikel.Fields("Bild2").Value = bild2
         BPArtikel.Post()
     End Sub
 
@@ -149,6 +150,7 @@ Public Class ArtikelabgleichTests
             {"StockItem.ASCF_VAR_AUSPRAEGUNG1", "'Farbe'"},
             {"StockItem.ASCF_VAR_VARIANTE1", "ARTIKEL.ArtAusPVarBez1"},
             {"StockItem.ASCF_BILD1", "ARTIKEL.Bild+ARTIKEL.ArtNr+""-1"""},
+            {"StockItem.ASCF_BILD2", "ARTIKEL.Bild2+ARTIKEL.ArtNr+""-2"""},
             {"StockItemDetail.CurrencyCode", "'EUR'"}})
 
         Return bilderordner
@@ -208,7 +210,7 @@ Public Class ArtikelabgleichTests
         End If
         FBSetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, Now.AddSeconds(-2), "APPPARAMETER", Nothing)
         ErpArtikel("J15A-A1", "Tasse blau", hersteller:="J15AH", warengruppe:="GESCHIRR", menge:=12)
-        ErpArtikel("J15A-A2", "Teller mit Bild", bild:=JpegBild(), menge:=3)
+        ErpArtikel("J15A-A2", "Teller mit zwei Bildern", bild:=JpegBild(), menge:=3, bild2:=JpegBild())
         ErpArtikel("J15A-V", "T-Shirt", variante:=True)
         ErpArtikel("J15A-V-R", "T-Shirt rot", hauptartikel:="J15A-V", menge:=4)
         BPArtikel.Edit() : BPArtikel.Fields("ArtAusPVarBez1").AsString = "rot" : BPArtikel.Post()
@@ -253,6 +255,9 @@ Public Class ArtikelabgleichTests
             End Using
             Assert.Equal("Pictures\j15a-a2-1.jpg", ShopWert("select ""Pic1RelPath"" from ""StockItem"" where ""ID""=@p0", id2))
             Assert.True(File.Exists(Path.Combine(bilderordner, "pictures", "j15a-a2-1.jpg")))
+            ' das zweite Bild (so viele Bildfelder meldet das ERP) ebenso
+            Assert.Equal(2, CInt(ShopWert("select count(*) from ""StockItemImagesMapping"" where ""StockItemDBID""=@p0", id2)))
+            Assert.True(File.Exists(Path.Combine(bilderordner, "pictures", "j15a-a2-2.jpg")))
             ' Variante am Hauptartikel
             Dim idV = CInt(ShopWert("select ""ID"" from ""StockItem"" where ""RefCode""='J15A-V'"))
             Assert.Equal(idV, CInt(ShopWert("select ""ParentStockItemDBID"" from ""StockItem"" where ""RefCode""='J15A-V-R'")))

@@ -53,6 +53,30 @@ Public Class VoraussetzungenTests
     End Function
 
     <Fact>
+    Public Sub Preisgruppen_des_ERP_gelten_eine_fehlende_wird_gemeldet()
+        Einrichten()
+        ' Feldliste der Seite „Artikel Upload“, dann eine Formel mit einem Verkaufspreis des ERP
+        Assert.True(Feldzuweisungsliste_AS_aktualisieren(New List(Of String) From {"StockItem"}, "ARTIKELUPLOAD", ""))
+        Dim vorher = FBGetOneStringValue("select Feldzuweisung from Feldzuweisungen where Feldname='Brand' and Zieltabelle='StockItem';", "", Nothing)
+        Dim freischaltung As String = ""
+        Try
+            FBExecuteSQLNonQuery("update FELDZUWEISUNGEN set FELDZUWEISUNG='ARTIKEL.Bez1+"" ab ""+ARTIKEL.Vk1' where FELDNAME='Brand' and ZIELTABELLE='StockItem';", Nothing)
+            Dim ereignisse = Pruefen(freischaltung)
+            Assert.True(freischaltung = "alles in Ordnung", String.Join(vbLf, ereignisse))
+            ' Vk4 hat das ERP nicht (Vk1 bis Vk3)
+            FBExecuteSQLNonQuery("update FELDZUWEISUNGEN set FELDZUWEISUNG='ARTIKEL.Bez1+"" ab ""+ARTIKEL.Vk4' where FELDNAME='Brand' and ZIELTABELLE='StockItem';", Nothing)
+            ereignisse = Pruefen(freischaltung)
+            Assert.Equal("KEINE FREISCHALTUNG", freischaltung)
+            Assert.Contains(ereignisse, Function(e) e.StartsWith("Es gibt eine Feldzuweisung für VK Preis Nummer: 4 (Brand)"))
+        Finally
+            Using cmd As New FbCommand("update FELDZUWEISUNGEN set FELDZUWEISUNG=@f where FELDNAME='Brand' and ZIELTABELLE='StockItem'", FB_Tabellen)
+                cmd.Parameters.AddWithValue("@f", vorher)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Voraussetzungen_pruefen_gibt_frei_und_sperrt_bei_fehlendem_ERP_Feld()
         Einrichten()
         FBSetProgrammParameter("DBSYNCDATUM", FBProgramParameterType.DATE, Today, "APPPARAMETER", Nothing)
