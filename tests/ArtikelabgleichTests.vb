@@ -209,7 +209,7 @@ Public Class ArtikelabgleichTests
             BPAdressen.Post()
         End If
         FBSetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, Now.AddSeconds(-2), "APPPARAMETER", Nothing)
-        ErpArtikel("J15A-A1", "Tasse blau", hersteller:="J15AH", warengruppe:="GESCHIRR", menge:=12)
+        ErpArtikel("J15A-A1", "Tasse blau, spülmaschinenfest", hersteller:="J15AH", warengruppe:="GESCHIRR", menge:=12)
         ErpArtikel("J15A-A2", "Teller mit zwei Bildern", bild:=JpegBild(), menge:=3, bild2:=JpegBild())
         ErpArtikel("J15A-V", "T-Shirt", variante:=True)
         ErpArtikel("J15A-V-R", "T-Shirt rot", hauptartikel:="J15A-V", menge:=4)
@@ -231,7 +231,7 @@ Public Class ArtikelabgleichTests
 
             ' StockItem über die Formeln, Hersteller und Warengruppe angelegt, Bestand je Lager
             Dim id1 = CInt(ShopWert("select ""ID"" from ""StockItem"" where ""RefCode""='J15A-A1'"))
-            Assert.Equal("Tasse blau", ShopWert("select ""Brand"" from ""StockItem"" where ""ID""=@p0", id1))
+            Assert.Equal("Tasse blau, spülmaschinenfest", ShopWert("select ""Brand"" from ""StockItem"" where ""ID""=@p0", id1))
             Assert.Equal(ShopWert("select ""ID"" from ""Manufacturer"" where ""Name""='J15A-HERSTELLER'"), ShopWert("select ""ManufacturerDBID"" from ""StockItem"" where ""ID""=@p0", id1))
             Assert.Equal(ShopWert("select ""ID"" from ""CommodityGroup"" where ""Groupname""='GESCHIRR'"), ShopWert("select ""GroupDBID"" from ""StockItem"" where ""ID""=@p0", id1))
             Assert.Equal(12, CInt(ShopWert("select ""Stock"" from ""StockItemStockMapping"" where ""StockItemDBID""=@p0 and ""StockLocationDBID""=5", id1)))

@@ -291,7 +291,7 @@ Public Class BestellabgleichTests
         Next
 
         ' neuer Kunde mit zwei Positionen
-        Dim neu = ShopBestellung("Neukunde Anna", "Lindenweg 1", "10115", "Berlin", "anna@example.org", "J15B-A1", 2, 10.0, "J15B-A2", 1, 5.5)
+        Dim neu = ShopBestellung("Neukundin Anna Müller", "Lindenweg 1", "10115", "Berlin", "anna@example.org", "J15B-A1", 2, 10.0, "J15B-A2", 1, 5.5)
         ' Express: bekommt den Sonderartikel
         Dim express = ShopBestellung("Eilig Emil", "Bahnhofstr. 9", "20095", "Hamburg", "emil@example.org", "J15B-A1", 1, 10.0)
         Shop("update ""apOrders"" set ""ShippingTypeUsed""='Express' where ""ID""=@p0", express)
@@ -324,6 +324,7 @@ Public Class BestellabgleichTests
             Assert.Equal("anna@example.org", BPAnsprechpartner.Fields("EMail1").AsString)
             Assert.True(ErpFinden(BPAnschriften, "AdrNrAnsNr", "AdrNr", annaNr), text)
             Assert.Equal("Lindenweg 1", BPAnschriften.Fields("Str").AsString)
+            Assert.Equal("Neukundin Anna Müller", BPAnschriften.Fields("Na1").AsString)
             Assert.True(ErpFinden(BPKontenplan, "Nr", "KtoNr", annaNr), text)
             ' Vorgänge mit ihren Positionen; Positionen und Sonderartikel in BRARENO verknüpft
             Assert.True(ErpFinden(BPVorgang, "AucWebId", "AucWebId", "ASCF:" & neu), text)
