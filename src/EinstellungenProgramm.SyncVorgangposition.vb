@@ -307,6 +307,8 @@ Public Class frmEinstSyncVorgangposition
         Dim PBcommand As FirebirdSql.Data.FirebirdClient.FbCommand
         Dim strSQL As String = ""
 
+        If lblID.Text = "" Or lblID.Text = "ID" Then Exit Sub
+
         strSQL = "Update Feldzuweisungen set "
         strSQL += " Feldzuweisung=@Feldzuweisung,FeldNoUpdate=@FeldNoUpdate,HTML=@HTML,HTML_SCHRIFTART=@HTML_SCHRIFTART,INAKTIV=@INAKTIV "
         strSQL += " where id=@id;"

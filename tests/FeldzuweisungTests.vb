@@ -266,12 +266,11 @@ Public Class FeldzuweisungTests
     Public Sub Standardansicht_2_Zeilen_und_1_Zeile_auf_jeder_Seite_der_Feldzuweisung()
         ErpAnmelden() : ShopDatenbankOeffnen() : Demodaten()
         For Each name In {"frmEinstSyncArtikUpload", "frmEinstSyncArtikMarktplatzUpload", "frmEinstSyncAdresseDownload", "frmEinstSyncVorgang", "frmEinstSyncVorgangposition"}
-            Dim s As Object = Oeffnen(Of Form)(name)
+            Dim s = Oeffnen(Of Form)(name)
             Try
                 Dim raster = CType(s.Controls.Find("DGVFelder", True)(0), LightGrid)
                 Dim layout = s.Controls.Find("cmdLoadDefaultLayout", True)(0)
                 FeldlisteAktualisieren(s.Controls.Find("cmdFeldListeAktualisieren", True)(0))
-                s.DGVTabellenfelderClick(New LightGrid.CellClickEventArgs(raster.Rows(0).Cells(1)))
                 Dim vorgabe = raster.Columns(6)
                 ' „2 Zeilen“: Feldzuweisung und Vorgabe in einem Band übereinander
                 Using m As New Meldungen(DialogResult.Yes)
