@@ -71,7 +71,7 @@ Module mdlBPKonstVorgang
             Using Kommando As New FbCommand(SQL, FB_CON_byzo)
                 Kommando.Parameters.AddWithValue("@ID", TransactionsID)
                 Using Adapter As New FbDataAdapter(Kommando)
-                    Adapter.Fill(Tabelle)
+                    FBMitExecuteSperre(Function() Adapter.Fill(Tabelle))
                 End Using
             End Using
         Catch ex As Exception

@@ -123,6 +123,25 @@ Module mdlBP_LL_Felder
     End Sub
 
     ''' <summary>
+    ''' Führt eine Abfrage auf einer der gemeinsamen Verbindungen aus wie die Hilfsfunktionen von
+    ''' mdlFBDatenbank: wartet höchstens 500 × 10 ms, bis FB_EXECUTE frei ist, setzt es während der
+    ''' Abfrage und gibt es danach (auch nach einem Fehler) wieder frei.
+    ''' </summary>
+    Public Function FBMitExecuteSperre(Of T)(ByVal Abfrage As Func(Of T)) As T
+        Dim Warten As Integer = 0
+        While FB_EXECUTE And Warten < 500
+            Threading.Thread.Sleep(10)
+            Warten += 1
+        End While
+        FB_EXECUTE = True
+        Try
+            Return Abfrage()
+        Finally
+            FB_EXECUTE = False
+        End Try
+    End Function
+
+    ''' <summary>
     ''' Legt die büro+ Felder, die die Feldzuweisungen benutzen (USEDIDENTIFIERS mit Punkt), als
     ''' LL19.LL Felder mit Leerwert an; LL_GetVariables_From_BP füllt sie beim Einlesen. Feldname
     ''' "ALLEFELDER" nimmt alle Zuweisungen, sonst die zu diesem Zielfeld. Derselbe Feldname wird
@@ -145,7 +164,7 @@ Module mdlBP_LL_Felder
             Using Kommando As New FbCommand(SQL, FB_Tabellen)
                 Kommando.Parameters.AddWithValue("@Feldname", Feldname)
                 Using Adapter As New FbDataAdapter(Kommando)
-                    Adapter.Fill(Tabelle)
+                    FBMitExecuteSperre(Function() Adapter.Fill(Tabelle))
                 End Using
             End Using
         Catch ex As Exception
@@ -200,7 +219,7 @@ Module mdlBP_LL_Felder
                 Kommando = New FbCommand("Select ID from Feldzuweisungen where upper(Feldname)=@Feldname and Zieltabelle=@Zieltabelle;", FB_Tabellen)
                 Kommando.Parameters.AddWithValue("@Feldname", Feld.Name.ToUpper)
                 Kommando.Parameters.AddWithValue("@Zieltabelle", Zieltabelle)
-                ID = LongNotDBnull(Kommando.ExecuteScalar(), 0)
+                ID = LongNotDBnull(FBMitExecuteSperre(Function() Kommando.ExecuteScalar()), 0)
                 Kommando.Dispose()
                 If ID = 0 Then
                     Kommando = New FbCommand("Insert into FELDZUWEISUNGEN (Feldname, Feldtyp, Feldbeschreibung, Quelltabelle, Zieltabelle, Feldlaenge, Feldzuweisung, " &
@@ -224,7 +243,7 @@ Module mdlBP_LL_Felder
             Kommando = New FbCommand("Select ID, Feldname from Feldzuweisungen where Zieltabelle=@Zieltabelle and Invisible=0;", FB_Tabellen)
             Kommando.Parameters.AddWithValue("@Zieltabelle", Zieltabelle)
             Using Adapter As New FbDataAdapter(Kommando)
-                Adapter.Fill(Vorhanden)
+                FBMitExecuteSperre(Function() Adapter.Fill(Vorhanden))
             End Using
             Kommando.Dispose()
             For Each Zeile As DataRow In Vorhanden.Rows

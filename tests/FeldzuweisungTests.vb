@@ -292,6 +292,22 @@ Public Class FeldzuweisungTests
     End Sub
 
     <Fact>
+    Public Sub Formelfelder_und_ERP_Feldliste_warten_auf_die_laufende_Abfrage_eines_anderen_Ablaufs()
+        ErpAnmelden()
+        For Each zugriff As Action In {Sub() LL_Define_Fields("ALLEFELDER", True),
+                                       Sub() Feldzuweisungsliste_BP_aktualisieren(New List(Of String) From {"VORGANG"}, "")}
+            ' ein anderer Ablauf (z. B. der Bestellabgleich) hat gerade eine Abfrage auf der Verbindung
+            FB_EXECUTE = True
+            Dim t = Threading.Tasks.Task.Run(zugriff)
+            Threading.Thread.Sleep(500)
+            Assert.False(t.IsCompleted)
+            FB_EXECUTE = False
+            Assert.True(t.Wait(10000))
+            Assert.False(FB_EXECUTE)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Artikel_Upload_zeigt_Steuerklassen_und_Kategoriebaum_des_Shops()
         ErpAnmelden() : ShopDatenbankOeffnen() : Demodaten()
         Shop("update or insert into ""TaxClasses"" (""ID"",""VatPercent"") values (9131,19) matching (""ID"")")
