@@ -34,7 +34,18 @@ Public Class VoraussetzungenTests
             End Using
         Next
         ' Herstellername: die Formel der Zeile ASCF_MANUFACTURER auf der Seite „Artikel Upload“
-        FBExecuteSQLNonQuery("update FELDZUWEISUNGEN set FELDZUWEISUNG='ARTIKEL.HstAdrNr', USEDIDENTIFIERS='ARTIKEL.HstAdrNr' where FELDNAME='ASCF_MANUFACTURER';", Nothing)
+        ArtikelUploadFormel("ASCF_MANUFACTURER", "ARTIKEL.HstAdrNr")
+    End Sub
+
+    ''' <summary>Eine Formel auf der Seite „Artikel Upload“ speichern, wie die Seite es tut
+    ''' (Formel und ihre benutzten Bezeichner).</summary>
+    Private Shared Sub ArtikelUploadFormel(feldname As String, formel As String)
+        Using cmd As New FbCommand("update FELDZUWEISUNGEN set FELDZUWEISUNG=@f, USEDIDENTIFIERS=@u where FELDNAME=@n and ZIELTABELLE='StockItem'", FB_Tabellen)
+            cmd.Parameters.AddWithValue("@f", formel)
+            cmd.Parameters.AddWithValue("@u", LL19.LL_Get_UsedIdentifierslist(formel))
+            cmd.Parameters.AddWithValue("@n", feldname)
+            cmd.ExecuteNonQuery()
+        End Using
     End Sub
 
     ''' <summary>Wie der Menüpunkt: das Formular zeigen, dann „Prüfen“ (wartet, bis der
@@ -60,19 +71,16 @@ Public Class VoraussetzungenTests
         Dim vorher = FBGetOneStringValue("select Feldzuweisung from Feldzuweisungen where Feldname='Brand' and Zieltabelle='StockItem';", "", Nothing)
         Dim freischaltung As String = ""
         Try
-            FBExecuteSQLNonQuery("update FELDZUWEISUNGEN set FELDZUWEISUNG='ARTIKEL.Bez1+"" ab ""+ARTIKEL.Vk1' where FELDNAME='Brand' and ZIELTABELLE='StockItem';", Nothing)
+            ArtikelUploadFormel("Brand", "ARTIKEL.Bez1+"" ab ""+ARTIKEL.Vk1")
             Dim ereignisse = Pruefen(freischaltung)
             Assert.True(freischaltung = "alles in Ordnung", String.Join(vbLf, ereignisse))
             ' Vk4 hat das ERP nicht (Vk1 bis Vk3)
-            FBExecuteSQLNonQuery("update FELDZUWEISUNGEN set FELDZUWEISUNG='ARTIKEL.Bez1+"" ab ""+ARTIKEL.Vk4' where FELDNAME='Brand' and ZIELTABELLE='StockItem';", Nothing)
+            ArtikelUploadFormel("Brand", "ARTIKEL.Bez1+"" ab ""+ARTIKEL.Vk4")
             ereignisse = Pruefen(freischaltung)
             Assert.Equal("KEINE FREISCHALTUNG", freischaltung)
             Assert.Contains(ereignisse, Function(e) e.StartsWith("Es gibt eine Feldzuweisung für VK Preis Nummer: 4 (Brand)"))
         Finally
-            Using cmd As New FbCommand("update FELDZUWEISUNGEN set FELDZUWEISUNG=@f where FELDNAME='Brand' and ZIELTABELLE='StockItem'", FB_Tabellen)
-                cmd.Parameters.AddWithValue("@f", vorher)
-                cmd.ExecuteNonQuery()
-            End Using
+            ArtikelUploadFormel("Brand", vorher)
         End Try
     End Sub
 
