@@ -143,9 +143,11 @@ Module mdlBP_LL_Felder
 
     ''' <summary>
     ''' Legt die büro+ Felder, die die Feldzuweisungen benutzen (USEDIDENTIFIERS mit Punkt), als
-    ''' LL19.LL Felder mit Leerwert an; LL_GetVariables_From_BP füllt sie beim Einlesen. Feldname
-    ''' "ALLEFELDER" nimmt alle Zuweisungen, sonst die zu diesem Zielfeld. Derselbe Feldname wird
-    ''' nur neu aufgebaut, wenn Neu gesetzt ist.
+    ''' LL19.LL Felder mit Leerwert an; LL_GetVariables_From_BP füllt sie beim Einlesen. Ein Feld,
+    ''' das die büro+ Tabelle nicht hat, wird nicht angelegt (die Formel meldet es als unbekannt);
+    ''' Bezeichner anderer Tabellen (Shop) bekommen Leertext. Feldname "ALLEFELDER" nimmt alle
+    ''' Zuweisungen, sonst die zu diesem Zielfeld. Derselbe Feldname wird nur neu aufgebaut, wenn
+    ''' Neu gesetzt ist.
     ''' </summary>
     Public Sub LL_Define_Fields(ByVal Feldname As String, ByVal Neu As Boolean)
         Dim SQL As String
@@ -182,7 +184,8 @@ Module mdlBP_LL_Felder
                     BPDataSet = BPDataSet_zu_Tabellenname(Left(Bezeichner, InStr(Bezeichner, ".") - 1))
                     If Not IsNothing(BPDataSet) Then Wert = LL_Leerwert(BPDataSet.Fields(Mid(Bezeichner, InStr(Bezeichner, ".") + 1)).FieldType)
                 Catch ex As Exception
-                    ' Unbekanntes Feld: Leertext
+                    ' Feld, das die büro+ Tabelle nicht hat: nicht anlegen, die Formel meldet es
+                    Continue For
                 End Try
                 LL19.LL.Fields.Add(Bezeichner, Wert)
             Next

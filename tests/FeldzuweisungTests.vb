@@ -263,6 +263,28 @@ Public Class FeldzuweisungTests
     End Sub
 
     <Fact>
+    Public Sub Gespeicherte_Formel_mit_einem_Feld_das_das_ERP_nicht_hat_wird_beim_erneuten_Auswaehlen_und_von_Alle_pruefen_gemeldet()
+        ErpAnmelden() : ShopDatenbankOeffnen() : Demodaten()
+        Dim s = Oeffnen(Of frmEinstSyncArtikUpload)("frmEinstSyncArtikUpload")
+        Try
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "ASCF_WARENGRUPPE2"))
+            s.txtFeldzuweisung.Text = "ARTIKEL.WARENGRUPPE_GIBTS_NICHT"
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "ASCF_WARENGRUPPE3"))
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "ASCF_WARENGRUPPE2"))
+            Assert.StartsWith("FEHLER:", s.lblVorschau.Text)
+            Using m As New Meldungen()
+                s.cmdCheckAllForErrors.PerformClick()
+                Assert.Contains("ASCF_WARENGRUPPE2", m.ToString())
+            End Using
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "ASCF_WARENGRUPPE2"))
+            s.txtFeldzuweisung.Text = ""
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "ASCF_WARENGRUPPE3"))
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Standardansicht_2_Zeilen_und_1_Zeile_auf_jeder_Seite_der_Feldzuweisung()
         ErpAnmelden() : ShopDatenbankOeffnen() : Demodaten()
         For Each name In {"frmEinstSyncArtikUpload", "frmEinstSyncArtikMarktplatzUpload", "frmEinstSyncAdresseDownload", "frmEinstSyncVorgang", "frmEinstSyncVorgangposition"}
