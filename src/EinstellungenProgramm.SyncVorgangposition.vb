@@ -28,8 +28,8 @@ Public Class frmEinstSyncVorgangposition
         LayoutverkaufKopf = LightGrid_SaveColumnLayoutOrder(DGVFelder)
         'In der Datenbank abspeichern
         FBSetProgrammParameter("LAYOUT_VORGANG", FBProgramParameterType.STRING, LayoutverkaufKopf, "APPPARAMETER", Nothing)
-        ' Stored upper-cased and put back into the combo on Shown.
-        FBSetProgrammParameter("ASVORSCHAUDEMOORDERPOSNR", FBProgramParameterType.STRING, ComboASVorschauDemoOrderNr.Text.ToUpper(), "APPPARAMETER", Nothing)
+        ' Stored as typed and put back into the combo on Shown.
+        FBSetProgrammParameter("ASVORSCHAUDEMOORDERPOSNR", FBProgramParameterType.STRING, ComboASVorschauDemoOrderNr.Text, "APPPARAMETER", Nothing)
         ' Saves the field still open in the editor. Otherwise a save happens only on a row change
         ' or when a checkbox loses focus.
         FeldzuweisungSpeichern()
@@ -301,7 +301,7 @@ Public Class frmEinstSyncVorgangposition
 
     ''' <summary>
     ''' Writes only the assignment and four flags, with booleans stored as "True"/"False" text.
-    ''' lblID must hold a numeric ID, or CInt throws.
+    ''' lblID must hold a numeric ID; when no field is loaded nothing is saved.
     ''' </summary>
     Public Sub FeldzuweisungSpeichern()
         Dim PBcommand As FirebirdSql.Data.FirebirdClient.FbCommand
@@ -323,6 +323,7 @@ Public Class frmEinstSyncVorgangposition
 
         If FBExecuteQueryWithParameter(PBcommand).Result = False Then
             PBcommand.Dispose()
+            Exit Sub
         End If
         PBcommand.Dispose()
 
@@ -648,7 +649,7 @@ Public Class frmEinstSyncVorgangposition
     End Sub
     ''' <summary>
     ''' Loads the demo order picked in the combo into the List &amp; Label variables. Example:
-    ''' "1001,SKU7, Name" drops everything after the last comma, giving OrderNr "1001" and Sku
+    ''' "1001,SKU7, Name" drops everything after the second comma, giving OrderNr "1001" and Sku
     ''' "SKU7".
     ''' </summary>
     Public Sub ComboASVorschauDemoNr_Textchange()
@@ -670,9 +671,9 @@ Public Class frmEinstSyncVorgangposition
             Exit Sub
         End If
         Try
-            ' With no comma, Left gets -1 and throws; the Catch keeps the text, and the next check
-            ' exits.
-            str1 = Microsoft.VisualBasic.Left(str1, InStrRev(str1, ",") - 1)
+            ' With fewer than two commas, Left gets -1 and throws; the Catch keeps the text. With no
+            ' comma at all the next check exits.
+            str1 = Microsoft.VisualBasic.Left(str1, InStr(InStr(str1, ",") + 1, str1, ",") - 1)
         Catch ex As Exception
 
         End Try
