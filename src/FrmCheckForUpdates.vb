@@ -136,7 +136,7 @@ Public Class FrmCheckforUpdates
             ' the marker is "V:1535", and the text above it is what is new.
             If InStr(sChange, "V:" & Updatecheck.CurrentFullVersion.ToString) > 0 Then
                 If Updatecheck.CheckforBeta = False Then sChange = Strings.Left(sChange, InStr(sChange, "V:" & Updatecheck.CurrentFullVersion.ToString) - 1)
-                sChange = "Eine neue Programmversion wurde gefunden." & vbCrLf & "--------------------------------------" & vbCrLf & sChange
+                If bNewversion = True Or bOk = True Then sChange = "Eine neue Programmversion wurde gefunden." & vbCrLf & "--------------------------------------" & vbCrLf & sChange
                 Try
                     ' If the marker was already cut off above, InStr returns 0 and Left gets a
                     ' negative length, which throws. The empty Catch then keeps the text
@@ -178,7 +178,7 @@ Ende:
             ' The multiline TextBox breaks lines only on CRLF, so bare LF line ends are converted.
             sChange = sChange.Replace(vbLf, vbCrLf)
         End If
-        txtChange.Text = sChange
+        If txtChange.Text.Length = 0 Then txtChange.Text = sChange
         ShowInTaskbar = True
         WindowState = FormWindowState.Normal
         Me.Show()
