@@ -89,6 +89,7 @@ Public Class FrmDownload
                             Meldung = Meldung & "Zieldatei: " & lblZieldatei.Text.Trim & vbCrLf
                             Protokoll.WriteErrorEntry(Meldung)
                         End If
+                        e.Cancel = True
                     End If
 
                     GoTo Downloadende
@@ -96,6 +97,7 @@ Public Class FrmDownload
                 Case "FTP"
 
                     www = WebRequest.Create(lblQuelldatei.Text.Trim())
+                    If Len(lblBenutzername.Text.Trim) > 0 Then www.Credentials = New NetworkCredential(lblBenutzername.Text, lblKennwort.Text)
 
                     www.Timeout = 30000
 
@@ -127,7 +129,8 @@ Public Class FrmDownload
 
                     Try
                         www = WebRequest.Create(lblQuelldatei.Text.Trim())
-                        www.UsePassive = True
+                        If Len(lblBenutzername.Text.Trim) > 0 Then www.Credentials = New NetworkCredential(lblBenutzername.Text, lblKennwort.Text)
+                        www.UsePassive = False
                         www.Timeout = 30000
                         Y = www.GetResponse()
                     Catch ex3 As Exception
@@ -277,7 +280,7 @@ Downloadfortsetzen:
             Bytes_übertragen = Bytes_übertragen + 1
 
             If Bytes_übertragen >= 10 Then
-                KBs = 20480 / (tmpSW.ElapsedMilliseconds / 1000)
+                KBs = 40960 / (tmpSW.ElapsedMilliseconds / 1000)
                 tmpSW.Reset()
                 Bytes_übertragen = 0
             End If
@@ -520,6 +523,7 @@ Downloadende:
                                     Try
                                         txtcontainer = New FileStream(lblZieldatei.Text.Trim, FileMode.Open, FileAccess.Read)
                                         PBIstBilddatei.Image = Image.FromStream(txtcontainer)
+                                        PBIstBilddatei.Image.Dispose()
                                         PBIstBilddatei.Image = Nothing
 
                                         'hier gibt es eine OK-Datei
@@ -528,6 +532,7 @@ Downloadende:
                                         DialogResult = DialogResult.OK
                                     Catch ex As Exception
                                         ' geht nicht, es muss ein PDF o.ä. sein.
+                                        If txtcontainer IsNot Nothing Then txtcontainer.Dispose()
                                         Rueckgabewert_im_Klartext = "KEIN BILD"
                                         DialogResult = DialogResult.Ignore
                                         Try
