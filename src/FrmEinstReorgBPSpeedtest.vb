@@ -7,11 +7,23 @@ Imports BpNT
 
 Public Class FrmEinstReorgBPSpeedtest
 
+    ' Ein Schließen während des Tests wird nach dessen Ende nachgeholt.
+    Private bSchliessenNachTest As Boolean = False
+
     ''' <summary>
     ''' Removes any range and the leftover test record; errors are swallowed so closing the form
-    ''' never fails.
+    ''' never fails. While a test runs, closing cancels it and the form closes when the run has
+    ''' ended.
     ''' </summary>
     Private Sub FrmEinstReorgBPSpeedtest_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+
+        'Laufenden Test erst abbrechen, bevor die Artikeltabelle hier benutzt wird
+        If BGWSpeedtest.IsBusy Then
+            BGWSpeedtest.CancelAsync()
+            bSchliessenNachTest = True
+            e.Cancel = True
+            Exit Sub
+        End If
 
         'Range ev. wieder aufheben
         If BPArtikel.IsRanged Then BPArtikel.CancelRange()
@@ -161,7 +173,10 @@ Public Class FrmEinstReorgBPSpeedtest
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         'Wieder Löschen der Testdatensätze
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+        Dim bLoeschFehler As Boolean = False
+        br = 0
         For Each sArtikelnummer As String In listArtikel
+            br += 1
             Try
                 ' The index is selected again for every record before the key search.
                 BPArtikel.Indices("Nr").Select()
@@ -170,6 +185,7 @@ Public Class FrmEinstReorgBPSpeedtest
                 If BPArtikel.GotoKey Then BPArtikel.Delete()
 
             Catch ex As Exception
+                bLoeschFehler = True
             End Try
 
             If (br Mod 100 = 0) Then
@@ -197,7 +213,7 @@ Public Class FrmEinstReorgBPSpeedtest
         BGWProgress.Meldung = Meldung
         worker.ReportProgress(0, BGWProgress)
 
-        Meldung = "BPSpeedtest beendet - Testdaten gelöscht."
+        Meldung = If(bLoeschFehler, "BPSpeedtest beendet - nicht alle Testdaten konnten gelöscht werden.", "BPSpeedtest beendet - Testdaten gelöscht.")
 
         BGWProgress.Art = BGWProgressArt.MELDUNG
         BGWProgress.Meldung = Meldung
@@ -262,6 +278,11 @@ Public Class FrmEinstReorgBPSpeedtest
         PBarFortschritt.Visible = False
         CmdAbbruch.Enabled = False
         Cursor.Current = Cursors.Default
+
+        If bSchliessenNachTest Then
+            bSchliessenNachTest = False
+            Me.Close()
+        End If
 
     End Sub
 
