@@ -249,7 +249,7 @@ Module LL19
 
 
                     'Bis zu einem ungültigen Zeichen immer weitergehen bei einem der Zeichen SPACE = * / + -
-                    If ASpos < IDInhalt.Length Then
+                    If ASpos <= IDInhalt.Length Then
 
                         For z = ASpos To IDInhalt.Length
                             idzeichen = Mid(IDInhalt, z, 1)
@@ -265,7 +265,7 @@ Module LL19
                         Next
                     End If
 
-                    If ASeg <> "" Then
+                    If ASeg <> "" AndAlso (idlocpos = 1 OrElse Not (Char.IsLetterOrDigit(IDInhalt.Chars(idlocpos - 2)) OrElse IDInhalt.Chars(idlocpos - 2) = "_"c)) Then
 
 
                         If ASeg.EndsWith("_RTF") Then  'Bei Beschreibung das Rtf entfernen
