@@ -250,7 +250,7 @@ Module mdlChilkat
             Return False
         End Try
         ChilkatFTP_EXECUTE = False
-        Return True
+        Return success
     End Function
 
     Public Function ChilKatFTP_ExistsDir(Pfadname As String) As Boolean
@@ -459,9 +459,11 @@ Module mdlChilkat
         ' leaves no preview, and the upload continues.
         If FTPStatusAnzeigen And (Sourcefile.ToLower.EndsWith(".jpg") Or Sourcefile.ToLower.EndsWith(".png") Or Sourcefile.ToLower.EndsWith(".gif")) Then
             Try
-                Dim fs As Stream = File.Open(Sourcefile, FileMode.Open)
-                ChilkatFTP_FTPIMGStream = Drawing.Image.FromStream(fs)
-                fs.Close()
+                Using fs As Stream = File.Open(Sourcefile, FileMode.Open)
+                    Using img As Drawing.Image = Drawing.Image.FromStream(fs)
+                        ChilkatFTP_FTPIMGStream = New Drawing.Bitmap(img)
+                    End Using
+                End Using
 
             Catch ex As Exception
 
@@ -485,6 +487,13 @@ Module mdlChilkat
 
         ' Cleared after every upload so the next upload's begin handler cannot show this file's
         ' preview.
+        If Not IsNothing(ChilkatFTP_FTPIMGStream) Then
+            Try
+                If FrmChilkat.PicBoxUpload.Image Is ChilkatFTP_FTPIMGStream Then FrmChilkat.PicBoxUpload.Image = Nothing
+            Catch ex As Exception
+            End Try
+            ChilkatFTP_FTPIMGStream.Dispose()
+        End If
         ChilkatFTP_FTPIMGStream = Nothing
         If Not success Then
             If Not IsNothing(Protokoll) Then
@@ -842,10 +851,13 @@ Module mdlChilkat
 
         Catch myURIEx As UriFormatException
             MsgBox(myURIEx.Message)
+            Return False
         Catch myWebException As WebException
             MsgBox(myWebException.Message)
+            Return False
         Catch ex As Exception
             MsgBox(ex.Message)
+            Return False
         Finally
             If Not IsNothing(myStreamReader) Then
                 myStreamReader.Close()
@@ -870,6 +882,7 @@ Module mdlChilkat
             Dim response As FtpWebResponse = CType(request.GetResponse, FtpWebResponse)
 
             NET_FTPGetTimeDate = response.LastModified
+            response.Close()
             request = Nothing
         Catch ex As Exception
             Meldung = "---Die Uhrzeit der FTP Datei: " & FTPLink & " konnte nicht erkannt werden. " & ex.Message
@@ -1083,7 +1096,7 @@ Module mdlChilkat
                 End If
                 If ChilkatFTP.GetIsDirectory(count) Then
 
-                    If Rekursiv Then
+                    If Rekursiv And ChilkatFTP.GetFilename(count) <> ".." And ChilkatFTP.GetFilename(count) <> "." Then
                         ' The recursive results are appended without the duplicate check that this
                         ' level applies. This function does not take the busy flag, so its
                         ' recursive calls do not wait on themselves.
@@ -1453,6 +1466,8 @@ Module mdlChilkat
 
                 ChilkatZIP.SetPassword(pass)
                 ChilkatZIP.PasswordProtect = True
+            Else
+                ChilkatZIP.PasswordProtect = False
             End If
 
             success = ChilkatZIP.AppendOneFileOrDir(Sourcefile, False)
@@ -1503,6 +1518,7 @@ Module mdlChilkat
         ' Unzip returns the number of files written, or a negative value on error. An empty
         ' archive returns 0 and still counts as success.
         Dim file_saved As Integer = ChilkatZIP.Unzip(DestinationDirectory)
+        ChilkatZIP.CloseZip()
         If file_saved < 0 Then
             Meldung = "Es hab ein Fehler beim Versuch die Datei: " & SourceZipFile & " in den Ordner: " & DestinationDirectory & " zu entpacken:" & vbNewLine
             Meldung &= ChilkatZIP.LastErrorText

@@ -106,6 +106,11 @@ Namespace Chilkat
             End Try
         End Function
 
+        ''' <summary>Schließt das mit OpenZip geöffnete Archiv.</summary>
+        Public Sub CloseZip()
+            m_Zipdatei = ""
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
