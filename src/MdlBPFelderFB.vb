@@ -338,7 +338,7 @@ Module MdlBPFelderFB
                     'hier sicherstellen, dass noch nicht als AcquireString in LagerString vorhanden ist 
                     Feldliste.Add(Feld)
 
-                    If Feld.ToLower.Contains("bild") Then
+                    If Feld.ToLower.Contains("bild") AndAlso System.Diagnostics.Debugger.IsAttached Then
                         BPFelderTypHash.Clear()
                         Stop
                     End If
@@ -352,7 +352,7 @@ Module MdlBPFelderFB
                         Return "FEHLER"
                     End If
                     FeldListeString_Mit_Tabellenname = FeldListeString_Mit_Tabellenname & Feld & ":" & Fieldtype & ","
-                    Feld = Feld.Replace(BPTabellenname & ".", "")
+                    Feld = Replace(Feld, BPTabellenname & ".", "", , , CompareMethod.Text)
                     LagerString = LagerString & Feld & ":" & Fieldtype & ","
                 End If
             End If
