@@ -158,7 +158,7 @@ Partial Public Class frmAbgleich
 
         For index = i To bis
 
-            If DGV.Rows.Item(index).Cells.Item(Spalte_Eregnis).ImageIndex > 0 Then Exit Sub
+            If DGV.Rows.Item(index).Cells.Item(Spalte_Eregnis).ImageIndex > 0 Then Continue For
 
             'Bestellung.. FEHLERsSTATUS ermitteln.
             Status = DGV.Rows.Item(index).Cells.Item(Spalte_Meldung).Text
