@@ -71,7 +71,9 @@ Partial Public Class frmAbgleich
                     BGWDown_Versandstatus.WorkerReportsProgress = True
                     BGWDown_Versandstatus.WorkerSupportsCancellation = True
                 End If
+                Dim AnzahlAbbruchKlicks As Integer = Abbruch_Angefordert_Counter
                 Call Bestellungabgleich_Abbruch()
+                Abbruch_Angefordert_Counter = AnzahlAbbruchKlicks
             End If
             Exit Sub
         End If
