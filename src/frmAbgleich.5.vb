@@ -50,6 +50,7 @@ Partial Public Class frmAbgleich
         ' article saved in büro+ while this run is busy has a LtzAend later than the stored value,
         ' so it falls into the next run's range again.
         Dim Syncstartzeit As Date = Now
+        Dim Verbindungsfehler As Boolean = False
         Dim DBSyncDatum As Date = DateNOTDBNull(FBGetProgrammParameter("DBSYNCDATUM", FBProgramParameterType.DATE, "APPPARAMETER", Nothing), #1/1/1900#)
         Dim Anzeige As Integer = 0
         Dim BenötigteFelder As New List(Of String)
@@ -295,6 +296,7 @@ Partial Public Class frmAbgleich
 
         If ReCheckFBConnection() = False Then
             Abgleich_DGVStatus_Eintragen(DGVStatustabelle.ARTIKEL, "Verbindung zur Datenbank getrennt. ASCF muss neu gestartet werden", Meldungsfarbe.rot)
+            Verbindungsfehler = True
         Else
 
             Protokoll.WriteEntryProcedure("Schritt 1 (geänderte in DB eintragen)" + SchrittStopuhr.ElapsedMilliseconds.ToString, 10)
@@ -371,6 +373,7 @@ Partial Public Class frmAbgleich
 
                 If ReCheckFBConnection() = False Then
                     Abgleich_DGVStatus_Eintragen(DGVStatustabelle.ARTIKEL, "Verbindung zur Datenbank getrennt. ASCF muss neu gestartet werden", Meldungsfarbe.rot)
+                    Verbindungsfehler = True
                 Else
 
                     'Alle benötigten Felder werden in einer Liste gesammelt.
@@ -915,6 +918,7 @@ Partial Public Class frmAbgleich
                                 Catch ex As Exception
                                     gesamt_lagerbestand_artikel_ueber_alle_lager = 0
                                     Meldung = "Es gab einen Fehler beim Versuch den Lagerbestand vom Artikel zuzuweisen. Der Lagerbestand wird auf 0 gesetzt. " + vbNewLine + ex.Message
+                                    Protokoll.WriteErrorEntry(Meldung)
                                 End Try
                             End If
 
@@ -1071,7 +1075,7 @@ Partial Public Class frmAbgleich
 
                             ' The ID lookups below rely on the caches filled above. Names whose
                             ' lookup failed were cleared there and are skipped here.
-                            If TextAktueller_Hersteller <> "" Then
+                            If TextAktueller_Hersteller.Trim <> "" Then
                                 If NeuerArtikel = True Then
                                     Sql_Befehl = Sql_Befehl & """ManufacturerDBID"","
                                     WerteSQLBefehl = WerteSQLBefehl & ManufactNameKey.Item(TextAktueller_Hersteller).ToString & ","
@@ -2183,10 +2187,13 @@ NaechsterArtikel:
             End If
         End If
 
-        ' This line is reached after a complete run and also when a connection check failed. Every
+        ' This line is reached after a complete run and also when a connection check failed; in
+        ' that case the stored time is kept. Every
         ' Exit Sub for cancellation, and the failed date reset of a deferred variant, leave the
         ' stored time unchanged, so the same range is read again next time.
-        FBSetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, Syncstartzeit, "APPPARAMETER", Nothing)
+        If Verbindungsfehler = False Then
+            FBSetProgrammParameter("SYNCZEIT_ARTIK_LTZERFOLG", FBProgramParameterType.DATE, Syncstartzeit, "APPPARAMETER", Nothing)
+        End If
 
         ' The in-memory copy of the parameter just written is dropped; an exception here is
         ' ignored.
