@@ -94,7 +94,7 @@ Partial Public Class frmAbgleich
                 BGWUP_Artikel_Status = BGW_Status.FERTIG
             Else
                 Meldung = "Ein Fehler ist bei UP_Artikel aufgetreten. Bitte wiederholen Sie den Vorgang mit PROTOKOLL und mailen das Protokoll zur Überprüfung an Allerex."
-                Abgleich_DGVStatus_Eintragen(DGVStatustabelle.ARTIKEL, "Alle Artikelkategorien abgeglichen.", Meldungsfarbe.rot)
+                Abgleich_DGVStatus_Eintragen(DGVStatustabelle.ARTIKEL, Meldung, Meldungsfarbe.rot)
                 MessageBox.Show(Meldung, "FEHLER", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 BGWUP_Artikel_Status = BGW_Status.ABBRUCH
             End If
