@@ -39,8 +39,8 @@ Partial Public Class frmAbgleich
         Dim LtzCheckVorgang As Date
         Dim CheckVorgangAb As Date = DateNOTDBNull(FBGetProgrammParameter("DBSYNCDATUM", FBProgramParameterType.DATE, "APPPARAMETER", Nothing), #1/1/1900#)
 
-        ' One instance is reused for every report. ReportProgress posts to the UI thread without
-        ' waiting, so the handler may read fields the worker has already overwritten.
+        ' BGWProgress is a Structure: each ReportProgress call posts its own copy, so later writes
+        ' here do not change a report already posted.
         BGWProgress = New BGWProgress
         ReZählerListe = New List(Of String)
 
@@ -208,6 +208,7 @@ Partial Public Class frmAbgleich
                     BGWProgress.Art = BGWProgressArt.DGVSTATUSMELDUNG
                     BGWProgress.DGVStatusmeldung = Meldung
                     bgw.ReportProgress(0, BGWProgress)
+                    Zaehler = 0
                     Do While BPArtikel.Eof = False
                         ' Articles whose LtzUmsDat is null map to 1.1.1900 and are skipped. They
                         ' still count toward progress.
@@ -395,16 +396,16 @@ Partial Public Class frmAbgleich
             If ReZählerListe.Count > 0 Then
                 Shipping_Instock_setzen(ReZählerListe)
             End If
-        End If
 
-        ' The sales timestamp only advances when the sales scan actually ran.
-        If UmsatzCheck = True Then
-        Else
-            FBSetProgrammParameter("SYNCZEIT_ARTIKUMSATZ_LTZERFOLG", FBProgramParameterType.DATE, Abgleichstart, "APPPARAMETER", Nothing)
+            ' The sales timestamp only advances when the sales scan actually ran.
+            If UmsatzCheck = True Then
+            Else
+                FBSetProgrammParameter("SYNCZEIT_ARTIKUMSATZ_LTZERFOLG", FBProgramParameterType.DATE, Abgleichstart, "APPPARAMETER", Nothing)
 
+            End If
+            FBSetProgrammParameter("SYNCZEIT_ARTIKVORGANG_LTZERFOLG", FBProgramParameterType.DATE, Abgleichstart, "APPPARAMETER", Nothing)
+            FBSetProgrammParameter("SYNCZEIT_ARTIKLAGER_LTZERFOLG", FBProgramParameterType.DATE, Abgleichstart, "APPPARAMETER", Nothing)
         End If
-        FBSetProgrammParameter("SYNCZEIT_ARTIKVORGANG_LTZERFOLG", FBProgramParameterType.DATE, Abgleichstart, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("SYNCZEIT_ARTIKLAGER_LTZERFOLG", FBProgramParameterType.DATE, Abgleichstart, "APPPARAMETER", Nothing)
 
         ' This cancel check comes after the timestamps are stored, so a cancel caught here still
         ' advances the window. The checks inside the loops exit before the timestamps are written,
