@@ -36,13 +36,13 @@ Public Class frmAdressDubletten
     ''' only the middle one is used, as the ID of the shop address.
     ''' </summary>
     Public Sub Datagridview_initialisieren()
-        Dim strSQL As String = ""
         Dim Stelle1 As Integer
         Dim Stelle2 As Integer
         Dim Stelle3 As Integer
         Dim BPAdressID As String()
         Dim Zähler As Integer
         Dim strSelect As String = ""
+        Dim DublettenAsUser As New List(Of String)
         Dim EintragUserID As Integer = 0
         'Alle Datensätze aus der User_Dublette holen
 
@@ -74,13 +74,14 @@ Public Class frmAdressDubletten
                             ' Builds one condition per entry, for example "ID"=123 OR "ID"=456 OR.
                             ' The trailing OR is cut off after the loop.
                             strSelect = strSelect & " ""ID""=" & Stelle2.ToString & " OR"
+                            DublettenAsUser.Add(fbData.Item("AS_USER").ToString)
                             Zähler = Zähler + 1
                         End If
                         ' At most 25 IDs go into one query. The rest only show up after the form
                         ' is reopened, as the message tells the user.
                         If Zähler = 25 Then
                             If Zähler = 25 Then
-                                Meldung = Meldung & "Wenn Sie alle Dubletten zugewiesen haben, dann beenden Sie das Formular und öffnen Sie es erneut." & vbNewLine
+                                Meldung = "Wenn Sie alle Dubletten zugewiesen haben, dann beenden Sie das Formular und öffnen Sie es erneut." & vbNewLine
                                 Meldung = Meldung & "Die Beschränkung auf 25 erhöht die Geschwindigkeit der Abarbeitung."
                                 MessageBox.Show(Meldung, "Nur 25 werden angezeigt...", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, CType(0, MessageBoxOptions), False)
                                 Exit For
@@ -104,12 +105,16 @@ Public Class frmAdressDubletten
         DGVByzo.AutoBinding = True
 
         lblASUserID.Text = ""
-        ' No listed ID exists in the shop. The delete then has no WHERE, so it clears every row of
-        ' USER_DUBLETTE, including entries past the first 25.
+        ' No listed ID exists in the shop. The delete then removes only the listed entries of
+        ' USER_DUBLETTE, so entries past the first 25 remain.
         If FBDataset.Tables("Dubletten").Rows.Count = 0 Then
             MessageBox.Show("In der Dublettentabelle sind Datensätze enthalten, die es im byzo als Adresse gar nicht mehr gibt. Die Dublettentabelle wurde bereinigt.")
-            strSQL = "Delete from USER_DUBLETTE"
-            FBExecuteSQLNonQuery(strSQL, Nothing)
+            For Each AsUser As String In DublettenAsUser
+                Dim cmd As New FbCommand("Delete from USER_DUBLETTE where AS_USER=@AS_USER")
+                cmd.Parameters.AddWithValue("@AS_USER", AsUser)
+                FBExecuteQueryWithParameter(cmd)
+                cmd.Dispose()
+            Next
         End If
 
     End Sub
@@ -217,6 +222,9 @@ Public Class frmAdressDubletten
                             strAdrNr = Strings.Left(BPAdresseID(Zaehler), InStr(BPAdresseID(Zaehler), "/") - 1)
                             AnsNr = CInt(Mid(BPAdresseID(Zaehler), InStr(BPAdresseID(Zaehler), "/") + 1))
                         Catch ex As Exception
+                            Meldung = "Alle Adressnummern: " & strBPAdrNr & " - Da stimmt was nicht mit Dublettennummern (" & Zaehler.ToString & "): " & BPAdresseID(Zaehler) & " - ungültige Anschriftennummer."
+                            Protokoll.WriteErrorEntry(Meldung)
+                            Continue For
 
                         End Try
 
@@ -278,6 +286,7 @@ Public Class frmAdressDubletten
         Dim Saver As Integer = 0
         Dim strSQL As String = ""
         lblASUserID.Text = ""
+        lblBPAdrNr.Text = ""
         For Each LG As LightGridColumn In DGVByzo.Columns
 
             If LG.Text.ToUpper = "ID" Then
