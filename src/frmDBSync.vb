@@ -4,7 +4,7 @@ Public Class frmDBSync
 
     Private Sub frmSynceinlesen_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If cmdSchliessen.Enabled = False Then
-            e.Cancel = False
+            e.Cancel = True
         Else
             ' The flag is cleared only when the form closes with the close button enabled.
             DBSync_gestartet = False
@@ -68,7 +68,7 @@ Public Class frmDBSync
         StartDatum = Now
 
         For i = 0 To checkLBTabellen.Items.Count - 1
-            checkLBTabellen.SelectedItem = i
+            checkLBTabellen.SelectedIndex = i
 
             ' byzo entries need the shop database open first. If that fails, the remaining entries
             ' are skipped.
