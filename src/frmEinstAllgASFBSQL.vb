@@ -37,6 +37,7 @@ Public Class frmEinstAllgASFBSQL
             'jetzt testen, ob verbinden funktioniert
             'raue Methode...
             Try
+                If FB_CON_byzo IsNot Nothing Then FB_CON_byzo.Dispose()
                 FB_CON_byzo = Nothing
             Catch ex As Exception
 
