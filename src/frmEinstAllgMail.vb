@@ -50,6 +50,19 @@ Public Class frmEinstAllgMail
             Exit Sub
         End If
 
+        Dim intPort As Integer
+        Try
+            intPort = CInt(txtSMTPPort.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            Meldung = "Der SMTP Port ist keine gültige Zahl. Der Standard Port ist 25"
+            Protokoll.WriteEntryProcedure(Meldung, 999)
+            lblSMTPVerbindungMeldung.Visible = True
+            lblSMTPVerbindungMeldung.Text = Meldung
+            lblSMTPVerbindungMeldung.Style.BackColor = Color.LightPink
+            ControlFlash.Flash(5, 100)
+            Exit Sub
+        End Try
+
         If txtSMTPAbsender.Text = "" Then
             Meldung = "Kein Absender angegeben."
             Protokoll.WriteEntryProcedure(Meldung, 999)
@@ -67,9 +80,9 @@ Public Class frmEinstAllgMail
         Email_ProtokollParameter_Zusammenstellen()
 
         Cursor = Cursors.WaitCursor
-        ' CInt needs numeric port text. The checks above reject only an empty port field.
+        ' The port was converted by the checks above; port text that CInt rejects is reported there.
         strReturn = SendSMTPeMail _
-            (txtSMTPEmpfaenger.Text, txtSMTPAbsender.Text, "Testnachricht von BrareNo", "Testnachricht von BrareNo", txtSMTPServer.Text, 1, Nothing, txtSMTPAuthUser.Text, txtSMTPAuthPassword.Text, CInt(txtSMTPPort.Text), "", False)
+            (txtSMTPEmpfaenger.Text, txtSMTPAbsender.Text, "Testnachricht von BrareNo", "Testnachricht von BrareNo", txtSMTPServer.Text, 1, Nothing, txtSMTPAuthUser.Text, txtSMTPAuthPassword.Text, intPort, "", False)
 
         Cursor = Cursors.Default
 
