@@ -27,8 +27,8 @@ Public Class frmEinstReorgAllgemein
         ' Defaultverzeichnis einstellen
 
         If System.IO.File.Exists(txtASCFHINTERGRUNDBILD.Text) = True Then
-            ' This is the full file path, not just its folder.
-            dlg.InitialDirectory = txtASCFHINTERGRUNDBILD.Text
+            ' Only the folder of the existing file is used.
+            dlg.InitialDirectory = System.IO.Path.GetDirectoryName(txtASCFHINTERGRUNDBILD.Text)
         Else
             Try
                 ' Without a backslash InStrRev gives 0 and Left returns an empty string.
@@ -72,7 +72,7 @@ Public Class frmEinstReorgAllgemein
 
 
         ' Indices 0 to 10 exist and only 1 upward are used. A variant count above 10 throws here,
-        ' and the outer Catch then ends the whole run while still reporting success.
+        ' and the outer Catch then ends the whole run, logs it and reports the abort.
         Dim AusprägungsArray(10) As Integer
 
         Meldung = "Was macht diese Funktion ?" & vbNewLine
@@ -202,7 +202,11 @@ Public Class frmEinstReorgAllgemein
 
             Loop
         Catch ex As Exception
-
+            Protokoll.WriteEntry("Abbruch bei Artikel: " & AktuelleHauptArtikelNummer & " - " & ex.Message, 999)
+            pBarFortschritt.Visible = False
+            lblFortschritt.Visible = False
+            MessageBox.Show("Vorgang abgebrochen bei Artikel: " & AktuelleHauptArtikelNummer & vbNewLine & ex.Message)
+            Return
         End Try
         pBarFortschritt.Visible = False
         lblFortschritt.Visible = False
