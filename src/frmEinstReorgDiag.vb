@@ -86,6 +86,7 @@ Public Class frmEinstReorgDiag
 
         Dim Startposition As Drawing.Point
         Dim Fortschrittfenster As New frmFortschrittsanzeige
+        Dim Abschlussmeldung As String = "Routine abgearbeitet - alle Daten ins Protokoll geschrieben."
 
         'Hauptform positionieren
         'X-Koordinate
@@ -141,14 +142,16 @@ Public Class frmEinstReorgDiag
             Fortschrittfenster.PBarFortschritt.Value += 1
 
         Catch ex As Exception
-
+            Protokoll.WriteEntry("Fehler beim Schreiben der büro+ Daten: " & ex.ToString, 999)
+            Abschlussmeldung = "Routine abgebrochen - nicht alle Daten ins Protokoll geschrieben: " & ex.Message
         End Try
 
         System.Windows.Forms.Cursor.Current = Cursors.Default
 
         Fortschrittfenster.Visible = False
+        Fortschrittfenster.Dispose()
         Me.cmdBPFelder.Enabled = True
-        System.Windows.Forms.MessageBox.Show("Routine abgearbeitet - alle Daten ins Protokoll geschrieben.")
+        System.Windows.Forms.MessageBox.Show(Abschlussmeldung)
 
     End Sub
 End Class
