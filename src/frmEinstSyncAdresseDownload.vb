@@ -277,6 +277,7 @@ Public Class frmEinstSyncAdresseDownload
         cmd.Parameters.AddWithValue("@ID", CInt(lblID.Text))
         If FBExecuteQueryWithParameter(cmd).Result = False Then
             cmd.Dispose()
+            Exit Sub
         End If
         cmd.Dispose()
 
@@ -378,9 +379,9 @@ Public Class frmEinstSyncAdresseDownload
             '######### Plausibilitätsprüfung
 
             If lblPossibleValues.Text.Trim <> "" Then
-                ' The allowed values are compared case-insensitively but are not trimmed. With
-                ' "DE, AT" the second entry is " AT", so a preview of "AT" is rejected.
-                Dim a() As String = Split(lblPossibleValues.Text.ToUpper, ",")
+                ' The allowed values are compared case-insensitively and trimmed. With
+                ' "DE, AT" the second entry is "AT", so a preview of "AT" is accepted.
+                Dim a() As String = Array.ConvertAll(Split(lblPossibleValues.Text.ToUpper, ","), Function(s As String) s.Trim)
                 If Array.IndexOf(a, lblVorschau.Text.ToUpper) < 0 Then
                     lblPlausibilitätsprüfung.Text = "Der Vorschauwert ist ungültig." & vbNewLine & "Die möglichen Werte wären: " & vbNewLine & lblPossibleValues.Text
                     lblPlausibilitätsprüfung.Top = Me.DGVFelder.Location.Y + Me.DGVFelder.Height - 50
@@ -546,6 +547,7 @@ weiter:
         Cursor.Current = Cursors.WaitCursor
 
 
+        FeldzuweisungSpeichern()
         ' While this is True, row changes neither save nor run the lock check or the recolouring.
         ' The preview colour is the only error signal read below.
         LupenFeldercheck = True
