@@ -14,9 +14,11 @@ Public Class frmEinstSyncArtikMarktplatzUpload
     ''' </summary>
     Private Sub frmEinstSyncArtikMarktplatzUpload_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim Layoutstr As String = ""
-        Layoutstr = LightGrid_SaveColumnLayoutOrder(DGVFelder)
-        FBSetProgrammParameter("LAYOUT_ARTIKEL_UPLOAD", FBProgramParameterType.STRING, Layoutstr, "APPPARAMETER", Nothing)
-        FBSetProgrammParameter("BPVORSCHAUDEMOARTIKNR", FBProgramParameterType.STRING, ComboBPVorschauDemoArtikNr.Text, "APPPARAMETER", Nothing)
+        If ComboMarktplatzUpload.Items.Count > 0 Then
+            Layoutstr = LightGrid_SaveColumnLayoutOrder(DGVFelder)
+            FBSetProgrammParameter("LAYOUT_ARTIKEL_UPLOAD", FBProgramParameterType.STRING, Layoutstr, "APPPARAMETER", Nothing)
+            FBSetProgrammParameter("BPVORSCHAUDEMOARTIKNR", FBProgramParameterType.STRING, ComboBPVorschauDemoArtikNr.Text, "APPPARAMETER", Nothing)
+        End If
 
         FeldzuweisungSpeichern()
         LupenFeldercheck = False
@@ -613,6 +615,7 @@ Public Class frmEinstSyncArtikMarktplatzUpload
         End If
 
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        FeldzuweisungSpeichern()
         ' With this flag set, the row clicks below neither save, run the lock check nor recolour
         ' the grid, so the loop only evaluates each formula.
         LupenFeldercheck = True
