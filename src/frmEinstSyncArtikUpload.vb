@@ -290,6 +290,7 @@ Public Class frmEinstSyncArtikUpload
         Befehl.Parameters.AddWithValue("@ID", CInt(lblID.Text))
         If Not FBExecuteQueryWithParameter(Befehl).Result Then
             Befehl.Dispose()
+            Exit Sub
         End If
         Befehl.Dispose()
 
@@ -605,6 +606,7 @@ Public Class frmEinstSyncArtikUpload
             Exit Sub
         End If
         Cursor.Current = Cursors.WaitCursor
+        FeldzuweisungSpeichern()
         ' While this flag is set, selecting a row neither saves the previous row nor recolours the
         ' grid. The scan can then click through every row without writing to the database.
         LupenFeldercheck = True
@@ -753,6 +755,9 @@ Public Class frmEinstSyncArtikUpload
                 End If
                 BPArtikelLieferanten.Next()
             Loop
+            If Not (BPArtikelLieferanten_ArtNr.AsString = Sqlstring And Not BPArtikelLieferanten.Eof) Then
+                ADDNeulinkeZeile = True
+            End If
         End If
         LL_GetVariables_From_BP("ARTIKELLIEFERANTEN", "ARTIKEL_STDLIEFERANT_ADRESSEN", False, Nothing, ADDNeulinkeZeile, False)
 
