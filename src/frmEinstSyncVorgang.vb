@@ -230,6 +230,7 @@ Public Class frmEinstSyncVorgang
         Me.lblFeldTyp.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDTYP")).Text, "")
         Me.txtVorgabe.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("VORGABE")).Text, "")
         Me.chkGesperrt.Checked = BooleanNotDBnull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("GESPERRT")).Text, False)
+        If Me.txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "") Then Call Feldzuweisung_Textchange()
         Me.txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDZUWEISUNG")).Text, "")
         Laenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex("FELDLAENGE")).Text, 0)
 
@@ -243,7 +244,8 @@ Public Class frmEinstSyncVorgang
         End If
 
         ' TextChanged does not fire when the new mapping text equals the previous row's, for
-        ' example both empty. So the empty case is coloured here directly.
+        ' example both empty; the preview was then recomputed above. The empty case is coloured
+        ' here directly.
         Select Case Ist_Pflichtfeld
             Case False
                 If Me.txtFeldzuweisung.Text.Trim = "" Then
@@ -296,6 +298,7 @@ Public Class frmEinstSyncVorgang
         FBCommand.Parameters.AddWithValue("@ID", CInt(Me.lblID.Text))
         If FBExecuteQueryWithParameter(FBCommand).Result = False Then
             FBCommand.Dispose()
+            Exit Sub
         End If
         FBCommand.Dispose()
 
@@ -553,14 +556,15 @@ Public Class frmEinstSyncVorgang
 
         Cursor.Current = Cursors.WaitCursor
 
+        FeldzuweisungSpeichern()
         ' While this flag is true, row changes do not save, check locks or recolour differences.
         LupenFeldercheck = True
 
         For c = 0 To Me.DGVFelder.Rows.Count - 1
             Me.DGVFelder.ScrollToRow(c)
             Me.DGVFelder.Rows(c).Cells(1).Selected = True
-            ' The preview is recomputed only when the row's mapping text differs from the previous
-            ' row's. Otherwise the previous preview and colour are judged again.
+            ' The preview is recomputed for every row, also when the row's mapping text equals the
+            ' previous row's.
             DGVFelder_CellClick(Me.DGVFelder, New PureComponents.EntrySet.Lists.LightGrid.CellClickEventArgs(Me.DGVFelder.Rows(c).Cells(1)))
             Me.DGVFelder.Refresh()
             If Me.lblVorschau.Style.BackColor = Drawing.Color.LightPink Then
