@@ -62,10 +62,6 @@ Public Class frmEinstSyncVorgangVersand
         ComboVersandVorgangartArchiv.Items.Clear()
         ComboVersandVorgangart2Archiv.Items.Clear()
 
-        ComboVersandVorgangartArchiv.Items.Sort()
-        ComboVersandVorgangart2Archiv.Items.Sort()
-
-
         ' Each item reads "Key, Value". Everything before the first comma is used as the code,
         ' e.g. "12, Auftrag" gives "12".
         For Each entry In BPVorgangarten_Hash
@@ -73,6 +69,9 @@ Public Class frmEinstSyncVorgangVersand
             ComboVersandVorgangartArchiv.Items.Add(rawstr)
             ComboVersandVorgangart2Archiv.Items.Add(rawstr)
         Next
+
+        ComboVersandVorgangartArchiv.Items.Sort()
+        ComboVersandVorgangart2Archiv.Items.Sort()
 
         ' This must run after both combos are filled, or nothing can be selected.
         Comboseleintragen()
