@@ -87,7 +87,7 @@ Public Class frmHauptForm
         Hintergrundbild_laden()
         Statusbar_Eintragen()
 
-        Me.WindowState = FormWindowState.Normal
+        If Me.WindowState <> FormWindowState.Maximized Then Me.WindowState = FormWindowState.Normal
 
         'Hauptform nach vorne holen
         Me.BringToFront()
@@ -198,8 +198,11 @@ Public Class frmHauptForm
                     ' the current background unchanged.
                     Dim streamImage As System.IO.Stream = System.IO.File.Open(Hintergrundbild, IO.FileMode.Open)
 
-                    Hintergrund_Image = System.Drawing.Image.FromStream(streamImage)
-                    streamImage.Close()
+                    Try
+                        Hintergrund_Image = System.Drawing.Image.FromStream(streamImage)
+                    Finally
+                        streamImage.Close()
+                    End Try
                     Me.BackgroundImage = Hintergrund_Image
                     Me.BackgroundImageLayout = ImageLayout.Zoom
                     Me.Refresh()
@@ -229,7 +232,7 @@ Public Class frmHauptForm
                 ' The embedded form starts below the menu bar, so the menu stays visible and
                 ' clickable.
                 .Top = Menueleiste.Height
-                .Height = Me.Height + Menueleiste.Height
+                .Height = Me.ClientSize.Height - Menueleiste.Height - StatusStrip.Height
                 .Width = Me.Width
                 .Refresh()
             End With
@@ -400,7 +403,9 @@ Public Class frmHauptForm
             'Artikelabgleichformular laden
             AnzeigeFormular = New frmAbgleich()
         Catch ex As Exception
-
+            Protokoll.WriteEntry("ToolStripMenuItemAbgleichen_Click: " & ex.Message, 999)
+            MenueDarstellung(True)
+            Exit Sub
         End Try
 
         'Das Abgleichformular wird dann in diesem Formular dargestellt
