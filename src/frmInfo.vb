@@ -236,15 +236,6 @@ Public NotInheritable Class frmInfo
                         If fehler = True Then
                             Meldung = "Ein Fehler ist aufgetreten - bei diesem Vorgang wird nichts geändert."
                         Else
-                            ' die Verbindung zum Vorgang in der Verknüpfungstabelle löschen
-                            Try
-                                ' Single quotes are doubled so that the order number stays one SQL
-                                ' string literal.
-                                bmkString = "Delete from ""BRARENO"" where ""ASORDERID""='" & bestellNummer.Replace("'", "''") & "';"
-                                FBExecuteSQLNonQuery(bmkString, FB_CON_byzo)
-                            Catch ex As Exception
-                                Protokoll.WriteEntry(bmkString & " - " & ex.Message, 999)
-                            End Try
                             ' Reset so that only the result of clearing the head decides whether
                             ' the final link delete runs.
                             fehler = False
@@ -297,8 +288,8 @@ Public NotInheritable Class frmInfo
                 Protokoll.WriteEntry("Die Vorgangpositition: " & NetsalesID & " wird gesucht.", 999)
                 fehler = False
                 If BPVorgangpositionArchiv.GotoKey Then
-                    ' The walk ends at the first position whose value differs, so it depends on
-                    ' the ASCFAUCID index grouping equal values together.
+                    ' A cleared position leaves its place in the index, so after each one the
+                    ' value is sought again; the walk ends when none is left.
                     Do Until BPVorgangpositionArchiv.Fields(AuctionFeldBPVP).AsString <> NetsalesID Or (BPVorgangpositionArchiv.Eof)
                         Try
                             BPVorgangpositionArchiv.Edit()
@@ -312,7 +303,13 @@ Public NotInheritable Class frmInfo
                         Catch ex As Exception
 
                         End Try
-                        BPVorgangpositionArchiv.Next()
+                        If BPVorgangpositionArchiv.Fields(AuctionFeldBPVP).AsString = NetsalesID Then
+                            BPVorgangpositionArchiv.Next()
+                        Else
+                            BPVorgangpositionArchiv.SetKey()
+                            BPVorgangpositionArchiv.Fields(AuctionFeldBPVP).AsString = NetsalesID
+                            If Not BPVorgangpositionArchiv.GotoKey Then Exit Do
+                        End If
                     Loop
                 End If
 
