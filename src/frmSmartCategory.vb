@@ -2,7 +2,9 @@ Imports PureComponents.EntrySet.Controls
 Public Class frmSmartCategory
 
     Private Sub frmSmartCategory_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        FBDataset.Tables("SmartCategories").Dispose()
+        If FBDataset.Tables("SmartCategories") IsNot Nothing Then
+            FBDataset.Tables("SmartCategories").Dispose()
+        End If
     End Sub
 
     Private Sub frmSmartCategory_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
