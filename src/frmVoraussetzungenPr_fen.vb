@@ -20,6 +20,10 @@ Public Class frmVoraussetzungenPrüfen
     ''' reload its background. The remaining steps run unguarded.
     ''' </summary>
     Private Sub frmVoraussetzungenPrüfen_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If BGWPrecheck.IsBusy Then
+            e.Cancel = True
+            Exit Sub
+        End If
         Try
             Einstform.Close()
         Catch ex As Exception
@@ -92,21 +96,14 @@ Public Class frmVoraussetzungenPrüfen
     End Sub
 
     ''' <summary>
-    ''' Public entry point that adds a result row through DGVDataset instead of the grid's Rows
-    ''' collection. Any failure while building the row is swallowed, but the progress bar still
+    ''' Public entry point that adds a result row to the grid's Rows collection. Any failure
+    ''' while building the row is swallowed, but the progress bar still
     ''' advances.
     ''' </summary>
     Public Sub DGVBPCheck_Eintrag_Hinzu(ByVal Bildnummer As Integer, ByVal Tabellenname As String, ByVal Eintrag As String)
-        Dim txtrow As DataRow
-
         Try
 
-            txtrow = DGVDataset.Tables("DGV_BPCHECKtable").NewRow
-            txtrow.Item("Image") = ILBPCheck.Images(Bildnummer)
-            txtrow.Item("Grad") = Bildnummer
-            txtrow.Item("Zieltabelle") = Tabellenname
-            txtrow.Item("Ereignis") = Eintrag
-            DGVDataset.Tables("DGV_BPCHECKtable").Rows.Add(txtrow)
+            DGVBPCheck.Rows.Add(ILBPCheck.Images(Bildnummer), Tabellenname, Eintrag)
         Catch ex As Exception
 
         End Try
@@ -124,6 +121,7 @@ Public Class frmVoraussetzungenPrüfen
     ''' can start while the worker is busy.
     ''' </summary>
     Private Sub cmdprüfen_Click(sender As Object, e As EventArgs) Handles cmdprüfen.Click
+        If BGWPrecheck.IsBusy Then Exit Sub
         Cursor.Current = Cursors.WaitCursor
         lblFreischaltung.Text = ""
         lblFreischaltung.Visible = True
@@ -143,17 +141,6 @@ Public Class frmVoraussetzungenPrüfen
         ' Rows from a previous run are removed before the new run starts.
         DGVBPCheck.Rows.Clear()
         DGVBPCheck.Refresh()
-
-        ' Because BGWPrecheck is declared WithEvents, assigning a new instance re-attaches the
-        ' Handles BGWPrecheck.DoWork, ProgressChanged and RunWorkerCompleted handlers to it. The
-        ' two flags must be set again because a fresh BackgroundWorker starts with both False.
-        ' Without them, ReportProgress and CancelAsync throw InvalidOperationException.
-        If BGWPrecheck.IsBusy Then
-            BGWPrecheck.Dispose()
-            BGWPrecheck = New BackgroundWorker()
-            BGWPrecheck.WorkerReportsProgress = True
-            BGWPrecheck.WorkerSupportsCancellation = True
-        End If
 
         BGWPrecheck_Status = BGW_Status.LAEUFT
         ' The counter is reset before and after the run, so clicks from an earlier run do not end
@@ -175,7 +162,7 @@ Public Class frmVoraussetzungenPrüfen
         PBarFortschritt.Visible = False
         Cursor.Current = Cursors.Default
 
-        If BGWPrecheck_Status = BGW_Status.ABBRUCH Then
+        If BGWPrecheck_Status <> BGW_Status.FERTIG Then
             lblPrecheck.Text = "ABBRUCH"
             lblFreischaltung.Text = "ABBRUCH"
             PBAmpel.Image = ILAmpel.Images(2)
@@ -300,8 +287,7 @@ Public Class frmVoraussetzungenPrüfen
         Dim BPCHECK_Tabellen As List(Of Integer)
         Dim BPCHECK_Tabellenwert As Integer
 
-        ' Reporting goes through the sender, so the replacement worker from cmdprüfen_Click is the
-        ' one that reports.
+        ' Reporting goes through the sender.
         Dim BW = CType(sender, System.ComponentModel.BackgroundWorker)
         Dim aNumber As Integer
 
@@ -695,7 +681,7 @@ Public Class frmVoraussetzungenPrüfen
             Protokoll.WriteErrorEntry("Precheck: Ansprechpartner: " & Meldung)
         Else
             BPArtikel.Indices("Nr").Select()
-            BPArtikel.First()
+            BPAnsprechpartner.First()
             Try
                 datenbankname = StringNOTDBNull(BPAnsprechpartner.Fields.Item(AnspSelFeld_RE).Text, "")
                 Meldung = AnspSelFeld_RE & " als Selektionsfeld für ASCF Rechnungsanprechpartner gefunden."
@@ -737,7 +723,7 @@ Public Class frmVoraussetzungenPrüfen
             Protokoll.WriteErrorEntry("Precheck: Ansprechpartner: " & Meldung)
         Else
             BPArtikel.Indices("Nr").Select()
-            BPArtikel.First()
+            BPAnsprechpartner.First()
             Try
                 datenbankname = StringNOTDBNull(BPAnsprechpartner.Fields.Item(AnspSelFeld_LI).Text, "")
                 Meldung = AnspSelFeld_LI & " als Selektionsfeld für ASCF Lieferanprechpartner gefunden."
@@ -1317,7 +1303,7 @@ Public Class frmVoraussetzungenPrüfen
         Next
 
         sqlstring = "Select Feldzuweisung from Feldzuweisungen where Feldname='ASCF_MANUFACTURER'"
-        datenbankname = FBGetOneStringValue(sqlstring, "FEHLERFEHLERFEHLER", Nothing)
+        datenbankname = FBGetOneStringValue(sqlstring, "", Nothing)
         If datenbankname = "" Then
             Meldung = "Keine Feldzuweisung für Standard Herstellername gefunden (Artikel --> Upload --> ASCF_MANUFACTURER)"
             BGWPCHVars.Ampel = Ampel.rot
@@ -1464,10 +1450,12 @@ Public Class frmVoraussetzungenPrüfen
         Artikel_Bildpfad = Artikel_Bildpfad.ToUpper.Trim
         If Not Artikel_Bildpfad.EndsWith("\WEB") Then
             Meldung = "Der Bilderpfad endet nicht mit \WEB - bitte sicherstellen, dass auch der richtige Pfad angesprochen wird!"
-            ' Grad 1 is a warning only. FehlerFelder and KeineFreischaltung are not set here and
-            ' keep the previous step's values.
+            ' Grad 1 is a warning only. FehlerFelder turns the light yellow, and
+            ' KeineFreischaltung is not set.
             BGWPCHVars.Ampel = Ampel.gelb
             BGWPCHVars.Grad = 1
+            BGWPCHVars.FehlerFelder = True
+            BGWPCHVars.KeineFreischaltung = False
             BGWPCHVars.Art = BGWProgressArt.DGVSTATUSMELDUNG
             BGWPCHVars.DGVStatusmeldung = Meldung
 
@@ -1586,6 +1574,8 @@ Public Class frmVoraussetzungenPrüfen
             Meldung = "Es gibt im byzo Artikel, die keine Lagerhaltungsnummer (Artikelnummer) haben - diese Artikel können nicht zugewiesen werden!"
             BGWPCHVars.Ampel = Ampel.gelb
             BGWPCHVars.Grad = 1
+            BGWPCHVars.FehlerFelder = True
+            BGWPCHVars.KeineFreischaltung = False
             BGWPCHVars.Art = BGWProgressArt.DGVSTATUSMELDUNG
             BGWPCHVars.DGVStatusmeldung = Meldung
 
