@@ -66,14 +66,14 @@ Module mdlBPKonstBilder
             Try
                 ' A second dataset on the same Bilder table gives the queue path in
                 ' BPBild_extrahieren its own cursor, so resolving a link there does not move
-                ' BPBilder. If creation fails it stays Nothing, and the marker below is still set,
-                ' so it is never tried again.
+                ' BPBilder. If creation fails it stays Nothing, and the marker below is not set,
+                ' so the next call tries again.
                 BPBilderFTP = mdlBPNext.BPapp.DataSetInfos.Item("Bilder").CreateDataSet()
             Catch ex As Exception
                 BPBilderFTP = Nothing
             End Try
 
-            mdlBPNext.BPTabelleInitialisiert.Add("BILDERFTP")
+            If BPBilderFTP IsNot Nothing Then mdlBPNext.BPTabelleInitialisiert.Add("BILDERFTP")
         End If
         Return True
     End Function
@@ -234,10 +234,9 @@ Module mdlBPKonstBilder
             End If
         Else
             Try
-                ' File.Copy without overwrite fails when the target already exists. Nothing is
-                ' deleted first here, so a second call for the same path returns
-                ' KEIN_BILD_VORHANDEN.
-                IO.File.Copy(BPBilder_image.LinkFileName, Speicherort_mit_Name_mit_Endung)
+                ' File.Copy overwrites an existing target, so a second call for the same path
+                ' replaces the file.
+                IO.File.Copy(BPBilder_image.LinkFileName, Speicherort_mit_Name_mit_Endung, True)
             Catch ex As Exception
                 BPBild_laden = "KEIN_BILD_VORHANDEN"
                 Exit Function
@@ -729,7 +728,7 @@ Module mdlBPKonstBilder
                     BPBild.GET_Bildtyp = BPBildType.PNG
                     Meldung = "png Bild ist verlinkt auf BilderDB"
                 Case BpNT.ImageType.Icon
-                    BPBild.GET_Endung = "ico"
+                    BPBild.GET_Endung = "jpg"
                     BPBild.GET_Bildtyp = BPBildType.ICON
                     Meldung = "ico Bild ist verlinkt auf BilderDB"
                 Case Else
@@ -739,7 +738,7 @@ Module mdlBPKonstBilder
 
             End Select
             ' The extension again follows the detected type, so the same base name can end in
-            ' .jpg, .png or .ico depending on the picture.
+            ' .jpg or .png depending on the picture.
             BPBild.GET_Bildname_mit_Endung = BPBild.SET_Speicherort_mit_Name_ohne_Endung & "." & BPBild.GET_Endung
             Protokoll.WriteEntry("BPBild_extrahieren:(" & BPBild.SET_IDFeld & ")" & Meldung & " --> " & BPBild.GET_Bildname_mit_Endung, 999)
 
@@ -872,7 +871,7 @@ Module mdlBPKonstBilder
     ''' <summary>
     ''' Reports whether the chosen field holds a non-empty picture. Linked pictures count as present
     ''' without checking the Bilder record or the linked file. Moves cursors and selects the Nr
-    ''' index when SET_MitGotoKeySuche is set.
+    ''' or ID index when SET_MitGotoKeySuche is set.
     ''' </summary>
     Public Function BPBild_vorhanden(ByVal BPBild As BPBildstruktur) As Boolean
         Dim BPFeld As BpNT.IAutoField = Nothing
@@ -985,13 +984,22 @@ Module mdlBPKonstBilder
                                 Return False
                             End If
                         Else
-                            ' Here the queue lookup always goes through the Nr index with
-                            ' SET_IDFeld, even when it is empty; SET_BPID is never used.
-                            BPArtikelFTP.Indices.Item("Nr").Select()
-                            BPArtikelFTP.SetKey()
-                            BPArtikelFTP.Fields.Item("ArtNr").AsString = BPBild.SET_IDFeld
-                            If BPArtikelFTP.GotoKey = False Then
-                                Return False
+                            ' In the queue an empty SET_IDFeld means the record is found by its
+                            ' numeric ID in SET_BPID instead of by its number.
+                            If BPBild.SET_IDFeld <> "" Then
+                                BPArtikelFTP.Indices.Item("Nr").Select()
+                                BPArtikelFTP.SetKey()
+                                BPArtikelFTP.Fields.Item("ArtNr").AsString = BPBild.SET_IDFeld
+                                If BPArtikelFTP.GotoKey = False Then
+                                    Return False
+                                End If
+                            Else
+                                BPArtikelFTP.Indices.Item("ID").Select()
+                                BPArtikelFTP.SetKey()
+                                BPArtikelFTP.Fields.Item("ID").AsInteger = BPBild.SET_BPID
+                                If BPArtikelFTP.GotoKey = False Then
+                                    Return False
+                                End If
                             End If
                         End If
                     End If
