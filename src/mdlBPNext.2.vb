@@ -21,9 +21,9 @@ Partial Module mdlBPNext
                     End If
                 Next
                 ' Indexname is ByVal, so the resolved name stays local; only whether it is empty
-                ' matters here.
+                ' or the error marker matters here.
                 Indexname = BPGetIndexSelName(BPTabellenname_Auswahl.ADRESSEN, Indexname)
-                If Indexname <> "" Then Return True
+                If Indexname <> "" AndAlso Indexname <> "FEHLER" Then Return True
                 Return False
             Case BPTabellenname_Auswahl.ANSCHRIFTEN
                 For Each AktAutoIndex In BPAnschriften.Indices
@@ -33,7 +33,7 @@ Partial Module mdlBPNext
                     End If
                 Next
                 Indexname = BPGetIndexSelName(BPTabellenname_Auswahl.ANSCHRIFTEN, Indexname)
-                If Indexname <> "" Then Return True
+                If Indexname <> "" AndAlso Indexname <> "FEHLER" Then Return True
                 Return False
             Case BPTabellenname_Auswahl.ANSPRECHPARTNER
                 For Each AktAutoIndex In BPAnsprechpartner.Indices
@@ -43,7 +43,7 @@ Partial Module mdlBPNext
                     End If
                 Next
                 Indexname = BPGetIndexSelName(BPTabellenname_Auswahl.ANSPRECHPARTNER, Indexname)
-                If Indexname <> "" Then Return True
+                If Indexname <> "" AndAlso Indexname <> "FEHLER" Then Return True
                 Return False
             Case BPTabellenname_Auswahl.ARTIKEL
                 For Each AktAutoIndex In BPArtikel.Indices
@@ -53,7 +53,7 @@ Partial Module mdlBPNext
                     End If
                 Next
                 Indexname = BPGetIndexSelName(BPTabellenname_Auswahl.ARTIKEL, Indexname)
-                If Indexname <> "" Then Return True
+                If Indexname <> "" AndAlso Indexname <> "FEHLER" Then Return True
                 Return False
             Case BPTabellenname_Auswahl.ARTIKELSTUECKLISTE
                 For Each AktAutoIndex In BPArtikelStueckliste.Indices
@@ -71,7 +71,7 @@ Partial Module mdlBPNext
                     End If
                 Next
                 Indexname = BPGetIndexSelName(BPTabellenname_Auswahl.ARTIKELKATEGORIEN, Indexname)
-                If Indexname <> "" Then Return True
+                If Indexname <> "" AndAlso Indexname <> "FEHLER" Then Return True
                 Return False
             Case BPTabellenname_Auswahl.ARTIKELLIEFERANTEN
                 For Each AktAutoIndex In BPArtikelLieferanten.Indices
@@ -121,7 +121,7 @@ Partial Module mdlBPNext
                     End If
                 Next
                 Indexname = BPGetIndexSelName(BPTabellenname_Auswahl.MANDANT, Indexname)
-                If Indexname <> "" Then Return True
+                If Indexname <> "" AndAlso Indexname <> "FEHLER" Then Return True
                 Return False
             Case BPTabellenname_Auswahl.VORGANG
                 For Each AktAutoIndex In BPVorgang.Indices
@@ -147,7 +147,7 @@ Partial Module mdlBPNext
                     End If
                 Next
                 Indexname = BPGetIndexSelName(BPTabellenname_Auswahl.VORGANGPOSITION, Indexname)
-                If Indexname <> "" Then Return True
+                If Indexname <> "" AndAlso Indexname <> "FEHLER" Then Return True
                 Return False
             Case BPTabellenname_Auswahl.VORGANGPOSITIONARCHIV
                 For Each AktAutoIndex In BPVorgangPositionArchiv.Indices
@@ -157,7 +157,7 @@ Partial Module mdlBPNext
                     End If
                 Next
                 Indexname = BPGetIndexSelName(BPTabellenname_Auswahl.VORGANGPOSITIONARCHIV, Indexname)
-                If Indexname <> "" Then Return True
+                If Indexname <> "" AndAlso Indexname <> "FEHLER" Then Return True
                 Return False
             Case BPTabellenname_Auswahl.WARENGRUPPEN
                 For Each AktAutoIndex In BPWarengruppen.Indices
@@ -204,12 +204,14 @@ Partial Module mdlBPNext
                 BPAppendDataError = False
             End If
             ' The rollback runs whatever the user answered, so the return value only decides
-            ' whether the caller goes on, not whether the pending change survives. Only ARTIKEL is
-            ' rolled back; other tables are left as they are.
+            ' whether the caller goes on, not whether the pending change survives. Only ARTIKEL and
+            ' ARTIKELLIEFERANTEN are rolled back; other tables are left as they are.
             Try
                 Select Case Tabname
                     Case BPTabellenname_Auswahl.ARTIKEL
                         BPArtikel.Rollback()
+                    Case BPTabellenname_Auswahl.ARTIKELLIEFERANTEN
+                        BPArtikelLieferanten.Rollback()
                 End Select
             Catch ex As Exception
                 Meldung = "Beim Versuch die Transaktion rückgängig zu machen ist ein Fehler aufgetreten, der es nicht möglich macht, das Programm weiterlaufen zu lassen. " & vbNewLine & ex.Message
