@@ -158,6 +158,7 @@ Partial Module mdlBPNext
 
             Catch ex As Exception
                 Protokoll.WriteErrorEntry("BPKontenplan Suchbeg editieren: " & ex.Message)
+                BPKontenplan.Cancel()
             End Try
 
             Try
@@ -170,6 +171,7 @@ Partial Module mdlBPNext
 
             Catch ex As Exception
                 Protokoll.WriteErrorEntry("BPKontenplan Bez editieren: " & ex.Message)
+                BPKontenplan.Cancel()
             End Try
 
             Return BktoNr
