@@ -107,6 +107,7 @@ Partial Module mdlBPNext
         Dim sSortString As String
         Dim sAktLine As KeyValuePair(Of String, String)
         Dim dSortVorgangPos As New SortedDictionary(Of String, String)
+        Dim lBelegteZeilennr As New List(Of Integer)
         '-----------------------------------------
         '1. Datensätze aufbauen
         BPVorgangPosition.Indices("Nr").Select()
@@ -137,6 +138,8 @@ Partial Module mdlBPNext
                     ' again. Lines whose article is not found are not added and keep their
                     ' numbers.
                     dSortVorgangPos.Add(sSortString, BPVorgangPosition.Fields("Zeilennr").Text & "|" & BPVorgangposition_ArtNr.Text)
+                Else
+                    lBelegteZeilennr.Add(CInt(Val(BPVorgangPosition.Fields("Zeilennr").Text)))
                 End If
                 BPVorgangPosition.Next()
             End While
@@ -144,6 +147,10 @@ Partial Module mdlBPNext
         '2. aktuelle Zeilennummer auf 900 plus laufende Nummer setzen
         lngZähler = 1
         For Each sAktLine In dSortVorgangPos
+            ' Numbers kept by lines that are not moved are skipped.
+            While lBelegteZeilennr.Contains(lngZähler)
+                lngZähler += 1
+            End While
             BPVorgangPosition.Indices("ArtNr").Select()
             BPVorgangPosition.SetKey()
             ' The article number is everything after the first "|", and the line number is
