@@ -127,8 +127,8 @@ Module mdlBPXMLEinlesen
                 For iGlobal = 0 To CInt(stXMLDefinitionTemp.Length / 6) - 1
                     FieldName = Mid(stXMLDefinitionTemp(iGlobal * 6 + 1), InStr(stXMLDefinitionTemp(iGlobal * 6 + 1), "<FieldName>") + 11)
                     FieldName = Left(FieldName, InStrRev(FieldName, "<") - 1)
-                    ' Names are kept in definition order even when no column gets created. Later
-                    ' they rename the ReadXml columns by position.
+                    ' Names are kept in definition order, also for fields that get a placeholder
+                    ' column. Later they rename the ReadXml columns by position.
                     spFieldNamen.Add(FieldName)
                     FieldType = Mid(stXMLDefinitionTemp(iGlobal * 6 + 3), InStr(stXMLDefinitionTemp(iGlobal * 6 + 3), "<Type>") + 6)
                     FieldType = Left(FieldType, InStrRev(FieldType, "<") - 1)
@@ -142,7 +142,7 @@ Module mdlBPXMLEinlesen
                             Catch ex As Exception
                                 ' Columns.Add throws DuplicateNameException for a repeated name.
                                 ' Unless IsIde() is true, the error is dropped and the field gets
-                                ' no column.
+                                ' a placeholder column below.
                                 If IsIde() Then Debugger.Break()
                             End Try
                         Case "fdaDouble"
@@ -187,6 +187,10 @@ Module mdlBPXMLEinlesen
                             End Try
 
                     End Select
+                    ' Platzhalter, damit die Spaltennummer zur Feldnummer passt
+                    If BPXMLDataset.Tables(Tabellenname).Columns.Count <= iGlobal Then
+                        BPXMLDataset.Tables(Tabellenname).Columns.Add(If(BPXMLDataset.Tables(Tabellenname).Columns.Contains(FieldName), "", FieldName), System.Type.GetType("System.String"))
+                    End If
                 Next
 
 
@@ -241,6 +245,8 @@ Module mdlBPXMLEinlesen
                             drTemp(BPXMLDataset.Tables(Tabellenname).Columns(iSPalte - 1)) = DateNOTDBNull(FieldValue, #1/1/1900#)
                         Case ("System.Int32")
                             drTemp(BPXMLDataset.Tables(Tabellenname).Columns(iSPalte - 1)) = IntegerNotDBNull(FieldValue, 0)
+                        Case ("System.Object")
+                            drTemp(BPXMLDataset.Tables(Tabellenname).Columns(iSPalte - 1)) = FieldValue
                         Case Else
 
                             Meldung = "Datentyp nicht definiert: " & BPXMLDataset.Tables(Tabellenname).Columns(iSPalte - 1).DataType.FullName
@@ -287,7 +293,9 @@ Module mdlBPXMLEinlesen
             xm.XmlResolver = Nothing
             dsTemp.ReadXml(xm)
         Catch ex As Exception
-
+            Meldung = "Ein Fehler ist aufgetreten beim Versuch die Daten zu lesen: " & ex.Message
+            Protokoll.WriteErrorEntry(Meldung)
+            Return Meldung
         End Try
         Dim iSpaltenSoll As Integer = 0
 
