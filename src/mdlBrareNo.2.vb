@@ -415,10 +415,15 @@ Fehler:
         AS_DB_Major_Version = FBGetOneStringValue(ASSQLCommand, "FEHLERFEHLERFEHLER", FB_CON_byzo)
         ' z.B. 13.2.1.0 
         ' oder 12.0
-        AS_DB_Major_Version = AS_DB_Major_Version.Replace(".", "")
+        Dim Versionsteile() As String = AS_DB_Major_Version.Split("."c)
+        Dim nHauptVersion As Integer
+        Dim nNebenVersion As Integer
 
-        ' z.B. 13210 bzw. 120
-        nAS_DB_Major_Version = AS_DB_Major_Version
+        ' z.B. 1302 bzw. 1200 (Hauptversion * 100 + Nebenversion)
+        If Integer.TryParse(Versionsteile(0), nHauptVersion) Then
+            If Versionsteile.Length > 1 Then Integer.TryParse(Versionsteile(1), nNebenVersion)
+            nAS_DB_Major_Version = nHauptVersion * 100 + nNebenVersion
+        End If
 
 
         Cursor.Current = Cursors.Default
@@ -426,6 +431,7 @@ Fehler:
         If nAS_DB_Major_Version < 1100 Then
             Protokoll.WriteErrorEntry("Gefundenes Datenbankschema: " & nAS_DB_Major_Version.ToString & " ist kleiner als 1100")
             Call MessageBox.Show("Die Version vom byzo ist zu alt - bitte aktualisieren Sie auf mind. Version 13621")
+            FB_CON_byzo.Close()
             Return (False)
         End If
 

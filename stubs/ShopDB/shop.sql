@@ -9,7 +9,7 @@
   Einfügen offen lässt. Die Tabelle BRARENO legt das Programm selbst an (frmEinstAllgASFBSQL,
   "testen / verbinden"), sie fehlt hier daher.
   Einzige mitgelieferte Zeile: die Schemaversion in "appsettings", die ASDatenbankOeffnen prüft
-  ('Config.DatabaseSchema' ohne Punkte als Zahl, mindestens 1100).
+  ('Config.DatabaseSchema' als Hauptversion * 100 + Nebenversion, mindestens 1100).
 */
 
 /* Bestellungen */
@@ -263,7 +263,7 @@ AS BEGIN IF (NEW."ID" IS NULL) THEN NEW."ID" = GEN_ID(GEN_APPSETTINGS_ID, 1); EN
 
 SET TERM ; ^
 
-/* Schemaversion, von ASDatenbankOeffnen gelesen: '13.6.2.1' ergibt 13621 (mindestens 1100). */
+/* Schemaversion, von ASDatenbankOeffnen gelesen: '13.6.2.1' ergibt 1306 (mindestens 1100). */
 INSERT INTO "appsettings" ("EnvironmentID", "DbUserID", "SiteID", "DataKey", "DataValue")
   VALUES (-1, -1, -1, 'Config.DatabaseSchema', '13.6.2.1');
 
