@@ -162,6 +162,28 @@ Partial Module mdlBrareNo
                             'LL Prüfung
                             mdlBP_LL_Felder.LL_GetVariables_From_BP("ARTIKEL", "ARTIKEL", True, CalculatedFields_List, False, False)
 
+                            'Lagerliste des Stücklistenartikels durchgehen wenn vorhanden
+                            If FieldsIZBP.Contains("ARTIKEL_LAGER") Then
+                                For Each Stammlager As String In BPLager_Stammlagerliste
+                                    If FieldsIZBP.Contains("ARTIKEL_LAGER_" & Stammlager.ToUpper) Then
+                                        BPLager.First()
+                                        BPLager.Indices("LagNr").Select()
+                                        BPLager.SetKey()
+                                        BPLager_LagNR.AsString = Stammlager
+                                        BPLager_ArtNR.AsString = StckArtNr
+
+                                        If BPLager.GotoKey = True Then
+                                            LagerUpdateNötig = False
+                                        Else
+                                            LagerUpdateNötig = True
+                                            Meldung = "Beim Artikel:" & StckArtNr & " gibt es kein Stammlager: " & Stammlager
+                                            Protokoll.WriteEntryProcedure(Meldung, 999)
+                                        End If
+                                        mdlBP_LL_Felder.LL_GetVariables_From_BP("LAGER" & Stammlager, "ARTIKEL_LAGER_" & Stammlager, False, CalculatedFields_List, LagerUpdateNötig, False)
+                                    End If
+                                Next
+                            End If
+
                             If Listof_BestandsFelder <> "" Then
                                 'LL Variable (Bestandsfeld) gefunden - wird geprüft
                                 Try
@@ -321,7 +343,7 @@ StcknextRecord:
                             ' 10 give -3.
                             sql = sql & "2," & StockItemDBID.ToString & ",6," & (CInt(ASShipping_Instock(dbalUmsatz_row.Key)) - CInt(ASShipping_InStock_dbase(dbalUmsatz_row.Key))).ToString & ","
 
-                            sql = sql & " 0,0,'" & Now.ToString & "','','Durch BrareNo geändert'"
+                            sql = sql & " 0,0,'" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "','','Durch BrareNo geändert'"
 
                             sql = sql & ");"
                             FBExecuteSQLNonQuery(sql, FB_CON_byzo)
