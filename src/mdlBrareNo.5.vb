@@ -249,9 +249,9 @@ Partial Module mdlBrareNo
 		InsertCOM.Parameters.AddWithValue("@Filename", BildDateiname)
 		InsertCOM.Parameters.AddWithValue("@Hash", HashPath)
 		Try
-			Dim sys_style_Stream As Stream = File.Open(Pfadname_thumbnail, FileMode.Open)
-			ALTBILD = Image.FromStream(sys_style_Stream)
-			sys_style_Stream.Close()
+			Using sys_style_Stream As Stream = File.Open(Pfadname_thumbnail, FileMode.Open)
+				ALTBILD = Image.FromStream(sys_style_Stream)
+			End Using
 			InsertCOM.Parameters.AddWithValue("@Width", ALTBILD.Size.Width)
 			InsertCOM.Parameters.AddWithValue("@Height", ALTBILD.Size.Height)
 		Catch e1 As Exception
@@ -354,11 +354,12 @@ Partial Module mdlBrareNo
 		End If
 
 		VariantenPos = 0
+		Dim VarianteXml As String = BPASCF_VAR_VARIANTE.Replace("&", "&amp;").Replace("<", "&lt;")
 
 		' The search stops at the first "</Values>", so a matching value under the next variation
 		' name does not count as present.
 		For i = AuspPos + 1 To Splitted.Length - 1
-			If InStr(Splitted(i), "<ValueName>" & BPASCF_VAR_VARIANTE & "</ValueName>") > 0 Then
+			If InStr(Splitted(i), "<ValueName>" & VarianteXml & "</ValueName>") > 0 Then
 				VariantenPos = i
 				Exit For
 			Else
@@ -377,7 +378,7 @@ Partial Module mdlBrareNo
 			newXmlText = newXmlText & Splitted(i) & vbNewLine
 		Next
 		newXmlText = newXmlText & "      <ItemVariationSpecValue>" & vbNewLine
-		newXmlText = newXmlText & "       <ValueName>" & BPASCF_VAR_VARIANTE & "</ValueName>" & vbNewLine
+		newXmlText = newXmlText & "       <ValueName>" & VarianteXml & "</ValueName>" & vbNewLine
 		newXmlText = newXmlText & "      </ItemVariationSpecValue>" & vbNewLine
 		For i = AuspPos + 2 To Splitted.Length - 1
 			newXmlText = newXmlText & Splitted(i) & vbNewLine
