@@ -469,6 +469,7 @@ Partial Module mdlBrareNo
                             Catch ex As Exception
                                 Meldung = "Adresse:(" & rDataRow.Item("Feldname").ToString & ")(STRING): " & vbCrLf & ex.Message & vbCrLf & "Kann die Formel: " & rDataRow.Item("Feldzuweisung").ToString & " nicht auswerten!"
                                 Protokoll.WriteErrorEntry(Meldung)
+                                Continue For
                             End Try
                             ' The search term is passed through BPAdresseSuchbegAnpassen before it
                             ' is stored.
@@ -544,7 +545,13 @@ Partial Module mdlBrareNo
                             End Try
                             ' The country is remembered only when the LAND row is typed INTEGER. A
                             ' non-zero value is stored again after the post below.
-                            If rDataRow.Item("Feldname").ToString.ToUpper = "LAND" Then rBpLand = IntegerNotDBNull(LL19.LL.EvaluateExpression(TempString, True), 0)
+                            If rDataRow.Item("Feldname").ToString.ToUpper = "LAND" Then
+                                Try
+                                    rBpLand = IntegerNotDBNull(LL19.LL.EvaluateExpression(TempString, True), 0)
+                                Catch
+                                    rBpLand = 0
+                                End Try
+                            End If
 
                         Case "DOUBLE", "NUMERIC"
                             Try
@@ -1015,9 +1022,10 @@ Ansprechpartner_RE:
                 Loop
             End If
 
-            ' Skipped when billing and delivery share one Anschrift. A second pass over the same
+            ' Skipped when billing and delivery share one Anschrift, or when there is no delivery
+            ' Anschrift (rAnsNr_Li = 0). A second pass over the same
             ' contacts would move StdKz from rAspNr to rAspNr_Li.
-            If Not rAnsNr_Li = rAnsNr Then
+            If Not rAnsNr_Li = rAnsNr AndAlso rAnsNr_Li <> 0 Then
                 Meldung = "Standard Lieferansprechpartner wird gesetzt(BPADRNR:" & rAdrNr & "/" & rAnsNr_Li.ToString & "/" & rAspNr_Li.ToString & ")" & Chr(34)
                 Protokoll.WriteEntryProcedure(Meldung, 999)
 
