@@ -215,6 +215,7 @@ Partial Module mdlBrareNo
 
             Catch ex As Exception
                 .DataSet.Cancel()
+                BPSpecialObjectVorgangAnlegen.Cancel()
                 Meldung = "Die gerade angelegte Position kann nicht editiert werden. (Preis setzen) " & ex.Message
                 Protokoll.WriteErrorEntry("BPSonderArtNr_Anlegen:" & Meldung)
                 Return "-1"
@@ -236,6 +237,7 @@ Partial Module mdlBrareNo
 
             Catch ex As Exception
                 .DataSet.Cancel()
+                BPSpecialObjectVorgangAnlegen.Cancel()
                 Protokoll.WriteErrorEntry("BGWBestellungVorgangEinzel: Abbruch wegen: " & ex.Message)
                 Return "-1"
             End Try
