@@ -65,6 +65,7 @@ Module mdlCheckForUpdates
         Dim frmCheckForUpdate As New FrmCheckforUpdates
         Dim result As System.Windows.Forms.DialogResult
         result = frmCheckForUpdate.ShowDialog()
+        frmCheckForUpdate.Dispose()
     End Sub
 
 End Module
