@@ -71,7 +71,7 @@ Partial Module mdlFBDatenbank
         FB_EXECUTE = False
         ' Pulls a lagging generator ahead of MaxNummer, e.g. generator 5 and MaxNummer 10 sets it
         ' to 12.
-        If Nummer < MaxNummer And Nummer >= 0 Then
+        If Nummer <= MaxNummer And Nummer >= 0 Then
             SQL = "SET GENERATOR " & Generatorname & " TO " & CStr(MaxNummer + 2) & ";"
             Befehl = New FbCommand(SQL, FBCON)
             i = 0
@@ -81,7 +81,8 @@ Partial Module mdlFBDatenbank
             Loop
             FB_EXECUTE = True
             Try
-                Nummer = mdlAllgemein.LongNotDBnull(Befehl.ExecuteScalar(), 0)
+                Befehl.ExecuteNonQuery()
+                Nummer = MaxNummer + 2
             Catch ex As Exception
                 mdlAllgemein.Meldung = ex.Message & vbCrLf & mdlAllgemein.GetCallingProcedure()
                 Try
