@@ -36,10 +36,9 @@ Partial Module mdlFBDatenbank
         Do While rd.Read
             i2 = Trim(CStr(rd("RDB$TRIGGER_NAME")))
             If Feldname = "ALLE" Then
-                ' Substring match with case-sensitive comparison: every trigger whose name
-                ' contains TG_ plus the upper-cased table name is dropped, including those of
-                ' tables whose names begin with the same text.
-                If InStr(i2, "TG_" & UCase(Tabellenname), CompareMethod.Binary) > 0 Then
+                ' Substring match with case-sensitive comparison: every trigger of this table whose
+                ' name contains TG_ plus the upper-cased table name is dropped.
+                If InStr(i2, "TG_" & UCase(Tabellenname), CompareMethod.Binary) > 0 AndAlso Trim(StringNOTDBNull(rd("RDB$RELATION_NAME"), "")) = UCase(Tabellenname) Then
                     SQL = "DROP TRIGGER " & i2
                     FBExecuteSQLNonQuery(SQL, FB_Connection)
                 End If
@@ -108,9 +107,9 @@ NichtGefunden:
                     Try
                         ' The drops run on FB_Tabellen, not on the connection passed in. A failing
                         ' drop is skipped and the loop goes on.
-                        sc = New FbCommand(SQL, FB_Tabellen)
-                        sc.ExecuteNonQuery()
-                        sc.Dispose()
+                        Using dc As New FbCommand(SQL, FB_Tabellen)
+                            dc.ExecuteNonQuery()
+                        End Using
                     Catch ex As Exception
 
                     End Try
@@ -120,9 +119,9 @@ NichtGefunden:
                 If InStr(i2, "G" & UCase(kurzname) & "_" & UCase(Feldname), CompareMethod.Binary) > 0 Then
                     SQL = "DROP SEQUENCE " & i2
                     Try
-                        sc = New FbCommand(SQL, FB_Tabellen)
-                        sc.ExecuteNonQuery()
-                        sc.Dispose()
+                        Using dc As New FbCommand(SQL, FB_Tabellen)
+                            dc.ExecuteNonQuery()
+                        End Using
                     Catch ex As Exception
 
                     End Try
