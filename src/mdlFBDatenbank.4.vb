@@ -10,7 +10,7 @@ Partial Module mdlFBDatenbank
 		If IsNothing(fbcon) Then fbcon = FB_Tabellen
 
 		ReturnBoolean = True
-		txtSQL = "select rdb$relation_name from rdb$relations where rdb$system_flag is null or rdb$system_flag = 0 and rdb$view_blr is null "
+		txtSQL = "select rdb$relation_name from rdb$relations where (rdb$system_flag is null or rdb$system_flag = 0) and rdb$view_blr is null "
 		FBCMD = New FbCommand(txtSQL, fbcon)
 		Dim fbreader As FbDataReader = Nothing
 		Try
@@ -29,11 +29,8 @@ Partial Module mdlFBDatenbank
 			' table name goes in unquoted, so every listed relation needs LOCKINFO and
 			' LOCKDATETIME columns, or its UPDATE fails.
 			txtSQL = "UPDATE " & txtTabellenname & " SET " & txtTabellenname & ".LOCKINFO=NULL, " & txtTabellenname & ".LOCKDATETIME =NULL where " & txtTabellenname & ".LOCKINFO='" & Replace(Lockinfo, "'", "''") & "';"
-			' The result is overwritten for each table, so the returned value reflects only the
-			' last table processed.
-			If FBExecuteSQLNonQuery(txtSQL, fbcon) Then
-				ReturnBoolean = True
-			Else
+			' A failure on any table makes the returned value False.
+			If Not FBExecuteSQLNonQuery(txtSQL, fbcon) Then
 				ReturnBoolean = False
 
 			End If
@@ -49,7 +46,7 @@ aufraeumen:
 		Dim txtSQL As String
 		Dim FBCMD As FbCommand
 		Dim fbreader As FbDataReader
-		txtSQL = "select rdb$relation_name from rdb$relations where rdb$system_flag is null or rdb$system_flag = 0 and rdb$view_blr is null "
+		txtSQL = "select rdb$relation_name from rdb$relations where (rdb$system_flag is null or rdb$system_flag = 0) and rdb$view_blr is null "
 		If IsNothing(fbcon) Then fbcon = FB_Tabellen
 		FBCMD = New FbCommand(txtSQL, fbcon)
 		Dim ReturnArrayList As New ArrayList
@@ -64,10 +61,10 @@ aufraeumen:
 			txtSQLAbfrage = "SELECT " & txtTabellenname & ".LOCKINFO, " & txtTabellenname & ".LOCKDATETIME FROM " &
 							txtTabellenname & " WHERE (((" & txtTabellenname & ".Lockdatetime) Is Not Null) AND ((" & txtTabellenname &
 							".Lockinfo) Is Not Null));"
-			FBCMD = New FbCommand(txtSQLAbfrage, fbcon)
-			FBCMD.CommandType = CommandType.TableDirect
+			Dim FBLockCMD As New FbCommand(txtSQLAbfrage, fbcon)
+			FBLockCMD.CommandType = CommandType.Text
 			Dim fbLOCKreader As FbDataReader
-			fbLOCKreader = FBCMD.ExecuteReader
+			fbLOCKreader = FBLockCMD.ExecuteReader
 			If IsNothing(fbLOCKreader) Then GoTo aufraeumen
 			Do While fbLOCKreader.Read()
 
@@ -75,6 +72,8 @@ aufraeumen:
 				' NULL are excluded by the query.
 				ReturnArrayList.Add(CStr(fbLOCKreader("Lockdatetime")) & "|" & CStr(fbLOCKreader("Lockinfo")))
 			Loop
+			fbLOCKreader.Close()
+			FBLockCMD.Dispose()
 		Loop
 		fbreader.Close()
 aufraeumen:
