@@ -373,10 +373,14 @@ Partial Module mdlFBDatenbank
             Datenwert = StringNOTDBNull(myCommand1.ExecuteScalar, "")
             ' Datentyp ist string
         Catch ex As Exception
-            ' Apart from the fatal case, errors here are neither logged nor shown, and an empty
+            ' Apart from the fatal case, errors here are logged but not shown, and an empty
             ' string is returned.
             Meldung = "FbGetDataSQLString: " & ex.Message & vbNewLine & GetCallingProcedure()
             Meldung = Meldung & " Feldname: " & Feldname & " - Tablename: " & Tablename & " - ID: " & ID.ToString
+            Try
+                Protokoll.WriteEntry(Meldung, EventLogEntryType.Error)
+            Catch ex2 As Exception
+            End Try
             If InStr(Meldung, "Der Objektverweis wurde nicht auf eine Objektinstanz festgelegt") > 0 Then
                 ' Datenbankzugriff an sich funktioniert nicht mehr
                 ' Hinweis geben und Programmabsturz ermöglichen
@@ -422,8 +426,8 @@ Partial Module mdlFBDatenbank
     ' selbes Kriterium muss weiterhin ein Problem darstellen (arithmetisch)
     Public Function FBRemoveDuplicateValue_FirstValue_is_ok(ByVal tablename As String, ByVal tablefield As String) As Boolean
         Dim SQLQuery As String
-        ' UPDATE INVENTUR SET ARTIKELNUMMER='' WHERE (ARTIKELNUMMER) IN (SELECT ARTIKELNUMMER from INVENTUR GROUP BY ARTIKELNUMMER HAVING count(*) > 1);
-        SQLQuery = "UPDATE " & tablename & " SET " & tablefield & "='' WHERE (" & tablefield & ") IN (SELECT " & tablefield & " from " & tablename & " GROUP BY " & tablefield & " HAVING count(*) > 1);"
+        ' UPDATE INVENTUR t1 SET ARTIKELNUMMER='' WHERE EXISTS (SELECT 1 FROM INVENTUR t2 WHERE t1.ARTIKELNUMMER = t2.ARTIKELNUMMER AND t2.RDB$DB_KEY < t1.RDB$DB_KEY);
+        SQLQuery = "UPDATE " & tablename & " t1 SET " & tablefield & "='' WHERE EXISTS (SELECT 1 FROM " & tablename & " t2 WHERE t1." & tablefield & " = t2." & tablefield & " AND t2.RDB$DB_KEY < t1.RDB$DB_KEY);"
         If FBExecuteSQLNonQuery(SQLQuery) Then
             FBRemoveDuplicateValue_FirstValue_is_ok = True
         Else
