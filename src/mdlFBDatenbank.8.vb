@@ -64,7 +64,7 @@ Partial Module mdlFBDatenbank
                 FBExecuteSQLNonQuery(sql, FBCON)
             ElseIf ctl.Name.StartsWith("nud", StringComparison.CurrentCultureIgnoreCase) Then
                 SQLFld = "DBLVALUE"
-                SQLValue = CType(ctl, NumericUpDown).Text
+                SQLValue = CType(ctl, NumericUpDown).Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 sql &= SQLFld & " = " & SQLValue
                 ParaName = Mid(ctl.Name, 4).ToUpper
                 sql &= " where paraname = '" & ParaName & "';"
@@ -80,10 +80,10 @@ Partial Module mdlFBDatenbank
                     End If
                     sql &= SQLFld & " = " & SQLValue
                     ParaName = Mid(ctl.Name, 4).ToUpper
+                    sql &= " where paraname = '" & ParaName & "';"
+                    FBExecuteSQLNonQuery(sql, FBCON)
                 End If
 
-                sql &= " where paraname = '" & ParaName & "';"
-                FBExecuteSQLNonQuery(sql, FBCON)
             ElseIf ctl.Name.StartsWith("dtp", StringComparison.CurrentCultureIgnoreCase) Then
                 SQLFld = "DATEVALUE"
                 If ctl.GetType.ToString = "System.Windows.Forms.DateTimePicker" Then DateValue = CType(ctl, DateTimePicker).Value
