@@ -78,6 +78,7 @@ Partial Module mdlFBDatenbank
                 Protokoll.WriteErrorEntry("FBConnectToDatabase: " & Meldung)
             Catch exprot As Exception
             End Try
+            FB_Tabellen = Nothing
             FBConnectToDatabase = False
         End Try
     End Function
@@ -197,8 +198,9 @@ trytofill:
             Exit Function
         End Try
         Try
-            ' This looks up the table by Tabellenname only. Any error in this block is ignored,
+            ' This looks up the table under the name it was filled with. Any error in this block is ignored,
             ' and the fill still returns True.
+            If DatasetTablename <> "" Then Tabellenname = DatasetTablename
             AnzSpalten = DatasetBezeichnung.Tables(Tabellenname).Columns.Count - 1
             For Tabellenfeld = 0 To AnzSpalten
                 If DatasetBezeichnung.Tables(Tabellenname).Columns(Tabellenfeld).DataType.ToString = "System.Int16" Then
@@ -305,7 +307,7 @@ trytofill:
         Dim lngC As Integer
         Dim command As New FbCommand(Abfrage, FB_Connection)
         ' Only an open connection is queried. Otherwise the wait loop and the command are skipped.
-        If Not FB_Connection.State = ConnectionState.Open Then
+        If IsNothing(FB_Connection) OrElse Not FB_Connection.State = ConnectionState.Open Then
             strReturn = Fehlerwert
             Meldung = "Die Verbindung zur Firebird Datenbanktabelle ist nicht geöffnet!"
             Try
@@ -332,14 +334,14 @@ trytofill:
             strReturn = Fehlerwert
 
         End Try
-' Shared cleanup for both paths: dispose the command and clear the busy flag.
+        FB_EXECUTE = False
+' Shared cleanup for both paths: dispose the command.
 endofprc:
         Try
             command.Dispose()
         Catch ex As Exception
 
         End Try
-        FB_EXECUTE = False
         FBGetOneStringValue = strReturn
     End Function
 
@@ -349,7 +351,7 @@ endofprc:
         Dim lngC As Integer
         Dim command As New FbCommand(Abfrage, FB_Connection)
         ' Same closed-connection shortcut as FBGetOneStringValue, returning Fehlerwert.
-        If Not FB_Connection.State = ConnectionState.Open Then
+        If IsNothing(FB_Connection) OrElse Not FB_Connection.State = ConnectionState.Open Then
             intReturn = Fehlerwert
             Meldung = "Die Verbindung zur Firebird Datenbanktabelle ist nicht geöffnet!"
             Try
@@ -376,13 +378,13 @@ endofprc:
             intReturn = Fehlerwert
 
         End Try
+        FB_EXECUTE = False
 endofprc:
         Try
             command.Dispose()
         Catch ex As Exception
 
         End Try
-        FB_EXECUTE = False
         FBGetOneIntegerValue = intReturn
     End Function
 
@@ -392,7 +394,7 @@ endofprc:
         Dim lngC As Integer
         Dim command As New FbCommand(Abfrage, FB_Connection)
         ' Same closed-connection shortcut, with the Integer Fehlerwert widened to Double.
-        If Not FB_Connection.State = ConnectionState.Open Then
+        If IsNothing(FB_Connection) OrElse Not FB_Connection.State = ConnectionState.Open Then
             dblReturn = Fehlerwert
             Meldung = "Die Verbindung zur Firebird Datenbanktabelle ist nicht geöffnet!"
             Try
@@ -419,13 +421,13 @@ endofprc:
             dblReturn = Fehlerwert
 
         End Try
+        FB_EXECUTE = False
 endofprc:
         Try
             command.Dispose()
         Catch ex As Exception
 
         End Try
-        FB_EXECUTE = False
         FBGetOneDoubleValue = dblReturn
     End Function
 
