@@ -101,12 +101,12 @@ Module mdlFeldzuweisungen
             Gesperrt_Boolean = False
         End If
 
-        ' In Firebird, || gives NULL when either Vorgabe or vorgabebez is NULL, so a default
-        ' without a description is read like a missing default.
-        sql = "SELECT (feldzuweisungen.Vorgabe||ASCII_CHAR(13)||ASCII_CHAR(10)||feldzuweisungen.vorgabebez) as VorgabeBezeichnung from Feldzuweisungen where ID="
+        ' In Firebird, || gives NULL when any part is NULL. A missing vorgabebez is read as an
+        ' empty description, so only an empty or NULL Vorgabe is read like a missing default.
+        sql = "SELECT (feldzuweisungen.Vorgabe||ASCII_CHAR(13)||ASCII_CHAR(10)||COALESCE(feldzuweisungen.vorgabebez, '')) as VorgabeBezeichnung from Feldzuweisungen where ID="
         sql = sql & FeldID.ToString
         Dim Vorgabe4Feld As String = FBGetOneStringValue(sql, "", Nothing)
-        If Vorgabe4Feld = "" Then
+        If Vorgabe4Feld = "" Or Vorgabe4Feld = vbCrLf Then
             Vorgabe4Feld = "keine Vorgabe vorhanden!"
         End If
 
