@@ -235,6 +235,7 @@ Module mdlLL_Felder
     Public Function CheckInternetZeit() As String
         Dim ZBW As DateTime = Atomzeit("europe.pool.ntp.org")
         Dim ZPC = Now
+        Meldung = ""
         ' DateTime.MinValue marks that no internet time was obtained.
         If ZBW <> DateTime.MinValue Then
             Dim tsdifferenz As Long = ZeitdifferenzZweiUhrzeiten(ZBW, ZPC)
@@ -250,8 +251,8 @@ Module mdlLL_Felder
             Protokoll.WriteErrorEntry("CheckInternetZeit: " & Meldung)
         End If
 
-        ' Meldung is assigned only in the deviation and failure branches. When the clock is within
-        ' 20 seconds, whatever Meldung held before is returned.
+        ' Meldung is cleared first and set only in the deviation and failure branches. When the
+        ' clock is within 20 seconds, an empty string is returned.
         Return Meldung
     End Function
 
@@ -407,7 +408,7 @@ Module mdlLL_Felder
         Dim Values() As String
         Dim value As String
         sSql = "Select usedIdentifiers from Feldzuweisungen where Feldname='" & Replace(Feldname, "'", "''") & "' and zieltabelle='" & Replace(Zieltabelle, "'", "''") & "' and upper(inaktiv)<>'TRUE' and invisible=0;"
-        value = FBGetOneStringValue(sSql, "FEHLERFEHLERFEHLER")
+        value = FBGetOneStringValue(sSql, "")
         Values = value.Split(ChrW(44))
         ListOfFelder.Clear()
         For Each value In Values
@@ -452,7 +453,7 @@ Module mdlLL_Felder
             For Each OnlyValue In Werte
                 ' Strips the table name and dot from the front. Example: "ARTIKEL.PREIS" yields
                 ' "PREIS".
-                If OnlyValue.Length > 0 And OnlyValue.Contains(Tabelle & ".") AndAlso Not ListOfFelder.Contains(OnlyValue.Substring(Tabelle.Length + 1)) Then
+                If OnlyValue.Length > 0 And OnlyValue.StartsWith(Tabelle & ".", StringComparison.Ordinal) AndAlso Not ListOfFelder.Contains(OnlyValue.Substring(Tabelle.Length + 1)) Then
                     ListOfFelder.Add(OnlyValue.Substring(Tabelle.Length + 1))
                 End If
             Next
