@@ -40,7 +40,11 @@ Module mdlPureComponents
 
                         cmd = cmd & BSource.DataMember & "." & Mid(ctl.Name, 4) & " = '" & tempstr & "',"
                     ElseIf ctl.Name.StartsWith("chk", StringComparison.CurrentCultureIgnoreCase) AndAlso Not ctl.Name.StartsWith("chkListbox", StringComparison.CurrentCultureIgnoreCase) Then
-                        If CType(ctl, PureComponents.EntrySet.Controls.CheckBox).Checked Then intCheck = 1 Else intCheck = 0
+                        If ctl.GetType().ToString() = "PureComponents.EntrySet.Controls.CheckBox" Then
+                            If CType(ctl, PureComponents.EntrySet.Controls.CheckBox).Checked Then intCheck = 1 Else intCheck = 0
+                        Else
+                            If CType(ctl, System.Windows.Forms.CheckBox).Checked Then intCheck = 1 Else intCheck = 0
+                        End If
                         cmd = cmd & BSource.DataMember & "." & Mid(ctl.Name, 4) & " = " & intCheck & ","
                     End If
 
@@ -140,7 +144,7 @@ Module mdlPureComponents
                     Return ""
                 End Try
 
-                If line.ToUpper.StartsWith("TEXT" & ":" & help) Then
+                If line.ToUpper.StartsWith("TEXT" & ":" & help & "@@@") Then
                     helpCol = Split(line, "@@@")
                     Try
                         help = Mid(helpCol(1), InStr(helpCol(1), ":") + 1)
