@@ -481,6 +481,8 @@ Module mdlSync
                         If BGWASIDSynceinlesen.CancellationPending = True Then
                             Protokoll.WriteEntry("Cancel wurde geklickt...", 10)
                             e.Cancel = True
+                            rs.Close()
+                            cmd.Dispose()
                             Exit Sub
                         End If
 
@@ -524,7 +526,7 @@ Module mdlSync
 
         End Select
         Try
-            rs.Close()
+            If rs IsNot Nothing Then rs.Close()
         Catch ex As Exception
             Meldung = "Ein Fehler ist aufgetreten: " & ex.Message
             Protokoll.WriteErrorEntry("BGWASIDSyncEinlesen: " & Meldung)
@@ -860,6 +862,7 @@ Module mdlSync
 
             Catch ex As Exception
                 FB_EXECUTE = False
+                rs = Nothing
 
             End Try
 
@@ -1078,6 +1081,7 @@ Module mdlSync
                 Protokoll.WriteEntryProcedure("Tabelle: " & TVG.ASIDTabellenname & ": " & i.ToString & " zu löschende Datensätze im byzo gefunden.", 999)
 
             End If
+            Return True
         End If
     End Function
 
