@@ -145,7 +145,15 @@ Module mdlWasserzeichen
         End Select
         ' auf das Bild 'objWatermarkImage' zeichnen die Instanz erzeugen
 
-        x = Graphics.FromImage(objWatermarkImage)
+        Try
+            x = Graphics.FromImage(objWatermarkImage)
+        Catch
+            Dim tempImage As Image = objWatermarkImage
+            objWatermarkImage = New Bitmap(objWatermarkImage.Width, objWatermarkImage.Height)
+            x = Graphics.FromImage(objWatermarkImage)
+            x.DrawImage(tempImage, New Rectangle(0, 0, objWatermarkImage.Width, objWatermarkImage.Height), 0, 0, objWatermarkImage.Width, objWatermarkImage.Height, GraphicsUnit.Pixel)
+            tempImage.Dispose()
+        End Try
         'Instanz ImageAttributes1 als Wert vom System.Drawing.Imaging.ImageAttributes erzeugen
         ImageAttributes1 = New ImageAttributes()
         'cmPicture als Objekt von System.Drawing.Imaging.ColorMatrix erzeugen
@@ -213,6 +221,8 @@ Module mdlWasserzeichen
         ' The logo is drawn at its own pixel size, because this function does not scale it by
         ' GRAPHIC_SCALE.
         x.DrawImage(Wasserzeichen.LOGOBILD, rectImageSize, 0, 0, Wasserzeichen.LOGOBILD.Width, Wasserzeichen.LOGOBILD.Height, GraphicsUnit.Pixel, ImageAttributes1)
+        x.Dispose()
+        ImageAttributes1.Dispose()
 
         '-----------------------------------------------------------------------------------------------------
         'Rückgabe des bearbeiteten Bildes
@@ -304,6 +314,8 @@ Module mdlWasserzeichen
                     ' ein Punkt ist nicht genug, dann vielleicht nur ein Bild als Wasserzeichen
                     Meldung = ("Beim Berechnen der Schriftgröße ist ein Fehler aufgetreten. ")
                     Protokoll.WriteEntry("AddWatermarkTextandReturnImage: " + Meldung, 999)
+                    objGraphic.Dispose()
+                    If copyfont IsNot Wasserzeichen.WATERMARK_TEXT.Font Then copyfont.Dispose()
                     Return objWatermarkImage
                 End If
                 ' Sizes below 2 are raised to 2 so that the next font is exactly 1 point, and the
@@ -311,7 +323,9 @@ Module mdlWasserzeichen
                 ' is raised to 2, shrinks to 1 pt, and then the method returns.
                 If actualOnePoint < 2 Then actualOnePoint = 2
                 ' Setze die Schriftgröße um einen Punkt kleiner 
+                Dim oldFont As System.Drawing.Font = copyfont
                 copyfont = New Font(copyfont.FontFamily, actualOnePoint - 1, copyfont.Style, copyfont.Unit)
+                If oldFont IsNot Wasserzeichen.WATERMARK_TEXT.Font Then oldFont.Dispose()
                 ' Messe die neue Schriftgröße
                 tFontSize = objGraphic.MeasureString(Wasserzeichen.WATERMARK_TEXT.Text, copyfont)
 
@@ -400,6 +414,9 @@ Module mdlWasserzeichen
         Catch ex As Exception
             Protokoll.WriteEntry("PictureTextWatermark: Fehler bei Drawstring: " & ex.Message, 999)
         End Try
+        objGraphic.Dispose()
+        If tBrush IsNot Nothing Then tBrush.Dispose()
+        If copyfont IsNot Wasserzeichen.WATERMARK_TEXT.Font Then copyfont.Dispose()
 
 
         Return objWatermarkImage
@@ -436,6 +453,7 @@ Module mdlWasserzeichen
 
         'Kopie des Wasserzeichenlogos im Verhältnis zum Originalbild skalieren
 
+        objCopyOfWMLogo.Dispose()
         objCopyOfWMLogo = WatermarkScaleImage()
 
         ' auf das Bild 'objWatermarkImage' zeichnen die Instanz erzeugen
@@ -556,6 +574,9 @@ Module mdlWasserzeichen
         rectImageSize = New Rectangle(ptPosition_X, ptPosition_Y, objCopyOfWMLogo.Width, objCopyOfWMLogo.Height)
 
         g.DrawImage(objCopyOfWMLogo, rectImageSize, 0, 0, objCopyOfWMLogo.Width, objCopyOfWMLogo.Height, GraphicsUnit.Pixel, ia)
+        g.Dispose()
+        ia.Dispose()
+        objCopyOfWMLogo.Dispose()
 
         ' objWatermarkImage is either a clone of a Bitmap or the new Bitmap made in the catch, so
         ' the cast holds.
