@@ -174,14 +174,14 @@ Partial Module mdlbpkonstArtikel
     End Function
 
     Function BPAnzahl_Artikelbezeichnungen() As Integer
-        Dim anzBPArtBez As Integer = 1
+        Dim anzBPArtBez As Integer = 0
         Try
             BPSpecialObjectsoAppObject = BPapp.GetSpecialObject(BpNT.SpecialObjects.soAppObject)
             anzBPArtBez = BPSpecialObjectsoAppObject.GetAppVar(BpNT.AppVariablen.Var4_AnzahlArtikelbezeichnungen)
         Catch ex As Exception
             Dim InitString As String
             Protokoll.WriteEntryProcedure("Die Anzahl an Artikelbezeichnungen konnte über die internen Funktionen nicht ermittelt werden - nun wird iterativ geprüft.", 999)
-            ' As a fallback, the count starts at 1 and rises by one for each readable Bez field,
+            ' As a fallback, the count starts at 0 and rises by one for each readable Bez field,
             ' with at most 20 probes.
             For i As Integer = 1 To 20
                 Try
@@ -290,6 +290,10 @@ Partial Module mdlbpkonstArtikel
         Catch ex As Exception
             Meldung = "Beim Anlegen eines Testartikels im " & BPProgrammversion & " gab es einen Fehler: " & ex.Message
             Protokoll.WriteErrorEntry("BPUhrzeitCheck: " & Meldung)
+            Try
+                BPArtikel.Cancel()
+            Catch ex2 As Exception
+            End Try
             Return Now
         End Try
         Try
