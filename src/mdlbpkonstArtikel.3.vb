@@ -84,7 +84,12 @@ Partial Module mdlbpkonstArtikel
             Return Meldung
         End If
 
-        BPArtikel_Edit()
+        Meldung = BPArtikel_Edit()
+        If Meldung <> "" Then
+            BPArtikel.Rollback()
+            BPArtikel_TransactionStarted = False
+            Return Meldung
+        End If
 
         Return ""
 
@@ -98,12 +103,11 @@ Partial Module mdlbpkonstArtikel
 
         Catch ex As Exception
 
-            BPArtikel.Cancel()
             Meldung = "(1) Es gab einen Fehler beim Versuch einen Datensatz der Tabelle Artikel zu editieren." & vbNewLine & ex.Message
             System.Threading.Thread.Sleep(5000)
 
             Try
-                BPArtikel.Edit()
+                BPArtikel.Post()
 
             Catch ex2 As Exception
                 BPArtikel.Cancel()
@@ -111,6 +115,10 @@ Partial Module mdlbpkonstArtikel
                 Meldung = Meldung & "(2) Es gab auch beim zweiten Versuch einen Fehler einen Datensatz der Tabelle Artikel zu editieren." & vbNewLine & ex2.Message
                 Meldung = mdlAllgemein.GetCallingProcedure & vbNewLine & Meldung
                 Protokoll.WriteErrorEntry("BPArtikel_POST_Transaction: " & Meldung)
+                If BPArtikel_TransactionStarted = True Then
+                    BPArtikel.Rollback()
+                    BPArtikel_TransactionStarted = False
+                End If
                 Return Meldung
             End Try
         End Try
@@ -200,6 +208,7 @@ Partial Module mdlbpkonstArtikel
             Meldung = Meldung & "wird zu: " & vbNewLine
             Meldung = Meldung & "(25 Zeichen): " & Left(ArtNr, 25) & vbNewLine
             Protokoll.WriteErrorEntry(Meldung)
+            ArtNr = Left(ArtNr, 25)
         End If
 
         BPArtikelnummerAnpassen = ArtNr
