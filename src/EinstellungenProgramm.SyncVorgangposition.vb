@@ -254,7 +254,9 @@ Public Class frmEinstSyncVorgangposition
         txtVorgabe.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("VORGABE")).Text, "")
         chkGesperrt.Checked = BooleanNotDBnull((DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("GESPERRT")).Text), False)
         ' Set after the labels, so the TextChanged-driven preview already uses the new row's type,
-        ' name and allowed values. TextChanged fires only when the text actually differs.
+        ' name and allowed values. TextChanged fires only when the text actually differs, so an
+        ' equal text is recomputed here directly.
+        If txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDZUWEISUNG")).Text, "") Then Call Feldzuweisung_Textchange()
         txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDZUWEISUNG")).Text, "")
         Feldlänge = IntegerNotDBNull((DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDLAENGE")).Text), 0)
 

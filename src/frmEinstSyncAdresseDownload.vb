@@ -207,7 +207,8 @@ Public Class frmEinstSyncAdresseDownload
         chkGesperrt.Checked = BooleanNotDBnull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("GESPERRT")).Text, False)
         ' Setting the text raises TextChanged and recomputes the preview, so the ID, name, type,
         ' allowed values and Pflicht flag above must be loaded first. If the new text equals the
-        ' old one, TextChanged does not fire and the preview is not recomputed.
+        ' old one, TextChanged does not fire, so the preview is recomputed here directly.
+        If txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDZUWEISUNG")).Text, "") Then Call Feldzuweisung_Textchange()
         txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDZUWEISUNG")).Text, "")
         feldlaenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(HashSpaltenindex.Item("FELDLAENGE")).Text, 0)
         ' For example, NAME with type VARCHAR and length 40 gives "NAME - VARCHAR(40) :

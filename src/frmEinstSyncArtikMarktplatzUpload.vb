@@ -290,6 +290,7 @@ Public Class frmEinstSyncArtikMarktplatzUpload
         txtVorgabe.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(CInt(HashSpaltenindex("VORGABE"))).Text, "")
         chkGesperrt.Checked = BooleanNotDBnull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(CInt(HashSpaltenindex("GESPERRT"))).Text, False)
 
+        If txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(CInt(HashSpaltenindex("FELDZUWEISUNG"))).Text, "") Then Call Feldzuweisung_Textchange()
         txtFeldzuweisung.Text = StringNOTDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(CInt(HashSpaltenindex("FELDZUWEISUNG"))).Text, "")
 
         Laenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(CInt(HashSpaltenindex("FELDLAENGE"))).Text, 0)
