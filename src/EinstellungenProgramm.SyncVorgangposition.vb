@@ -442,7 +442,7 @@ Public Class frmEinstSyncVorgangposition
                 'Possiblevalues prüfen
                 If lblPossibleValues.Text.Trim <> "" Then
                     'Enthält die Liste gültige Inhalte
-                    Possiblevalues = Split(lblPossibleValues.Text.ToUpper, ",")
+                    Possiblevalues = Array.ConvertAll(Split(lblPossibleValues.Text.ToUpper, ","), Function(s As String) s.Trim)
                     If Array.IndexOf(Possiblevalues, Me.lblVorschau.Text.ToUpper) >= 0 Then
                         'Ist enthalten
                         lblPlausibilitätsprüfung.Visible = False

@@ -454,9 +454,9 @@ Public Class frmEinstSyncArtikMarktplatzUpload
                 lblVorschau.Text = Replacestr(LL19.LL.EvaluateExpression(Feldtest, Grafikfeld), "¶", vbCrLf)
                 If lblPossibleValues.Text.Trim <> "" Then
                     Dim tempStr() As String
-                    ' The allowed values are compared with the whole preview, ignoring case but
-                    ' not spaces. Example: "NEW,USED" accepts "used".
-                    tempStr = Split(lblPossibleValues.Text.ToUpper, ",")
+                    ' The allowed values are trimmed and compared with the whole preview, ignoring
+                    ' case. Example: "NEW, USED" accepts "used".
+                    tempStr = Array.ConvertAll(Split(lblPossibleValues.Text.ToUpper, ","), Function(s As String) s.Trim)
                     If Array.IndexOf(tempStr, lblVorschau.Text.ToUpper) >= 0 Then
                         lblPlausibilitätsprüfung.Visible = False
                     Else

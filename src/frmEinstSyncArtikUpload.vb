@@ -421,9 +421,9 @@ Public Class frmEinstSyncArtikUpload
 
                 If Not lblPossibleValues.Text.Trim = "" Then
                     ' PossibleValues is a comma-separated list compared without regard to case.
-                    ' Entries are not trimmed, so "A, B" only accepts "A" and " B". For example,
+                    ' Entries are trimmed, so "A, B" accepts "A" and "B". For example,
                     ' "STANDARD,REDUCED" accepts a preview of "standard".
-                    LL_Formel_Array = Split(lblPossibleValues.Text.ToUpper, ",")
+                    LL_Formel_Array = Array.ConvertAll(Split(lblPossibleValues.Text.ToUpper, ","), Function(s As String) s.Trim)
                     If Array.IndexOf(LL_Formel_Array, lblVorschau.Text.ToUpper) < 0 Then
                         lblPlausibilitätsprüfung.Text = "Der Vorschauwert ist ungültig." + vbCrLf + "Die möglichen Werte wären: " + vbCrLf + lblPossibleValues.Text
                         lblPlausibilitätsprüfung.Top = DGVFelder.Location.Y + DGVFelder.Height - 50

@@ -417,9 +417,9 @@ Public Class frmEinstSyncVorgang
 
                 'Plausibilitätsprüfung
                 If Me.lblPossibleValues.Text.Trim <> "" Then
-                    ' The match is exact and case-insensitive, and the parts are not trimmed. "DE,
-                    ' AT" yields "DE" and " AT", so a preview of AT is reported as invalid.
-                    Dim ValueArray() As String = Split(Me.lblPossibleValues.Text.ToUpper, ",")
+                    ' The match is exact and case-insensitive, and the parts are trimmed. "DE,
+                    ' AT" yields "DE" and "AT", so a preview of AT is accepted.
+                    Dim ValueArray() As String = Array.ConvertAll(Split(Me.lblPossibleValues.Text.ToUpper, ","), Function(s As String) s.Trim)
 
                     If Array.IndexOf(ValueArray, Me.lblVorschau.Text.ToUpper) < 0 Then
                         lblPlausibilitätsprüfung.Text = "Der Vorschauwert ist ungültig." & vbCrLf & "Die möglichen Werte wären: " & vbCrLf & Me.lblPossibleValues.Text
