@@ -590,6 +590,7 @@ Public Class frmEinstSyncVorgangposition
             Exit Sub
         End If
         Cursor.Current = Cursors.WaitCursor
+        FeldzuweisungSpeichern()
         ' Stops each row change from saving the previous field and from running the lock check.
         LupenFeldercheck = True
         For i As Integer = 0 To DGVFelder.Rows.Count - 1

@@ -354,6 +354,7 @@ Public Class frmEinstSyncArtikMarktplatzUpload
 
         If FBExecuteQueryWithParameter(sqlCmd).Result = False Then
             sqlCmd.Dispose()
+            Exit Sub
         End If
 
         sqlCmd.Dispose()
