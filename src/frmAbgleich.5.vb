@@ -796,12 +796,16 @@ Partial Public Class frmAbgleich
                                 BPArtikelLieferanten.KeyFieldCount = 1
 
                                 ' The loop walks this article's supplier rows until one has StdKz
-                                ' set. If none has, it ends on the first row past them or at Eof.
+                                ' set. If none has, it ends on the first row past them or at Eof,
+                                ' and an empty line is requested instead.
                                 If BPArtikelLieferanten.GotoKey() = True Then
                                     Do While BPArtikelLieferanten_ArtNr.AsString = ASID_Artnr And BPArtikelLieferanten.Eof = False
                                         If BPArtikelLieferanten.Fields("StdKz").AsBoolean = True Then Exit Do
                                         BPArtikelLieferanten.Next()
                                     Loop
+                                    If Not (BPArtikelLieferanten_ArtNr.AsString = ASID_Artnr And BPArtikelLieferanten.Eof = False) Then
+                                        ArtikelLLVariableOK = True
+                                    End If
                                 Else
                                     'Kein Standardlieferant eingetragen
                                     ArtikelLLVariableOK = True
