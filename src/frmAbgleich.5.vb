@@ -1089,7 +1089,7 @@ Partial Public Class frmAbgleich
                                 Protokoll.WriteEntry("Hersteller: " & TextAktueller_Hersteller & "(" & ManufactNameKey.Item(TextAktueller_Hersteller).ToString + ") wird zugewiesen.", 999)
                             End If
 
-                            If TextAktuelle_OEMHersteller <> "" Then
+                            If TextAktuelle_OEMHersteller.Trim <> "" Then
                                 If NeuerArtikel = True Then
                                     Sql_Befehl = Sql_Befehl & """OemManufacturerDBID"","
                                     WerteSQLBefehl = WerteSQLBefehl & ManufactNameKey.Item(TextAktuelle_OEMHersteller).ToString & ","
@@ -1099,7 +1099,7 @@ Partial Public Class frmAbgleich
                                 Protokoll.WriteEntry("OEMHersteller: " & TextAktuelle_OEMHersteller & "(" & ManufactNameKey.Item(TextAktuelle_OEMHersteller).ToString + ") wird zugewiesen.", 999)
                             End If
 
-                            If TextAktuelle_Warengruppe <> "" Then
+                            If TextAktuelle_Warengruppe.Trim <> "" Then
                                 If NeuerArtikel = True Then
                                     Sql_Befehl = Sql_Befehl & """GroupDBID"","
                                     WerteSQLBefehl = WerteSQLBefehl & WarengruppenIDs.Item(TextAktuelle_Warengruppe).ToString & ","
@@ -1112,7 +1112,7 @@ Partial Public Class frmAbgleich
                                 Protokoll.WriteEntryProcedure("Warengruppe1 hat keinen Inhalt.", 10)
                             End If
 
-                            If TextAktuelle_Warengruppe2 <> "" Then
+                            If TextAktuelle_Warengruppe2.Trim <> "" Then
                                 If NeuerArtikel = True Then
                                     Sql_Befehl = Sql_Befehl & """Group2DBID"","
                                     WerteSQLBefehl = WerteSQLBefehl & WarengruppenIDs.Item(TextAktuelle_Warengruppe2).ToString & ","
@@ -1121,7 +1121,7 @@ Partial Public Class frmAbgleich
                                 End If
                             End If
 
-                            If TextAktuelle_Warengruppe3 <> "" Then
+                            If TextAktuelle_Warengruppe3.Trim <> "" Then
                                 If NeuerArtikel = True Then
                                     Sql_Befehl = Sql_Befehl & """Group3DBID"","
                                     WerteSQLBefehl = WerteSQLBefehl & WarengruppenIDs.Item(TextAktuelle_Warengruppe3).ToString & ","
