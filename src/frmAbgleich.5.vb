@@ -1764,7 +1764,7 @@ Partial Public Class frmAbgleich
                                                 Sql_Befehl = "Select ""RelativePath"" from ""apImages"" where ""ApImageId""=" + WertString + ";"
                                                 Pic1RelPath = FBGetOneStringValue(Sql_Befehl, "", FB_CON_byzo)
                                                 Sql_Befehl = "update ""StockItem"" set ""Pic1RelPath""='" & Pic1RelPath & "',"
-                                                Sql_Befehl = Sql_Befehl & " ""PicturesLastModified""='" & Now.ToString() & "' where ""StockItem"".""ID"" = " & ArtikelASID.ToString & ";"
+                                                Sql_Befehl = Sql_Befehl & " ""PicturesLastModified""='" & Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' where ""StockItem"".""ID"" = " & ArtikelASID.ToString & ";"
                                                 FBExecuteSQLNonQuery(Sql_Befehl, FB_CON_byzo)
 
                                             End If
