@@ -1268,7 +1268,7 @@ Partial Public Class frmAbgleich
                                                 VarArtikelAusprägungenXML += "      <string>" + VariantenArtikel_Ausprägung_Name(AusprägungsCounter) + "</string>" + vbNewLine
                                                 VarArtikelAusprägungenXML += "    </key>" + vbNewLine
                                                 VarArtikelAusprägungenXML += "    <value>" + vbNewLine
-                                                VarArtikelAusprägungenXML += "      <string>" + VariantenArtikel_Ausprägung_WERT(AusprägungsCounter) + "</string>" + vbNewLine
+                                                VarArtikelAusprägungenXML += "      <string>" + VariantenArtikel_Ausprägung_WERT(AusprägungsCounter).Replace("&", "&amp;").Replace("<", "&lt;") + "</string>" + vbNewLine
                                                 VarArtikelAusprägungenXML += "    </value>" + vbNewLine
                                                 VarArtikelAusprägungenXML += "  </item>" + vbNewLine
 
