@@ -306,7 +306,9 @@ Partial Public Class frmAbgleich
                                 BGWUP_LagerUndUmsatz.WorkerSupportsCancellation = True
 
                             End If
+                            Dim AnzahlAbbruchKlicks As Integer = Abbruch_Angefordert_Counter
                             Artikelabgleich_Abbruch()
+                            Abbruch_Angefordert_Counter = AnzahlAbbruchKlicks
 
                         End If
                     Else
