@@ -939,6 +939,7 @@ Module mdlSync
 
         Catch ex As Exception
             FB_EXECUTE = False
+            rs = Nothing
 
         End Try
 
