@@ -311,7 +311,7 @@ Partial Public Class frmAbgleich
             ' range above.
             TabellenVergleich.Prüfdatum_String = CStr(Ltzaenderungsdatum)
 
-            BP_AS_DBCompare(TabellenVergleich)
+            If BP_AS_DBCompare(TabellenVergleich) = False Then Verbindungsfehler = True
             Protokoll.WriteEntryProcedure("Zeit für Schritt 2 (nach Vergleich):" + SchrittStopuhr.ElapsedMilliseconds.ToString, 10)
             SchrittStopuhr.Reset()
             SchrittStopuhr.Start()
