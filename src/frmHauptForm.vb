@@ -131,6 +131,7 @@ Public Class frmHauptForm
                         Updatecheck.Silent = False
                         Ergebnis = FCheckforUpdates.ShowDialog()
                     End If
+                    FCheckforUpdates.Dispose()
                 End If
                 LoeschListeCheck()
             End If
@@ -476,7 +477,7 @@ Public Class frmHauptForm
         Dim Ergebnis As DialogResult
         Dim FCheckforUpdates As New FrmCheckforUpdates()
         Ergebnis = FCheckforUpdates.ShowDialog()
-
+        FCheckforUpdates.Dispose()
 
     End Sub
 
