@@ -345,7 +345,13 @@ Public NotInheritable Class frmInfo
                             Catch ex As Exception
 
                             End Try
-                            BPVorgangpositionArchiv.Next()
+                            If BPVorgangpositionArchiv.Fields(AuctionFeldBPVP).AsString = BestellWENummer Then
+                                BPVorgangpositionArchiv.Next()
+                            Else
+                                BPVorgangpositionArchiv.SetKey()
+                                BPVorgangpositionArchiv.Fields(AuctionFeldBPVP).AsString = BestellWENummer
+                                If Not BPVorgangpositionArchiv.GotoKey Then Exit Do
+                            End If
                         Loop
                     End If
 
