@@ -1019,10 +1019,17 @@ Module mdlBPKonstBilder
                         If BPAdressen.GotoKey = False Then
                             Return False
                         End If
-                    Else
+                    ElseIf BPBild.SET_IDFeld <> "" Then
                         BPAdressenFTP.Indices.Item("Nr").Select()
                         BPAdressenFTP.SetKey()
                         BPAdressenFTP.Fields.Item("AdrNr").AsString = BPBild.SET_IDFeld
+                        If BPAdressenFTP.GotoKey = False Then
+                            Return False
+                        End If
+                    Else
+                        BPAdressenFTP.Indices.Item("ID").Select()
+                        BPAdressenFTP.SetKey()
+                        BPAdressenFTP.Fields.Item("ID").AsInteger = BPBild.SET_BPID
                         If BPAdressenFTP.GotoKey = False Then
                             Return False
                         End If
@@ -1047,10 +1054,17 @@ Module mdlBPKonstBilder
                         If BPArtikelkategorien.GotoKey = False Then
                             Return False
                         End If
-                    Else
+                    ElseIf BPBild.SET_IDFeld <> "" Then
                         BPArtikelkategorienFTP.Indices.Item("Nr").Select()
                         BPArtikelkategorienFTP.SetKey()
                         BPArtikelkategorienFTP.Fields.Item("Nr").AsInteger = CInt(BPBild.SET_IDFeld)
+                        If BPArtikelkategorienFTP.GotoKey = False Then
+                            Return False
+                        End If
+                    Else
+                        BPArtikelkategorienFTP.Indices.Item("ID").Select()
+                        BPArtikelkategorienFTP.SetKey()
+                        BPArtikelkategorienFTP.Fields.Item("ID").AsInteger = BPBild.SET_BPID
                         If BPArtikelkategorienFTP.GotoKey = False Then
                             Return False
                         End If
