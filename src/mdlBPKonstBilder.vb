@@ -814,7 +814,7 @@ Module mdlBPKonstBilder
                     Meldung = "png Bild ist verlinkt auf Freigabename (" & BPBilder_image.LinkFileName & ")"
                 Case ".ICO"
                     BPBild.GET_Bildtyp = BPBildType.ICON
-                    BPBild.GET_Endung = "ico"
+                    BPBild.GET_Endung = "jpg"
                     Meldung = "ico Bild ist verlinkt auf Freigabename (" & BPBilder_image.LinkFileName & ")"
                 Case Else
                     BPBild.GET_Bildtyp = BPBildType.JPG
