@@ -809,7 +809,13 @@ Ansprechpartner_RE:
                                 Meldung = "LiAnschrift:(" & rDataRow.Item("Feldname").ToString & ")(INTEGER): " & vbCrLf & ex.Message & vbCrLf & "Kann die Formel: " & rDataRow.Item("Feldzuweisung").ToString & " nicht auswerten!"
                                 Protokoll.WriteErrorEntry(Meldung)
                             End Try
-                            If rDataRow.Item("Feldname").ToString.ToUpper = "LAND" Then rBpLand_Li = IntegerNotDBNull(LL19.LL.EvaluateExpression(TempString, True), 0)
+                            If rDataRow.Item("Feldname").ToString.ToUpper = "LAND" Then
+                                Try
+                                    rBpLand_Li = IntegerNotDBNull(LL19.LL.EvaluateExpression(TempString, True), 0)
+                                Catch
+                                    rBpLand_Li = 0
+                                End Try
+                            End If
 
                         Case "DOUBLE", "NUMERIC"
                             Try
