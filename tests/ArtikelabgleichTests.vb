@@ -214,6 +214,9 @@ Public Class ArtikelabgleichTests
         ErpArtikel("J15A-V", "T-Shirt", variante:=True)
         ErpArtikel("J15A-V-R", "T-Shirt rot", hauptartikel:="J15A-V", menge:=4)
         BPArtikel.Edit() : BPArtikel.Fields("ArtAusPVarBez1").AsString = "rot" : BPArtikel.Post()
+        ErpArtikel("J15A-W", "Tuch", variante:=True)
+        ErpArtikel("J15A-W-S", "Tuch gestreift", hauptartikel:="J15A-W", menge:=2)
+        BPArtikel.Edit() : BPArtikel.Fields("ArtAusPVarBez1").AsString = "schwarz & weiß" : BPArtikel.Post()
         ErpArtikel("J15A-A3", "Kanne (schon im Shop)", menge:=1)
         ShopWert("delete from ""StockItem"" where ""RefCode"" starting with 'J15A-'")
         Dim alteID = CInt(ShopWert("insert into ""StockItem"" (""RefCode"") values ('J15A-A3') returning ""ID"""))
@@ -263,6 +266,11 @@ Public Class ArtikelabgleichTests
             Assert.Equal(idV, CInt(ShopWert("select ""ParentStockItemDBID"" from ""StockItem"" where ""RefCode""='J15A-V-R'")))
             Assert.Equal("rot", ShopWert("select ""VariationName"" from ""StockItem"" where ""RefCode""='J15A-V-R'"))
             Assert.Equal(1, CInt(ShopWert("select ""VariationsCount"" from ""StockItem"" where ""ID""=@p0", idV)))
+            ' Eine Ausprägung mit & bleibt gültiges XML, beim Hauptartikel wie bei der Variante.
+            Dim specs = System.Xml.Linq.XDocument.Parse(CStr(ShopWert("select ""VariationSpecs"" from ""StockItem"" where ""RefCode""='J15A-W'")))
+            Assert.Contains("schwarz & weiß", specs.Descendants("ValueName").Select(Function(v) v.Value))
+            Dim daten = System.Xml.Linq.XDocument.Parse(CStr(ShopWert("select ""VariationSpecificsData"" from ""StockItem"" where ""RefCode""='J15A-W-S'")))
+            Assert.Contains("schwarz & weiß", daten.Descendants("string").Select(Function(v) v.Value))
             ' der schon vorhandene Shopartikel: geändert, seine ID steht in büro+ (AucWebID, auch in der Datei)
             Assert.Equal("Kanne (schon im Shop)", ShopWert("select ""Brand"" from ""StockItem"" where ""ID""=@p0", alteID))
             BPArtikel.Indices("Nr").Select() : BPArtikel.SetKey() : BPArtikel.Fields("ArtNr").AsString = "J15A-A3"

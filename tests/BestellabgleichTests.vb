@@ -177,6 +177,12 @@ Public Class BestellabgleichTests
             Application.DoEvents()
             Dim fenster = Global.BrareNo.My.MyProject.Forms.frmAdressDubletten
             Dim links = FBDataset.Tables("Dubletten")
+            ' Eine büro+ Adresse gilt nur für die Shop-Adresse, zu der sie gewählt wurde.
+            Klicken(fenster.DGVByzo, Zeile(links, doraAdresse))
+            Klicken(fenster.DGVBP, 0)
+            Klicken(fenster.DGVByzo, Zeile(links, dieterAdresse))
+            fenster.cmdNeuerAsp.PerformClick()
+            Assert.Contains("Bitte erst die Adresse vom büro+ auswählen.", m.ToString)
             ' Dora wird der büro+ Adresse als Ansprechpartner zugewiesen
             Klicken(fenster.DGVByzo, Zeile(links, doraAdresse))
             Klicken(fenster.DGVBP, 0)

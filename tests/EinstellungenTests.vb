@@ -329,6 +329,12 @@ Public Class EinstellungenTests
         s.txtSMTPAbsender.Text = "brareno@firma.example"
         s.txtSMTPEmpfaenger.Text = "anwender@firma.example"
 
+        ' ein Port, der keine Zahl ist, wird gemeldet
+        s.txtSMTPPort.Text = "25a"
+        s.cmdMailTest.PerformClick()
+        Assert.Equal("Der SMTP Port ist keine gültige Zahl. Der Standard Port ist 25", s.lblSMTPVerbindungMeldung.Text)
+        s.txtSMTPPort.Text = port.ToString
+
         ' noch kein Mailserver: die Fehlermeldung ist nach dem Blinken zu sehen
         s.cmdMailTest.PerformClick()
         Warten(1500)

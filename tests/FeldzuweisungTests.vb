@@ -118,6 +118,16 @@ Public Class FeldzuweisungTests
         Finally
             s.Close()
         End Try
+        ' Ohne Marktplatz: Schließen lässt Layout und Demoartikel der Seite „Artikel Upload“ stehen.
+        FBSetProgrammParameter("UsedSiteID", FBProgramParameterType.STRING, "", "APPPARAMETER", Nothing)
+        Try
+            Using m As New Meldungen()
+                Oeffnen(Of frmEinstSyncArtikMarktplatzUpload)("frmEinstSyncArtikMarktplatzUpload").Close()
+            End Using
+            Assert.Equal("J13T-1", FBGetProgrammParameter("BPVORSCHAUDEMOARTIKNR", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+        Finally
+            FBSetProgrammParameter("UsedSiteID", FBProgramParameterType.STRING, "77*", "APPPARAMETER", Nothing)
+        End Try
     End Sub
 
     <Fact>
@@ -254,6 +264,13 @@ Public Class FeldzuweisungTests
                 Assert.Contains("Condition", m.ToString())
                 Assert.DoesNotContain("RefCode", m.ToString())
             End Using
+            ' Eine getippte Formel, ohne danach die Zeile zu wechseln: „Alle prüfen“ speichert sie zuerst.
+            s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "RefCode"))
+            s.txtFeldzuweisung.Text = "ARTIKEL.ArtNr+"""""
+            Using m As New Meldungen()
+                s.cmdCheckAllForErrors.PerformClick()
+            End Using
+            Assert.Equal("ARTIKEL.ArtNr+"""" | ARTIKEL.ArtNr", Gespeichert("RefCode", "StockItem"))
             s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "Condition"))
             s.txtFeldzuweisung.Text = ""
             s.DGVTabellenfelderClick(Zelle(s.DGVFelder, "RefCode"))

@@ -339,7 +339,11 @@ Public Class HauptfensterTests
             Hauptfenster.ToolStripMenuItemLöschliste.PerformClick()
             Assert.IsType(Of frmDeleteList)(AnzeigeFormular)
             Assert.True(AnzeigeFormular.Visible)
+            ' Das eingebettete Fenster endet über der Statusleiste.
+            Dim lage = AnzeigeFormular.Bounds.ToString & " " & Hauptfenster.ClientSize.ToString
+            Dim passt = AnzeigeFormular.Bottom <= Hauptfenster.ClientSize.Height - Hauptfenster.StatusStrip.Height
             AnzeigeFormular.Close()
+            Assert.True(passt, lage)
             Assert.True(Hauptfenster.ToolStripMenuItemInfo.Enabled)
         Finally
             FBExecuteSQLNonQuery("delete from SYNC_A_ARTIKEL where ID = 91202", Nothing)

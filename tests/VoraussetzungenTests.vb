@@ -98,6 +98,18 @@ Public Class VoraussetzungenTests
         Assert.True(CBool(FBGetProgrammParameter("PRECHECKOK", FBProgramParameterType.BOOLEAN, "APPPARAMETER", Nothing)))
         Assert.Equal(Today, CDate(FBGetProgrammParameter("DBSYNCDATUM", FBProgramParameterType.DATE, "APPPARAMETER", Nothing)))
 
+        ' Ein Bilderpfad, der nicht auf \web endet, ist eine Warnung: gelb, freigeschaltet bleibt es.
+        Dim bilderpfad = CStr(FBGetProgrammParameter("ASBilderpfad", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+        FBSetProgrammParameter("ASBilderpfad", FBProgramParameterType.STRING, Path.Combine(Environment.GetEnvironmentVariable("BRARENO_TESTORDNER"), "vp-bilder"), "APPPARAMETER", Nothing)
+        Try
+            ereignisse = Pruefen(freischaltung)
+        Finally
+            FBSetProgrammParameter("ASBilderpfad", FBProgramParameterType.STRING, bilderpfad, "APPPARAMETER", Nothing)
+        End Try
+        Assert.True(freischaltung = "Warnungen!", freischaltung & vbLf & String.Join(vbLf, ereignisse))
+        Assert.Contains("Der Bilderpfad endet nicht mit \WEB - bitte sicherstellen, dass auch der richtige Pfad angesprochen wird!", ereignisse)
+        Assert.True(CBool(FBGetProgrammParameter("PRECHECKOK", FBProgramParameterType.BOOLEAN, "APPPARAMETER", Nothing)))
+
         ' Lücke: eine Kopie der ERP-Daten, in der der Tabelle Adressen das Feld AucWebKz fehlt.
         Dim daten = ErpDaten
         Dim luecke = Path.Combine(Environment.GetEnvironmentVariable("BRARENO_TESTORDNER"), "vp-bpnt-luecke")
