@@ -16,7 +16,7 @@ Public Class FormelTests
         Assert.Equal("", ConvertRTF2HTML("", "TRUE"))
     End Sub
 
-    ' Die Vorgaben, die mdlBrareNo.9.vb (Datenbank_auf_updates_pruefen) in FELDZUWEISUNGEN schreibt,
+    ' Die Vorgaben, die mdlBrareNo.Datenbankupdate.vb (Datenbank_auf_updates_pruefen) in FELDZUWEISUNGEN schreibt,
     ' so wie sie nach dem SQL-Update in der Tabelle stehen.
     Private Const HerstellerVorgabe = "if(ARTIKEL.HstAdrNr='','<STANDARD>',if(ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg='','<STANDARD>',ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg))"
     Private Const OemHerstellerVorgabe = "if(ARTIKEL.HstAdrNr<>'',ARTIKEL_HSTADRNR_ADRESSEN.SuchBeg)"
