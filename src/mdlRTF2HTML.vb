@@ -3,7 +3,7 @@ Imports System.Text
 Module mdlRTF2HTML
 
 
-    Public Function ConvertRTF2HTML(RTFtext As String, Optional RTFNOFONT As String = "") As String
+    Public Function ConvertRTF2HTML(RTFtext As String, Optional SchriftartUebernehmen As String = "") As String
         '#ModelId0049
         If RTFtext = "" Then Return ""
         Dim return_html As String
@@ -17,10 +17,10 @@ Module mdlRTF2HTML
         rtfConv.OutputFormat = CType(2, RtfToHtml.eOutputFormat)
         rtfConv.HtmlParts = CType(1, RtfToHtml.eHtmlParts)
         rtfConv.TextStyle.InlineCSS = True
-        If RTFNOFONT = "" Then
+        If SchriftartUebernehmen = "" Then
             If CBool(FBHashGetProgrammParameter("RTFNOFONT", FBProgramParameterType.BOOLEAN)) Then rtfConv.TextStyle.Font = CType(1, RtfToHtml.eFont)
         Else
-            If RTFNOFONT.ToUpper = "FALSE" Then rtfConv.TextStyle.Font = CType(1, RtfToHtml.eFont)
+            If SchriftartUebernehmen.ToUpper = "FALSE" Then rtfConv.TextStyle.Font = CType(1, RtfToHtml.eFont)
         End If
 
         rtfConv.Encoding = CType(19, RtfToHtml.eEncoding)
