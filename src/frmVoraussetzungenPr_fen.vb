@@ -270,7 +270,7 @@ Public Class frmVoraussetzungenPrüfen
 
         Dim BGWPrecheck_Eintrag8 As Double
         Dim Versandvorgangart As Integer
-        Dim SQLServer_NET_Desintegration As Boolean
+        Dim Felderweiterung_freigeschaltet As Boolean
         Dim sqlstring As String
         Dim datenbankname As String
         Dim einezahl As Int32
@@ -295,7 +295,7 @@ Public Class frmVoraussetzungenPrüfen
         datenbankname = ""
         einezahl = 0
         BGWPrecheck_Eintrag8 = 0
-        SQLServer_NET_Desintegration = False
+        Felderweiterung_freigeschaltet = False
         BPCHECK_Tabellenwert = 0
         iZ = 0
         aNumber = 0
@@ -431,22 +431,22 @@ Public Class frmVoraussetzungenPrüfen
             aNumber += 1
 
             ' The case labels must match the uppercased entries of TestA, including the umlaut in
-            ' "VORGÄNGE". An entry that matches no case leaves SQLServer_NET_Desintegration at the
+            ' "VORGÄNGE". An entry that matches no case leaves Felderweiterung_freigeschaltet at the
             ' value from the previous iteration.
             Select Case DGVBPCheck_Eintrag_E.ToUpper
                 Case "ADRESSEN"
-                    SQLServer_NET_Desintegration = BPFieldExists(BPTabellenname_Auswahl.ADRESSEN, "AucWebKz")
+                    Felderweiterung_freigeschaltet = BPFieldExists(BPTabellenname_Auswahl.ADRESSEN, "AucWebKz")
                 Case "ANSCHRIFTEN"
-                    SQLServer_NET_Desintegration = BPFieldExists(BPTabellenname_Auswahl.ANSCHRIFTEN, "AucWebID")
+                    Felderweiterung_freigeschaltet = BPFieldExists(BPTabellenname_Auswahl.ANSCHRIFTEN, "AucWebID")
                 Case "ARTIKEL"
-                    SQLServer_NET_Desintegration = BPFieldExists(BPTabellenname_Auswahl.ARTIKEL, "AucWebKz")
+                    Felderweiterung_freigeschaltet = BPFieldExists(BPTabellenname_Auswahl.ARTIKEL, "AucWebKz")
                 Case "VORGÄNGE"
-                    SQLServer_NET_Desintegration = BPFieldExists(BPTabellenname_Auswahl.VORGANG, "AucWebID")
+                    Felderweiterung_freigeschaltet = BPFieldExists(BPTabellenname_Auswahl.VORGANG, "AucWebID")
                 Case "VORGÄNGEARCHIV"
-                    SQLServer_NET_Desintegration = BPFieldExists(BPTabellenname_Auswahl.VORGANGARCHIV, "AucWebID")
+                    Felderweiterung_freigeschaltet = BPFieldExists(BPTabellenname_Auswahl.VORGANGARCHIV, "AucWebID")
             End Select
 
-            If Not SQLServer_NET_Desintegration Then
+            If Not Felderweiterung_freigeschaltet Then
                 Meldung = "eBay Felderweiterung (" & DGVBPCheck_Eintrag_E & ") ist NICHT freigeschaltet."
                 BGWPCHVars.Ampel = Ampel.rot
                 BGWPCHVars.Grad = 2
