@@ -16,7 +16,7 @@ Partial Module mdlFBDatenbank
         Tablename = UCase(Tablename)
 
         ' Defintion der Variablen
-        Dim Kaufmannsanzahl As Integer
+        Dim Datenwert As Integer
         Dim Zaehler As Integer
         Dim befehl_text As String
 
@@ -81,7 +81,7 @@ Partial Module mdlFBDatenbank
 
         ' holen der Daten
         Try
-            Kaufmannsanzahl = IntegerNotDBNull(myCommand1.ExecuteScalar, 0)
+            Datenwert = IntegerNotDBNull(myCommand1.ExecuteScalar, 0)
             ' Datentyp ist integer
         Catch ex As Exception
             ' 18.09.2012
@@ -106,7 +106,7 @@ Partial Module mdlFBDatenbank
             End If
 
             ' Any error yields 0, which callers cannot tell apart from a stored 0.
-            Kaufmannsanzahl = 0
+            Datenwert = 0
         End Try
         Try
             myCommand1.Dispose()
@@ -114,7 +114,7 @@ Partial Module mdlFBDatenbank
         End Try
         FB_EXECUTE = False
 
-        Return Kaufmannsanzahl
+        Return Datenwert
 
     End Function
 
