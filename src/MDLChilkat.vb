@@ -1278,12 +1278,12 @@ Module mdlChilkat
             myErrorText = ""
         Else
             Dim success As Boolean
-            Dim TestPortMapping3 As Boolean = True
+            Dim AufThreadsWarten As Boolean = True
             Try
                 ' Shutdown order is stop accepting, then drop the clients, then close the tunnel.
                 ' The first failing step stops the sequence and returns its LastErrorText. True
                 ' makes StopAccepting and CloseTunnel wait for the background thread.
-                success = ChilKatSSHTunnel.StopAccepting(TestPortMapping3)
+                success = ChilKatSSHTunnel.StopAccepting(AufThreadsWarten)
             Catch ex As Exception
                 success = False
             End Try
@@ -1309,7 +1309,7 @@ Module mdlChilkat
 
                 Else
                     Try
-                        success = ChilKatSSHTunnel.CloseTunnel(TestPortMapping3)
+                        success = ChilKatSSHTunnel.CloseTunnel(AufThreadsWarten)
                     Catch ex As Exception
                         success = False
                     End Try
