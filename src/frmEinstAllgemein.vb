@@ -231,26 +231,26 @@ Public Class frmEinstAllgemein
 
     Private Sub frmEinstAllgemein_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         'Drag and Drop verhindern
-        Dim igender As PureComponents.EntrySet.Lists.NodeEnumerator = TVDatenbankzugriff.Nodes.GetEnumerator
+        Dim Knotenaufzaehler As PureComponents.EntrySet.Lists.NodeEnumerator = TVDatenbankzugriff.Nodes.GetEnumerator
         Dim Knoten As PureComponents.EntrySet.Lists.Node
 
 
-        Do While igender.MoveNext
-            Knoten = igender.Current
+        Do While Knotenaufzaehler.MoveNext
+            Knoten = Knotenaufzaehler.Current
             Knoten.AllowDrag = False
             Knoten.AllowDrop = False
         Loop
 
-        igender = TVSync.Nodes.GetEnumerator
-        Do While igender.MoveNext
-            Knoten = igender.Current
+        Knotenaufzaehler = TVSync.Nodes.GetEnumerator
+        Do While Knotenaufzaehler.MoveNext
+            Knoten = Knotenaufzaehler.Current
             Knoten.AllowDrag = False
             Knoten.AllowDrop = False
         Loop
 
-        igender = TVWartung.Nodes.GetEnumerator
-        Do While igender.MoveNext
-            Knoten = igender.Current
+        Knotenaufzaehler = TVWartung.Nodes.GetEnumerator
+        Do While Knotenaufzaehler.MoveNext
+            Knoten = Knotenaufzaehler.Current
             Knoten.AllowDrag = False
             Knoten.AllowDrop = False
         Loop
