@@ -91,15 +91,15 @@ Public Class FrmEinstReorgBPSpeedtest
 
         Dim worker As BackgroundWorker = CType(sender, BackgroundWorker)
         Dim br As Integer
-        Dim tena As Integer
+        Dim AnzahlDatensaetze As Integer
         Dim BGWProgress As New BGWProgress
         Dim tl As Double
         Dim tc As Long
         Dim timer As New Stopwatch
 
         ''Kopf aufbauen
-        tena = CType(e.Argument, Integer)
-        Meldung = "BPSpeedtest mit " & tena.ToString & " Datensätzen gestartet: " & Now & vbNewLine & "--------------"
+        AnzahlDatensaetze = CType(e.Argument, Integer)
+        Meldung = "BPSpeedtest mit " & AnzahlDatensaetze.ToString & " Datensätzen gestartet: " & Now & vbNewLine & "--------------"
 
         BGWProgress.Art = BGWProgressArt.MELDUNG
         BGWProgress.Meldung = Meldung
@@ -135,7 +135,7 @@ Public Class FrmEinstReorgBPSpeedtest
         'Anlegen der Testdatensätze
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         Dim listArtikel As New List(Of String)
-        For br = 1 To tena
+        For br = 1 To AnzahlDatensaetze
             Try
                 ' The number is listed before Append, so the delete loop also tries records whose
                 ' Post failed; GotoKey then finds nothing and the record is skipped.
@@ -156,10 +156,10 @@ Public Class FrmEinstReorgBPSpeedtest
             If (br Mod 100 = 0) Then
                 BGWProgress.Art = BGWProgressArt.FORTSCHRITTSANZEIGE
                 BGWProgress.Counter = br
-                BGWProgress.Rekordanzahl = tena
+                BGWProgress.Rekordanzahl = AnzahlDatensaetze
                 ' Dividing with / yields a Double before CInt rounds it, so 100 of 250 records
                 ' reports 40 percent.
-                worker.ReportProgress(CInt((br * 100) / tena), BGWProgress)
+                worker.ReportProgress(CInt((br * 100) / AnzahlDatensaetze), BGWProgress)
                 If worker.CancellationPending Then
                     e.Cancel = True
                     Exit Sub
@@ -191,8 +191,8 @@ Public Class FrmEinstReorgBPSpeedtest
             If (br Mod 100 = 0) Then
                 BGWProgress.Art = BGWProgressArt.FORTSCHRITTSANZEIGE
                 BGWProgress.Counter = br
-                BGWProgress.Rekordanzahl = tena
-                worker.ReportProgress(CInt((br * 100) / tena), BGWProgress)
+                BGWProgress.Rekordanzahl = AnzahlDatensaetze
+                worker.ReportProgress(CInt((br * 100) / AnzahlDatensaetze), BGWProgress)
                 If worker.CancellationPending Then
                     e.Cancel = True
                     Exit Sub
@@ -207,7 +207,7 @@ Public Class FrmEinstReorgBPSpeedtest
         ' Total time is create plus delete, e.g. 8000 ms + 3000 ms = 11000 ms, the figure compared
         ' with the reference values.
         tl = tc + tl2
-        Meldung = tena.ToString & " Artikeldatensätze angelegt und gleich wieder gelöscht: " & tl.ToString & " ms"
+        Meldung = AnzahlDatensaetze.ToString & " Artikeldatensätze angelegt und gleich wieder gelöscht: " & tl.ToString & " ms"
 
         BGWProgress.Art = BGWProgressArt.MELDUNG
         BGWProgress.Meldung = Meldung
