@@ -233,17 +233,17 @@ Module mdlLL_Felder
     End Sub
 
     Public Function CheckInternetZeit() As String
-        Dim ZBW As DateTime = Atomzeit("europe.pool.ntp.org")
-        Dim ZPC = Now
+        Dim Internetzeit As DateTime = Atomzeit("europe.pool.ntp.org")
+        Dim LokaleZeit = Now
         Meldung = ""
         ' DateTime.MinValue marks that no internet time was obtained.
-        If ZBW <> DateTime.MinValue Then
-            Dim tsdifferenz As Long = ZeitdifferenzZweiUhrzeiten(ZBW, ZPC)
+        If Internetzeit <> DateTime.MinValue Then
+            Dim tsdifferenz As Long = ZeitdifferenzZweiUhrzeiten(Internetzeit, LokaleZeit)
             ' The threshold of 20 must stay in step with the 20 seconds named in the message.
             If tsdifferenz > 20 Then
                 Meldung = "Die Uhrzeit dieses Rechners weicht um mehr als 20 Sekunden von der tatsächlichen Uhrzeit ab."
                 Meldung &= vbCrLf
-                Meldung &= "Internetzeit: " & ZBW.ToString & " - lokale Zeit: " & ZPC
+                Meldung &= "Internetzeit: " & Internetzeit.ToString & " - lokale Zeit: " & LokaleZeit
                 Protokoll.WriteEntryProcedure(Meldung, 999)
             End If
         Else
