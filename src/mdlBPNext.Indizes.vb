@@ -176,21 +176,21 @@ Partial Module mdlBPNext
     ''' failed.
     ''' </summary>
     Public Function BPAppendDataError(ByVal Tabname As BPTabellenname_Auswahl, ByVal Fehlermeldung As String) As Boolean
-        Dim TabnameA_Zvm As String
+        Dim Tabellenbezeichnung As String
         BPAppendDataError = True
 
         Select Case Tabname
             Case BPTabellenname_Auswahl.ARTIKEL
-                TabnameA_Zvm = "Artikel"
+                Tabellenbezeichnung = "Artikel"
             Case BPTabellenname_Auswahl.ARTIKELLIEFERANTEN
-                TabnameA_Zvm = "Artikellieferanten"
+                Tabellenbezeichnung = "Artikellieferanten"
             Case Else
                 ' Only used in the message text.
-                TabnameA_Zvm = "???"
+                Tabellenbezeichnung = "???"
         End Select
 
         If BPTransactionStarted = True Then
-            Meldung = "Ein Fehler ist aufgetreten beim Versuch einen Datensatz in der Tabelle: " & TabnameA_Zvm & " hinzuzufügen / zu editieren. Die Fehlermeldung lautet: " & vbNewLine
+            Meldung = "Ein Fehler ist aufgetreten beim Versuch einen Datensatz in der Tabelle: " & Tabellenbezeichnung & " hinzuzufügen / zu editieren. Die Fehlermeldung lautet: " & vbNewLine
             Meldung = Meldung & vbNewLine
             Meldung = Meldung & Fehlermeldung & vbNewLine & vbNewLine
             Meldung = Meldung & "Wenn Sie nun fortsetzen kann es zu falschen Datensätzen im " & BPProgrammversion & " kommen." & vbNewLine
