@@ -256,7 +256,7 @@ Public Class frmEinstSyncArtikMarktplatzUpload
         Dim GehMehEinheit As Boolean = True
         Dim FBST As String = ""
         Dim Laenge As Integer = 0
-        Dim Testvariable As String = ""
+        Dim StatusText As String = ""
         Dim TestvariableFelder(2) As String
 
         ' lblID still holds the previous row's ID here, so its assignment is saved before the
@@ -296,14 +296,14 @@ Public Class frmEinstSyncArtikMarktplatzUpload
         Laenge = IntegerNotDBNull(DGVFelder.Rows(Zelle.Cell.Row.Index).Cells(CInt(HashSpaltenindex("FELDLAENGE"))).Text, 0)
 
         'Spaltennamen Ok... Feldnamen dann setzen entsprechend
-        Testvariable = lblFeldname.Text & " - " & lblFeldTyp.Text
+        StatusText = lblFeldname.Text & " - " & lblFeldTyp.Text
         ' Example: Feldname Title, type String, length 80, description "Listing title" gives
         ' "Title - String(80) : Listing title".
         If Laenge > 0 Then
-            Testvariable &= "(" & Laenge.ToString & ")"
+            StatusText &= "(" & Laenge.ToString & ")"
         End If
-        Testvariable &= " : " & lblFeldbeschreibung.Text
-        If chkGesperrt.Checked = True Then Testvariable &= " Das Feld ist gesperrt - eine andere Zuweisung zu hinterlegen ist nicht möglich!"
+        StatusText &= " : " & lblFeldbeschreibung.Text
+        If chkGesperrt.Checked = True Then StatusText &= " Das Feld ist gesperrt - eine andere Zuweisung zu hinterlegen ist nicht möglich!"
         Select Case Ist_Pflichtfeld
             Case False
                 If txtFeldzuweisung.Text.Trim = "" Then
@@ -319,8 +319,8 @@ Public Class frmEinstSyncArtikMarktplatzUpload
                 End If
         End Select
 
-        DGVFelder.StatusRowText = Testvariable
-        DGVFelder.HeaderText = Testvariable
+        DGVFelder.StatusRowText = StatusText
+        DGVFelder.HeaderText = StatusText
 
         If LupenFeldercheck = False Then Formular_CheckGesperrt()
 
