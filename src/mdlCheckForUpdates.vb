@@ -29,23 +29,23 @@ Module mdlCheckForUpdates
 
         sUrl = sUrl & "?prgversion=" & AktuelleVersion.ToString
 
-        Dim ToHttp As String
+        Dim Antwort As String
         Try
-            ToHttp = ChilKatHTTP.QuickGetStr(sUrl)
-        Catch exNetto As Exception
-            Protokoll.WriteEntry("CheckForUpdate: " & exNetto.Message & vbCrLf & sUrl, 999)
+            Antwort = ChilKatHTTP.QuickGetStr(sUrl)
+        Catch ex As Exception
+            Protokoll.WriteEntry("CheckForUpdate: " & ex.Message & vbCrLf & sUrl, 999)
             CheckForUpdate = False
             Exit Function
         End Try
 
-        If IsNothing(ToHttp) Then
+        If IsNothing(Antwort) Then
             Protokoll.WriteErrorEntry("CheckForUpdate: Fehler beim Versuch die aktuelle Version rauszufinden" & vbCrLf & sUrl)
             Return (False)
         End If
 
         ' Exact, case-sensitive match. Any other body, including an error page, counts as an
         ' update.
-        If ToHttp = "Kein Update vorhanden" Then
+        If Antwort = "Kein Update vorhanden" Then
             CheckForUpdate = False
         Else
             CheckForUpdate = True
