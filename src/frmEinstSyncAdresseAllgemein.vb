@@ -24,14 +24,14 @@ Public Class frmEinstSyncAdresseAllgemein
 
         Dim Meldung As String = ""
         Dim sAdresse As String = ""
-        Dim deAuthor As DictionaryEntry
+        Dim Eintrag As DictionaryEntry
 
         Me.ComboBPAnspSelFeld_LI.Items.Clear()
         Me.ComboBPAnspSelFeld_RE.Items.Clear()
 
-        For Each deAuthor In BPSelFeldAnsprechpartner
+        For Each Eintrag In BPSelFeldAnsprechpartner
 
-            BPSelFeld = (CType(deAuthor.Value, BPSelFeldStruct))
+            BPSelFeld = (CType(Eintrag.Value, BPSelFeldStruct))
 
             sAdresse = "SEL" & BPSelFeld.SelNumber & " - " & BPSelFeld.Fieldinfo & " - " & BPSelFeld.Fieldtype.ToString
             'In Adr Combos eintragen
