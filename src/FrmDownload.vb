@@ -33,14 +33,14 @@ Public Class FrmDownload
 
         Dim tmpHtml As Chilkat.Http = New Chilkat.Http
 
-        Dim Ordner_für_Datei_ist_OK As String = ""
+        Dim Zielordner As String = ""
         Try
-            Ordner_für_Datei_ist_OK = Path.GetDirectoryName(lblZieldatei.Text.Trim())
+            Zielordner = Path.GetDirectoryName(lblZieldatei.Text.Trim())
         Catch ex2 As Exception
 
         End Try
 
-        If Not Directory.Exists(Ordner_für_Datei_ist_OK) Then
+        If Not Directory.Exists(Zielordner) Then
 
             atmp.Art = BGWProgressArt.FEHLER
             Meldung = "Beim Laden der Datei ist ein Fehler aufgetreten. Der Zielordner: '" & lblZieldatei.Text.Trim & "' ist nicht vorhanden."
