@@ -120,7 +120,7 @@ Partial Public Class frmAbgleich
                               ByVal Datenreihe As Integer)
 
         Dim Spalte_Meldung As Integer = 0
-        Dim Spalte_Eregnis As Integer = 0
+        Dim Spalte_Ereignis As Integer = 0
         Dim i As Integer = 0
         Dim bis As Integer = 0
         Dim index As Integer = 0
@@ -139,7 +139,7 @@ Partial Public Class frmAbgleich
         Next
         For j = DGV.Columns.Count - 1 To 0 Step -1
             If DGV.Columns.Item(j).Text = "EREIGNIS" Then
-                Spalte_Eregnis = j
+                Spalte_Ereignis = j
                 Exit For
             End If
         Next
@@ -158,7 +158,7 @@ Partial Public Class frmAbgleich
 
         For index = i To bis
 
-            If DGV.Rows.Item(index).Cells.Item(Spalte_Eregnis).ImageIndex > 0 Then Continue For
+            If DGV.Rows.Item(index).Cells.Item(Spalte_Ereignis).ImageIndex > 0 Then Continue For
 
             'Bestellung.. FEHLERsSTATUS ermitteln.
             Status = DGV.Rows.Item(index).Cells.Item(Spalte_Meldung).Text
@@ -167,21 +167,21 @@ Partial Public Class frmAbgleich
             ' the icon to 0.
             Select Case Status
                 Case "hellgrün"
-                    DGV.Rows.Item(index).Cells(Spalte_Eregnis).ImageIndex = 1
+                    DGV.Rows.Item(index).Cells(Spalte_Ereignis).ImageIndex = 1
                 Case "grün"
-                    DGV.Rows.Item(index).Cells(Spalte_Eregnis).ImageIndex = 2
+                    DGV.Rows.Item(index).Cells(Spalte_Ereignis).ImageIndex = 2
 
                 Case "hellgelb"
-                    DGV.Rows.Item(index).Cells(Spalte_Eregnis).ImageIndex = 3
+                    DGV.Rows.Item(index).Cells(Spalte_Ereignis).ImageIndex = 3
                 Case "gelb"
-                    DGV.Rows.Item(index).Cells(Spalte_Eregnis).ImageIndex = 4
+                    DGV.Rows.Item(index).Cells(Spalte_Ereignis).ImageIndex = 4
 
                 Case "hellrot"
-                    DGV.Rows.Item(index).Cells(Spalte_Eregnis).ImageIndex = 5
+                    DGV.Rows.Item(index).Cells(Spalte_Ereignis).ImageIndex = 5
                 Case "rot"
-                    DGV.Rows.Item(index).Cells(Spalte_Eregnis).ImageIndex = 6
+                    DGV.Rows.Item(index).Cells(Spalte_Ereignis).ImageIndex = 6
                 Case Else
-                    DGV.Rows.Item(index).Cells(Spalte_Eregnis).ImageIndex = 0
+                    DGV.Rows.Item(index).Cells(Spalte_Ereignis).ImageIndex = 0
             End Select
         Next
     End Sub
