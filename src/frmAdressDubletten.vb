@@ -283,14 +283,14 @@ Public Class frmAdressDubletten
 
     End Sub
     Private Sub DGVbyzo_CellClick(ByVal source As Object, ByVal e As LightGrid.CellClickEventArgs) Handles DGVByzo.CellClick
-        Dim Saver As Integer = 0
+        Dim SpalteID As Integer = 0
         Dim strSQL As String = ""
         lblASUserID.Text = ""
         lblBPAdrNr.Text = ""
         For Each LG As LightGridColumn In DGVByzo.Columns
 
             If LG.Text.ToUpper = "ID" Then
-                Saver = LG.Index
+                SpalteID = LG.Index
                 Exit For
             End If
 
@@ -298,8 +298,8 @@ Public Class frmAdressDubletten
 
         ' The ID column comes fifth in the select, so its index is above 0. An index of 0 would
         ' leave the label empty, and the handler would stop.
-        If Saver > 0 Then
-            lblASUserID.Text = StringNOTDBNull(DGVByzo.Rows(e.Cell.Row.Index).Cells(Saver).Text, "")
+        If SpalteID > 0 Then
+            lblASUserID.Text = StringNOTDBNull(DGVByzo.Rows(e.Cell.Row.Index).Cells(SpalteID).Text, "")
         End If
         If lblASUserID.Text = "" Then Exit Sub
 
@@ -720,17 +720,17 @@ Public Class frmAdressDubletten
 
     Private Sub DGVBP_CellClick(ByVal source As Object, ByVal e As LightGrid.CellClickEventArgs) Handles DGVBP.CellClick
         ' -1 means not found, because BPAdrNr can legitimately be the first column, at index 0.
-        Dim Saver As Integer = -1
+        Dim SpalteBPAdrNr As Integer = -1
 
         For Each LG As LightGridColumn In DGVBP.Columns
             If LG.Text.ToUpper = "BPADRNR" Then
-                Saver = LG.Index
+                SpalteBPAdrNr = LG.Index
                 Exit For
             End If
         Next
 
-        If Saver >= 0 Then
-            lblBPAdrNr.Text = StringNOTDBNull(DGVBP.Rows(e.Cell.Row.Index).Cells(Saver).Text, "")
+        If SpalteBPAdrNr >= 0 Then
+            lblBPAdrNr.Text = StringNOTDBNull(DGVBP.Rows(e.Cell.Row.Index).Cells(SpalteBPAdrNr).Text, "")
         End If
 
     End Sub
