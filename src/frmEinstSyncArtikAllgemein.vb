@@ -20,12 +20,12 @@ Public Class frmEinstSyncArtikAllgemein
     ''' setCheckedBoxes and Comboseleintragen read back.
     ''' </summary>
     Private Sub frmEinstSyncArtikAllgemein_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        Dim ZDSM As String
+        Dim Lagereintrag As String
         Dim SQL As String
         Dim SZD As String = ""
         Dim Temp As String = ""
         Dim LReihe As DataRow
-        ZDSM = ""
+        Lagereintrag = ""
         SQL = ""
 
         LBoxUsedSiteID.Items.Clear()
@@ -72,8 +72,8 @@ Public Class frmEinstSyncArtikAllgemein
         SQL = "select ""ID"",""Name"" from ""Stock"";"
         FBFillDataset("Stock", 230, "", SQL, "", FB_CON_byzo, Nothing)
         For Each LReihe In FBDataset.Tables("Stock").Rows
-            ZDSM = LReihe("Id").ToString & " - " & LReihe("Name").ToString
-            ComboASStandardlager.Items.Add(ZDSM)
+            Lagereintrag = LReihe("Id").ToString & " - " & LReihe("Name").ToString
+            ComboASStandardlager.Items.Add(Lagereintrag)
 
         Next
 
