@@ -69,7 +69,7 @@ Public Class frmEinstSyncVorgangposition
         str2 += "(""transactions"".""Sku"" <> '')" & vbCrLf
 
 
-        FBFillDataset("astransactionslimit", 150, "", str2, "", FB_CON_byzo, Nothing)
+        FBFillDataset("astransactionslimit", FBDataAdapter_AStransactions_limited, "", str2, "", FB_CON_byzo, Nothing)
         For Each modd In FBDataset.Tables("astransactionslimit").Rows()
             tmpitem = modd("OrderNr").ToString & "," & modd("Sku").ToString & ", " & modd("Name").ToString
             str1 = tmpitem
@@ -86,7 +86,7 @@ Public Class frmEinstSyncVorgangposition
             str2 += " WHERE " & vbCrLf
             str2 += "(""transactions"".""Sku"" IS NOT NULL) AND " & vbCrLf
             str2 += "(""transactions"".""Sku"" <> '') order by ""ID"" desc;" & vbCrLf
-            FBFillDataset("astransactionslimit", 150, "", str2, "", FB_CON_byzo, Nothing)
+            FBFillDataset("astransactionslimit", FBDataAdapter_AStransactions_limited, "", str2, "", FB_CON_byzo, Nothing)
             For Each d In FBDataset.Tables("astransactionslimit").Rows()
                 tmpitem = d("OrderNr").ToString & "," & d("Sku").ToString & ", " & d("Name").ToString
                 str1 = tmpitem
@@ -173,7 +173,7 @@ Public Class frmEinstSyncVorgangposition
         strSQL += "(Zieltabelle='VORGANGPOSITION') AND "
         strSQL += "UPORDOWN='DOWN'  and invisible=0 order by feldname;"
 
-        FBFillDataset("FELDZUWEISUNGEN", 140, "", strSQL, "", Nothing, Nothing)
+        FBFillDataset("FELDZUWEISUNGEN", FBDataAdapter_FELDZUWEISUNGEN_Vorgang, "", strSQL, "", Nothing, Nothing)
         ' Indexes must be rebuilt before the grid is bound, since cell reads depend on them.
         HashSpaltenindex = Formular_DGVFuellen(Nothing)
         'Füllen der Codes
@@ -717,7 +717,7 @@ Public Class frmEinstSyncVorgangposition
         If IsIde() = True Then
             Protokoll.WriteEntry(sql, 999)
         End If
-        FBFillDataset("astransactions", 160, "", sql, "", FB_CON_byzo, Nothing)
+        FBFillDataset("astransactions", FBDataAdapter_AStransactions, "", sql, "", FB_CON_byzo, Nothing)
 
 
         Try

@@ -347,12 +347,12 @@ Partial Public Class frmAbgleich
             ' The table is filled under the name "sync_n_Artikel" and read later as
             ' "SYNC_N_ARTIKEL". DataTableCollection resolves names case-insensitively when only
             ' one table matches.
-            FBFillDataset("sync_n_Artikel", 100, "", ParameterTabelleSQLBefehl, "", Nothing, Nothing)
+            FBFillDataset("sync_n_Artikel", FBDataadapter_sync_n_Artikel, "", ParameterTabelleSQLBefehl, "", Nothing, Nothing)
 
             ' Only active, visible, non-empty UP assignments for StockItem are loaded. Ordering by
             ' field name fixes the column order of the statements built below.
             ParameterTabelleSQLBefehl = "Select * from Feldzuweisungen where zielTabelle='StockItem' AND char_length(FELDZUWEISUNG )>0 AND UPPER(INAKTIV)<>'TRUE' AND UPORDOWN='UP'  AND invisible=0 order by feldname;"
-            FBFillDataset("FeldzuweisungenStockItem", 22, "", ParameterTabelleSQLBefehl, "", Nothing, Nothing)
+            FBFillDataset("FeldzuweisungenStockItem", FBDataAdapter_FELDZUWEISUNGEN_StockItem, "", ParameterTabelleSQLBefehl, "", Nothing, Nothing)
 
             anzahl = FBDataset.Tables("SYNC_N_ARTIKEL").Rows.Count
 
@@ -1798,7 +1798,7 @@ Partial Public Class frmAbgleich
 
                                         ParameterTabelleSQLBefehl = "Select * from Feldzuweisungen where zielTabelle='StockItemDetail' AND char_length(FELDZUWEISUNG )>0 AND UPPER(INAKTIV)<>'TRUE' AND UPORDOWN='UP'  AND invisible=0 and Marktplatz ='" & SiteID & "' order by feldname;"
 
-                                        FBFillDataset("FeldzuweisungenStockItemDetail", 23, "", ParameterTabelleSQLBefehl, "", Nothing, Nothing)
+                                        FBFillDataset("FeldzuweisungenStockItemDetail", FBDataAdapter_FELDZUWEISUNGEN_StockItemDetail, "", ParameterTabelleSQLBefehl, "", Nothing, Nothing)
 
                                         ' The article variables are refreshed for each site before
                                         ' its assignments are evaluated.

@@ -101,7 +101,7 @@ Partial Public Class frmAbgleich
         Meldung = "SQLAbfrage für Bestellungen" & vbNewLine & sql
         Protokoll.WriteEntry(Meldung, 10)
         '
-        FBFillDataset("ASNEUBESTELLUNG", 170, "", sql, "", FB_CON_byzo, Nothing)
+        FBFillDataset("ASNEUBESTELLUNG", FBDataAdapter_ASNeubestellung, "", sql, "", FB_CON_byzo, Nothing)
         '
         Meldung = "Offene Bestellungen wurden in Dataset eingelesen."
         Protokoll.WriteEntry(Meldung, 10)
@@ -144,11 +144,11 @@ Partial Public Class frmAbgleich
         '--------------------------------------------------------------------
         sqlFeldzuweisung = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='VORGANG' and Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='DOWN' and UPPER(Feldzuweisungen.inaktiv)='FALSE' " _
             & " and invisible=0 order by feldname;"
-        FBFillDataset("FELDZUWEISUNGEN_VORGANG", 140, "", sqlFeldzuweisung, "", Nothing, Nothing)
+        FBFillDataset("FELDZUWEISUNGEN_VORGANG", FBDataAdapter_FELDZUWEISUNGEN_Vorgang, "", sqlFeldzuweisung, "", Nothing, Nothing)
         '
         sqlFeldzuweisung = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='VORGANGPOSITION' and Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='DOWN' and UPPER(Feldzuweisungen.inaktiv)='FALSE'" _
             & " and invisible=0 order by feldname;"
-        FBFillDataset("Feldzuweisungen_VORGANGPOSITION", 141, "", sqlFeldzuweisung, "", Nothing, Nothing)
+        FBFillDataset("Feldzuweisungen_VORGANGPOSITION", FBDataADapter_Feldzuweisungen_VORGANGPOSITION, "", sqlFeldzuweisung, "", Nothing, Nothing)
         ' Marks both field-assignment tables as loaded, so the block after the order phase does
         ' not load them again. When there are no new orders this stays False, and that block loads
         ' them instead.
@@ -241,11 +241,11 @@ bgwDoWork_Order_Positionen:
             '--------------------------------------------------------------------
             sqlFeldzuweisung = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='VORGANG' and Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='DOWN' and UPPER(Feldzuweisungen.inaktiv)='FALSE' " _
             & " and invisible=0 order by feldname;"
-            FBFillDataset("FELDZUWEISUNGEN_VORGANG", 140, "", sqlFeldzuweisung, "", Nothing, Nothing)
+            FBFillDataset("FELDZUWEISUNGEN_VORGANG", FBDataAdapter_FELDZUWEISUNGEN_Vorgang, "", sqlFeldzuweisung, "", Nothing, Nothing)
             '
             sqlFeldzuweisung = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='VORGANGPOSITION' and Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='DOWN' and UPPER(Feldzuweisungen.inaktiv)='FALSE'" _
                 & " and invisible=0 order by feldname;"
-            FBFillDataset("Feldzuweisungen_VORGANGPOSITION", 141, "", sqlFeldzuweisung, "", Nothing, Nothing)
+            FBFillDataset("Feldzuweisungen_VORGANGPOSITION", FBDataADapter_Feldzuweisungen_VORGANGPOSITION, "", sqlFeldzuweisung, "", Nothing, Nothing)
         End If
         '-------------------------------------------------------------------------
         ' Alle bislang noch nicht hinzugefügten offenen Bestellpositionen holen
@@ -289,7 +289,7 @@ bgwDoWork_Order_Positionen:
         Meldung = "SQLAbfrage für bislang unbekannte Vorgangpositionen" & vbNewLine & sql
         Protokoll.WriteEntry(Meldung, 10)
         '
-        FBFillDataset("ASNEUBESTELLUNGPOS", 171, "", sql, "", FB_CON_byzo, Nothing)
+        FBFillDataset("ASNEUBESTELLUNGPOS", FBDataAdapter_ASNeubestellungpos, "", sql, "", FB_CON_byzo, Nothing)
         '
         Meldung = "Neue Vorgangpositionen wurden in Dataset eingelesen."
         Protokoll.WriteEntry(Meldung, 10)
@@ -475,7 +475,7 @@ bgwDoWork_Order_SondernNrn:
             Meldung = "SQLAbfrage für unbekannte Sonderartikelnummern:" & vbNewLine & sql
             Protokoll.WriteEntry(sql, 10)
             '
-            FBFillDataset("ASSONDERARTNR", 190, "", sql, "", FB_CON_byzo, Nothing)
+            FBFillDataset("ASSONDERARTNR", FBDataAdapter_ASSonderArtNr, "", sql, "", FB_CON_byzo, Nothing)
             '
             Meldung = "Neue SonderArtNr wurden in Dataset eingelesen."
             Protokoll.WriteEntry(Meldung, 10)

@@ -183,7 +183,7 @@ Partial Public Class frmAbgleich
                 Protokoll.WriteEntry(Meldung, 999)
             End If
 
-            FBFillDataset("ASVERSANDSTATUS", 200, "", strFBStatement, "", FB_CON_byzo, Nothing)
+            FBFillDataset("ASVERSANDSTATUS", FBDataAdapter_ASVERSANDSTATUS, "", strFBStatement, "", FB_CON_byzo, Nothing)
 
             ' The empty case is handled here, so the percentage below never divides by zero.
             If FBDataset.Tables("ASVERSANDSTATUS").Rows.Count = 0 Then

@@ -332,7 +332,7 @@ Partial Public Class frmAbgleich
             Protokoll.WriteEntry(Meldung, 999)
         End If
 
-        FBFillDataset("ASNEUBESTELLUNG", 170, "", SQLStatement, "", FB_CON_byzo, Nothing)
+        FBFillDataset("ASNEUBESTELLUNG", FBDataAdapter_ASNeubestellung, "", SQLStatement, "", FB_CON_byzo, Nothing)
         If FBDataset.Tables("ASNEUBESTELLUNG").Rows.Count = 0 Then
             Meldung = "Keine neuen Adressen von Bestellungen gefunden, die nicht schon zugewiesen wurden."
             Protokoll.WriteEntryProcedure(Meldung, 999)
@@ -370,23 +370,23 @@ Partial Public Class frmAbgleich
                     "Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='" & "DOWN" & "' and " &
                     "UPPER(Feldzuweisungen.inaktiv)='FALSE' " &
                     " and invisible=0 order by feldname;"
-                FBFillDataset("FELDZUWEISUNGEN_ADRESSE", 51, "", SQLFeldzuweisungen, "", Nothing, Nothing)
+                FBFillDataset("FELDZUWEISUNGEN_ADRESSE", FBDataAdapter_FELDZUWEISUNGEN_Adresse, "", SQLFeldzuweisungen, "", Nothing, Nothing)
                 SQLFeldzuweisungen = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='ANSCHRIFT_RE' and " &
                     "Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='" & "DOWN" & "' and " &
                     "UPPER(Feldzuweisungen.inaktiv)='FALSE' and invisible=0 order by feldname;"
-                FBFillDataset("Feldzuweisungen_Anschrift_RE", 52, "", SQLFeldzuweisungen, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Anschrift_RE", FBDataAdapter_FELDZUWEISUNGEN_Anschrift_RE, "", SQLFeldzuweisungen, "", Nothing, Nothing)
                 SQLFeldzuweisungen = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='ANSCHRIFT_LI' and " &
                     "Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='" & "DOWN" & "' and " &
                     "UPPER(Feldzuweisungen.inaktiv)='FALSE' and invisible=0 order by feldname;"
-                FBFillDataset("Feldzuweisungen_Anschrift_LI", 53, "", SQLFeldzuweisungen, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Anschrift_LI", FBDataAdapter_FELDZUWEISUNGEN_Anschrift_LI, "", SQLFeldzuweisungen, "", Nothing, Nothing)
                 SQLFeldzuweisungen = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='ANSPRECHPARTNER_RE' and " &
                     "Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='" & "DOWN" & "' and " &
                     "UPPER(Feldzuweisungen.inaktiv)='FALSE' and invisible=0 order by feldname;"
-                FBFillDataset("Feldzuweisungen_Ansprechpartner_RE", 54, "", SQLFeldzuweisungen, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Ansprechpartner_RE", FBDataAdapter_FELDZUWEISUNGEN_Ansprechpartner_RE, "", SQLFeldzuweisungen, "", Nothing, Nothing)
                 SQLFeldzuweisungen = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='ANSPRECHPARTNER_LI' and " &
                     "Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='" & "DOWN" & "' and " &
                     "UPPER(Feldzuweisungen.inaktiv)='FALSE' and invisible=0 order by feldname;"
-                FBFillDataset("Feldzuweisungen_Ansprechpartner_LI", 55, "", SQLFeldzuweisungen, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Ansprechpartner_LI", FBDataAdapter_FELDZUWEISUNGEN_Ansprechpartner_LI, "", SQLFeldzuweisungen, "", Nothing, Nothing)
                 zugewiesen = True
             End If
 

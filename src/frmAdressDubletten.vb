@@ -50,7 +50,7 @@ Public Class frmAdressDubletten
         Stelle3 = 0
         Stelle1 = 0
         EintragUserID = 0
-        FBFillDataset("USER_DUBLETTE", 56, "", "", "", Nothing, Nothing)
+        FBFillDataset("USER_DUBLETTE", FBDataAdapter_USER_DUBLETTE, "", "", "", Nothing, Nothing)
 
         Zähler = 0
 
@@ -100,7 +100,7 @@ Public Class frmAdressDubletten
         ' becomes "ID"=5 OR "ID"=9 followed by a space.
         strSelect = Strings.Left(strSelect, strSelect.Length - 2)
 
-        FBFillDataset("Dubletten", 57, "", strSelect, "", FB_CON_byzo, Nothing)
+        FBFillDataset("Dubletten", FBDataAdapter_Dubletten, "", strSelect, "", FB_CON_byzo, Nothing)
         DGVByzo.DataSource = FBDataset.Tables("Dubletten")
         DGVByzo.AutoBinding = True
 
@@ -456,7 +456,7 @@ Public Class frmAdressDubletten
                          "' and UPPER(Feldzuweisungen.inaktiv)='" & "FALSE" & "' " &
                          " and invisible=0" &
                          " order by feldname;"
-                FBFillDataset("FELDZUWEISUNGEN_ADRESSE", 51, "", strSQL, "", Nothing, Nothing)
+                FBFillDataset("FELDZUWEISUNGEN_ADRESSE", FBDataAdapter_FELDZUWEISUNGEN_Adresse, "", strSQL, "", Nothing, Nothing)
 
                 strSQL = "Select * from Feldzuweisungen " &
                          "where UPPER(Feldzuweisungen.zielTabelle)='" & "ANSCHRIFT_RE" &
@@ -464,14 +464,14 @@ Public Class frmAdressDubletten
                          "' and UPPER(Feldzuweisungen.inaktiv)='" & "FALSE" & "' " &
                          "and invisible=0" &
                          " order by feldname;"
-                FBFillDataset("Feldzuweisungen_Anschrift_RE", 52, "", strSQL, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Anschrift_RE", FBDataAdapter_FELDZUWEISUNGEN_Anschrift_RE, "", strSQL, "", Nothing, Nothing)
                 strSQL = "Select * from Feldzuweisungen " &
                          "where UPPER(Feldzuweisungen.zielTabelle)='" & "ANSCHRIFT_LI" &
                          "' and Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='" & "DOWN" &
                          "' and UPPER(Feldzuweisungen.inaktiv)='" & "FALSE" & "' " &
                          "and invisible=0" &
                          " order by feldname;"
-                FBFillDataset("Feldzuweisungen_Anschrift_LI", 53, "", strSQL, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Anschrift_LI", FBDataAdapter_FELDZUWEISUNGEN_Anschrift_LI, "", strSQL, "", Nothing, Nothing)
 
                 strSQL = "Select * from Feldzuweisungen " &
                          "where UPPER(Feldzuweisungen.zielTabelle)='" & "ANSPRECHPARTNER_RE" &
@@ -479,7 +479,7 @@ Public Class frmAdressDubletten
                          "' and UPPER(Feldzuweisungen.inaktiv)='" & "FALSE" & "' " &
                          "and invisible=0" &
                          " order by feldname;"
-                FBFillDataset("Feldzuweisungen_Ansprechpartner_RE", 54, "", strSQL, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Ansprechpartner_RE", FBDataAdapter_FELDZUWEISUNGEN_Ansprechpartner_RE, "", strSQL, "", Nothing, Nothing)
 
                 strSQL = "Select * from Feldzuweisungen " &
                          "where UPPER(Feldzuweisungen.zielTabelle)='" & "ANSPRECHPARTNER_LI" &
@@ -487,7 +487,7 @@ Public Class frmAdressDubletten
                          "' and UPPER(Feldzuweisungen.inaktiv)='" & "FALSE" & "' " &
                          "and invisible=0" &
                          " order by feldname;"
-                FBFillDataset("Feldzuweisungen_Ansprechpartner_LI", 55, "", strSQL, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Ansprechpartner_LI", FBDataAdapter_FELDZUWEISUNGEN_Ansprechpartner_LI, "", strSQL, "", Nothing, Nothing)
 
                 ' An empty ERP number and AnsNr 0 are passed here. cmdNeuerAsp_Click passes the
                 ' selected ERP address instead.
@@ -653,7 +653,7 @@ Public Class frmAdressDubletten
                          "' and UPPER(Feldzuweisungen.inaktiv)='" & "FALSE" & "' " &
                          " and invisible=0" &
                          " order by feldname;"
-                FBFillDataset("FELDZUWEISUNGEN_ADRESSE", 51, "", strSQL, "", Nothing, Nothing)
+                FBFillDataset("FELDZUWEISUNGEN_ADRESSE", FBDataAdapter_FELDZUWEISUNGEN_Adresse, "", strSQL, "", Nothing, Nothing)
 
                 strSQL = "Select * from Feldzuweisungen " &
                          "where UPPER(Feldzuweisungen.ZielTabelle)='" & "ANSCHRIFT_RE" &
@@ -661,7 +661,7 @@ Public Class frmAdressDubletten
                          "' and UPPER(Feldzuweisungen.inaktiv)='" & "FALSE" & "' " &
                          "and invisible=0" &
                          " order by feldname;"
-                FBFillDataset("Feldzuweisungen_Anschrift_RE", 52, "", strSQL, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Anschrift_RE", FBDataAdapter_FELDZUWEISUNGEN_Anschrift_RE, "", strSQL, "", Nothing, Nothing)
 
                 strSQL = "Select * from Feldzuweisungen " &
                          "where UPPER(Feldzuweisungen.ZielTabelle)='" & "ANSCHRIFT_LI" &
@@ -669,7 +669,7 @@ Public Class frmAdressDubletten
                          "' and UPPER(Feldzuweisungen.inaktiv)='" & "FALSE" & "' " &
                          "and invisible=0" &
                          " order by feldname;"
-                FBFillDataset("Feldzuweisungen_Anschrift_LI", 53, "", strSQL, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Anschrift_LI", FBDataAdapter_FELDZUWEISUNGEN_Anschrift_LI, "", strSQL, "", Nothing, Nothing)
 
                 strSQL = "Select * from Feldzuweisungen " &
                          "where UPPER(Feldzuweisungen.ZielTabelle)='" & "ANSPRECHPARTNER_RE" &
@@ -677,7 +677,7 @@ Public Class frmAdressDubletten
                          "' and UPPER(Feldzuweisungen.inaktiv)='" & "FALSE" & "' " &
                          "and invisible=0" &
                          " order by feldname;"
-                FBFillDataset("Feldzuweisungen_Ansprechpartner_RE", 54, "", strSQL, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Ansprechpartner_RE", FBDataAdapter_FELDZUWEISUNGEN_Ansprechpartner_RE, "", strSQL, "", Nothing, Nothing)
 
                 strSQL = "Select * from Feldzuweisungen " &
                         "where UPPER(Feldzuweisungen.ZielTabelle)='" & "ANSPRECHPARTNER_LI" &
@@ -685,7 +685,7 @@ Public Class frmAdressDubletten
                         "' and UPPER(Feldzuweisungen.inaktiv)='" & "FALSE" & "' " &
                         "and invisible=0" &
                         " order by feldname;"
-                FBFillDataset("Feldzuweisungen_Ansprechpartner_LI", 55, "", strSQL, "", Nothing, Nothing)
+                FBFillDataset("Feldzuweisungen_Ansprechpartner_LI", FBDataAdapter_FELDZUWEISUNGEN_Ansprechpartner_LI, "", strSQL, "", Nothing, Nothing)
 
                 ' The ERP address number and AnsNr are passed here. cmdNeueAdr_Click passes an
                 ' empty number and 0 instead.

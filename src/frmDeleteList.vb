@@ -29,7 +29,7 @@ Public Class frmDeleteList
 
     'die Liste schon mal updaten. Das könnten auch die Fremd ID's los sein (Artikel wurde im "byzo" schon gelöscht)
     strSQLTEMP = "Select * from sync_a_artikel where sync_a_artikel.change='D';"
-    FBFillDataset("Loeschliste", 110, "", strSQLTEMP, "", Nothing, Nothing)
+    FBFillDataset("Loeschliste", FBDataAdapter_Loeschliste, "", strSQLTEMP, "", Nothing, Nothing)
     ' If the table is missing, nothing is pruned.
     If IsNothing(FBDataset.Tables("Loeschliste")) = True Then
       Exit Sub
@@ -57,7 +57,7 @@ Public Class frmDeleteList
 
     'die Liste zurücksetzen
     strSQLTEMP = "Select ASID, ASARTNR as Artikelnummer from sync_a_artikel where sync_a_artikel.change='D';"
-    FBFillDataset("Loeschliste", 110, "", strSQLTEMP, "", Nothing, Nothing)
+    FBFillDataset("Loeschliste", FBDataAdapter_Loeschliste, "", strSQLTEMP, "", Nothing, Nothing)
     If IsNothing(FBDataset.Tables("Loeschliste")) = True Then
       Exit Sub
     End If

@@ -15,7 +15,7 @@ Public Class frmEinstReorgDiag
         Befehl = "Select * from Feldzuweisungen where Feldzuweisung<>Vorgabe order by Feldname;"
         ' Fills the same dataset table that the grid is bound to in Shown, here with all columns
         ' and sorted by Feldname.
-        FBFillDataset("Feldzuweisungen", 50, "", Befehl, "", Nothing, Nothing)
+        FBFillDataset("Feldzuweisungen", FBDataAdapter_FELDZUWEISUNGEN, "", Befehl, "", Nothing, Nothing)
 
         ' With no differing rows, nothing is written to the log.
         If FBDataset.Tables("Feldzuweisungen").Rows.Count = 0 Then
@@ -59,7 +59,7 @@ Public Class frmEinstReorgDiag
     Private Sub frmEinstReorgDiag_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
         Dim Befehl As String = ""
         Befehl = "Select ZielTabelle,Feldname,Feldzuweisung,Vorgabe,UPORDOWN from Feldzuweisungen where Feldzuweisung<>Vorgabe order by ZielTabelle;"
-        FBFillDataset("Feldzuweisungen", 50, "", Befehl, "", Nothing, Nothing)
+        FBFillDataset("Feldzuweisungen", FBDataAdapter_FELDZUWEISUNGEN, "", Befehl, "", Nothing, Nothing)
 
         DGVUnterschiede.DataSource = FBDataset.Tables("Feldzuweisungen")
         DGVUnterschiede.AutoBinding = True

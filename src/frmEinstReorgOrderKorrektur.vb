@@ -37,7 +37,7 @@ Public Class frmEinstReorgOrderKorrektur
         sql &= " (""apOrders"".""IsCanceled""=0 or ""apOrders"".""IsCanceled"" IS NULL)  " & vbNewLine
         sql &= " );"
 
-        FBFillDataset("KORREKTUR", 220, "", sql, "", FB_CON_byzo, Nothing)
+        FBFillDataset("KORREKTUR", FBDataAdapter_KORREKTUR, "", sql, "", FB_CON_byzo, Nothing)
 
         ' With no rows the grid and its controls are hidden and nothing is bound, so the old table
         ' contents are not shown.
@@ -246,7 +246,7 @@ Public Class frmEinstReorgOrderKorrektur
         s = "Select ""ID"" from ""transactions"" where ""transactions"".""OrderDBID""=" & iddoc.ToString & ";"
         'unverbuchte Bestellungen raussuchen. Keine Prüfung ob irgendeine Position bereits gewandert ist, seis gegeben.
 
-        FBFillDataset("aod", 131, "", s, "", FB_CON_byzo, Nothing)
+        FBFillDataset("aod", FBDataAdapter_ASorder, "", s, "", FB_CON_byzo, Nothing)
 
         pbarFortschritt.Minimum = 0
         ' With no positions the maximum is 0 and the loop does not run.

@@ -45,7 +45,7 @@ Public Class frmEinstReorgPosKorrektur
         strsql += " WHERE "
         strsql += " (brareno.ASORDERPOSID is null);"
 
-        FBFillDataset("KORREKTUR", 220, "", strsql, "", FB_CON_byzo, Nothing)
+        FBFillDataset("KORREKTUR", FBDataAdapter_KORREKTUR, "", strsql, "", FB_CON_byzo, Nothing)
 
         ' With no rows, the controls are hidden and binding is skipped. This also happens after
         ' the last open positions have been marked.

@@ -84,7 +84,7 @@ Public Class frmEinstReorgSonderArtNrKorrektur
         StrSQL += " (""apOrders"".""IsCanceled""=0 or ""apOrders"".""IsCanceled"" IS NULL)  " & vbCrLf
         StrSQL += " );"
 
-        FBFillDataset("KORREKTUR", 220, "", StrSQL, "", FB_CON_byzo, Nothing)
+        FBFillDataset("KORREKTUR", FBDataAdapter_KORREKTUR, "", StrSQL, "", FB_CON_byzo, Nothing)
 
         ' An empty result hides the grid and its controls. A later non-empty load makes them
         ' visible again.

@@ -39,7 +39,7 @@ Public Class frmEinstSyncAdresseDownload
         ' This fills the demo list with 10 addresses that have a name. Entries read "ID - Name
         ' City", and the combo sorts them as text.
         sql = "select first 10 " & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "ID" & Chr(34) & ", " & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "Name" & Chr(34) & "," & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "CityName" & Chr(34) & " from " & Chr(34) & "address" & Chr(34) & " where CHAR_LENGTH(" & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "Name" & Chr(34) & ")>0;"
-        FBFillDataset("addresslimit", 80, "", sql, "", FB_CON_byzo, Nothing)
+        FBFillDataset("addresslimit", FBDataAdapter_address_limited, "", sql, "", FB_CON_byzo, Nothing)
         For Each dr As DataRow In FBDataset.Tables.Item("addresslimit").Rows
             addresszeile = dr.Item("ID").ToString & " - " & dr.Item("Name").ToString & " " & dr.Item("CityName").ToString
             ComboASVorschauDemoAdrNr.Items.Add(addresszeile)
@@ -48,7 +48,7 @@ Public Class frmEinstSyncAdresseDownload
         ' For more than 80 addresses, the 30 highest IDs are added as well.
         If FBGetRecordcount(Chr(34) & "address" & Chr(34), "", FB_CON_byzo) > 80 Then
             sql = "select first 30 " & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "ID" & Chr(34) & ", " & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "Name" & Chr(34) & "," & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "CityName" & Chr(34) & " from " & Chr(34) & "address" & Chr(34) & " where CHAR_LENGTH(" & Chr(34) & "address" & Chr(34) & "." & Chr(34) & "Name" & Chr(34) & ")>0 order by " & Chr(34) & "ID" & Chr(34) & " desc;"
-            FBFillDataset("addresslimit", 80, "", sql, "", FB_CON_byzo, Nothing)
+            FBFillDataset("addresslimit", FBDataAdapter_address_limited, "", sql, "", FB_CON_byzo, Nothing)
             For Each dr As DataRow In FBDataset.Tables.Item("addresslimit").Rows
                 addresszeile = dr.Item("ID").ToString & " - " & dr.Item("Name").ToString & " " & dr.Item("CityName").ToString
                 ComboASVorschauDemoAdrNr.Items.Add(addresszeile)
@@ -136,7 +136,7 @@ Public Class frmEinstSyncAdresseDownload
         sql = "Select * from Feldzuweisungen where "
         sql = sql & "(ZIELTabelle='ADRESSE' or ZIELTabelle='ANSCHRIFT_RE' or ZIELTabelle='ANSCHRIFT_LI' or ZIELTabelle='ANSPRECHPARTNER_RE' or ZIELTabelle='ANSPRECHPARTNER_LI') AND "
         sql = sql & "UPORDOWN='DOWN'  and invisible=0 order by feldname;"
-        FBFillDataset("FELDZUWEISUNGEN", 90, "", sql, "", Nothing, Nothing)
+        FBFillDataset("FELDZUWEISUNGEN", FBDataAdapter_FELDZUWEISUNGEN_address, "", sql, "", Nothing, Nothing)
         ' The column index table is rebuilt after every fill.
         HashSpaltenindex = Formular_DGVFuellen(Nothing)
         'Alle Felder anlegen
@@ -681,7 +681,7 @@ weiter:
         End If
 
 
-        FBFillDataset("asaddress", 82, "", sql, "", FB_CON_byzo, Nothing)
+        FBFillDataset("asaddress", fbDataAdapter_asaddress, "", sql, "", FB_CON_byzo, Nothing)
         ' If the fill failed and the table is absent, the exception is logged and the previous
         ' variables stay loaded.
         Try

@@ -70,7 +70,7 @@ Public Class frmEinstSyncArtikAllgemein
         'Lager auffüllen
         ComboASStandardlager.Items.Clear()
         SQL = "select ""ID"",""Name"" from ""Stock"";"
-        FBFillDataset("Stock", 230, "", SQL, "", FB_CON_byzo, Nothing)
+        FBFillDataset("Stock", FBDataAdapter_Stock, "", SQL, "", FB_CON_byzo, Nothing)
         For Each LReihe In FBDataset.Tables("Stock").Rows
             Lagereintrag = LReihe("Id").ToString & " - " & LReihe("Name").ToString
             ComboASStandardlager.Items.Add(Lagereintrag)

@@ -225,7 +225,7 @@ Public Class frmEinstSyncArtikMarktplatzUpload
         SQLStr &= " and Marktplatz = '" & value & "'"
         SQLStr &= " order by feldname;"
 
-        FBFillDataset("FELDZUWEISUNGEN", 20, "", SQLStr, "", Nothing, Nothing)
+        FBFillDataset("FELDZUWEISUNGEN", FBDataAdapter_FELDZUWEISUNGEN_Articles, "", SQLStr, "", Nothing, Nothing)
 
         HashSpaltenindex = Formular_DGVFuellen(Nothing)
         DGVFelder.DataSource = FBDataset.Tables("FELDZUWEISUNGEN")

@@ -146,7 +146,7 @@ Public Class frmEinstSyncArtikUpload
         Sqlstring &= " and Quelltabelle='ARTIKELUPLOAD' "
         Sqlstring &= " order by feldname;"
 
-        FBFillDataset("FELDZUWEISUNGEN", 20, "", Sqlstring, "", Nothing, Nothing)
+        FBFillDataset("FELDZUWEISUNGEN", FBDataAdapter_FELDZUWEISUNGEN_Articles, "", Sqlstring, "", Nothing, Nothing)
 
 
         HashSpaltenindex = Formular_DGVFuellen(Nothing)
@@ -867,7 +867,7 @@ Public Class frmEinstSyncArtikUpload
 
                 ' The tax classes are read through the FB_CON_byzo connection, not the settings
                 ' database.
-                FBFillDataset("Relationen", 58, "", Sqlstring, "", FB_CON_byzo, Nothing)
+                FBFillDataset("Relationen", FBdataAdapter_Relationen, "", Sqlstring, "", FB_CON_byzo, Nothing)
                 Try
                     AnzEintraege = FBDataset.Tables("Relationen").Rows.Count
                 Catch ex As Exception
@@ -947,7 +947,7 @@ Public Class frmEinstSyncArtikUpload
                         MagicString = ""
 
                         Sqlstring = "Select ""ID"",""VatPercent"" from ""TaxClasses"";"
-                        FBFillDataset("TaxClasses", 59, "", Sqlstring, "", FB_CON_byzo, Nothing)
+                        FBFillDataset("TaxClasses", FBDataAdapter_taxclasses, "", Sqlstring, "", FB_CON_byzo, Nothing)
                         AnzahlEntries = 0
 
                         If FBDataset.Tables("TaxClasses").Rows.Count > 0 Then

@@ -50,7 +50,7 @@ Public Class frmEinstSyncVorgang
         'Letzte 10 ID's abfragen
         SQL = "select first 10 ""apOrders"".""ID"", ""apOrders"".""OrderNr"",""apOrders"".""Email"",""apOrders"".""OrderTime"" from ""apOrders"""
         ' Without ORDER BY, which 10 orders come back is not defined.
-        mdlFBDatenbank.FBFillDataset("asorderlimit", 130, "", SQL, "", FB_CON_byzo, Nothing)
+        mdlFBDatenbank.FBFillDataset("asorderlimit", FBDataAdapter_ASorder_limited, "", SQL, "", FB_CON_byzo, Nothing)
 
         For Each DemoAuftrag1 As DataRow In FBDataset.Tables("asorderlimit").Rows
             ' The "ID - ..." prefix must stay first, because ComboASVorschauDemoNr_Textchange
@@ -63,7 +63,7 @@ Public Class frmEinstSyncVorgang
         'Wenn mehr wie 30 Aufträge vorhanden sind die letzten 20 heranziehen
         If mdlFBDatenbank.FBGetRecordcount("""apOrders""", "", FB_CON_byzo) > 30 Then
             SQL = "select first 20 ""apOrders"".""ID"", ""apOrders"".""OrderNr"",""apOrders"".""Email"",""apOrders"".""OrderTime"" from ""apOrders"" order by ""apOrders"".""ID"" desc;"
-            mdlFBDatenbank.FBFillDataset("asorderlimit", 130, "", SQL, "", FB_CON_byzo, Nothing)
+            mdlFBDatenbank.FBFillDataset("asorderlimit", FBDataAdapter_ASorder_limited, "", SQL, "", FB_CON_byzo, Nothing)
             For Each DemoAuftrag1 As DataRow In mdlFBDatenbank.FBDataset.Tables("asorderlimit").Rows
                 Demoauftrag = DemoAuftrag1("ID").ToString & " - " & DemoAuftrag1("OrderNr").ToString & " " & DemoAuftrag1("Email").ToString & " - " & DemoAuftrag1("OrderTime").ToString
                 Me.ComboASVorschauDemoOrderNr.Items.Add(Demoauftrag)
@@ -163,7 +163,7 @@ Public Class frmEinstSyncVorgang
         SQL = SQL & "(Zieltabelle='VORGANG') AND "
         SQL = SQL & "UPORDOWN='DOWN'  and invisible=0 order by feldname;"
 
-        mdlFBDatenbank.FBFillDataset("FELDZUWEISUNGEN", 140, "", SQL, "", Nothing, Nothing)
+        mdlFBDatenbank.FBFillDataset("FELDZUWEISUNGEN", FBDataAdapter_FELDZUWEISUNGEN_Vorgang, "", SQL, "", Nothing, Nothing)
         HashSpaltenindex = Formular_DGVFuellen(Nothing)
         Me.DGVFelder.DataSource = mdlFBDatenbank.FBDataset.Tables("FELDZUWEISUNGEN")
     End Sub
@@ -685,7 +685,7 @@ Public Class frmEinstSyncVorgang
         If IsIde() Then
             Protokoll.WriteEntry(Feldinhalt, 999)
         End If
-        mdlFBDatenbank.FBFillDataset("asorder", 131, "", Feldinhalt, "", FB_CON_byzo, Nothing)
+        mdlFBDatenbank.FBFillDataset("asorder", FBDataAdapter_ASorder, "", Feldinhalt, "", FB_CON_byzo, Nothing)
 
         Try
             ' An empty result turns the combo LightPink. Feldzuweisung_Textchange checks that

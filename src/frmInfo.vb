@@ -261,7 +261,7 @@ Public NotInheritable Class frmInfo
             Loop
             ' Die Transaktions-ID's ab der gewählten orderID mit dem Präfix ASCF: in die Liste übernehmen
             bmkString = "select ID from ""transactions"" where ""transactions"".""OrderDBID"">=" & CStr(ASOrderID) & ";"
-            FBFillDataset("transactions", 160, "", bmkString, "", FB_CON_byzo, Nothing)
+            FBFillDataset("transactions", FBDataAdapter_AStransactions, "", bmkString, "", FB_CON_byzo, Nothing)
             For Each transRow As DataRow In FBDataset.Tables("transactions").Rows
 
                 BestellWENummerVP = StringNOTDBNull(transRow.Item("ID"), "")

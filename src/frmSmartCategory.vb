@@ -51,7 +51,7 @@ Public Class frmSmartCategory
         sb += """categories"" where " & vbCrLf
         sb += """SiteID""=1000;"
 
-        FBFillDataset("SmartCategories", 70, "", sb, "", FB_CON_byzo, Nothing)
+        FBFillDataset("SmartCategories", FBDataAdapter_SmartCategories, "", sb, "", FB_CON_byzo, Nothing)
         ' A missing table also leaves Cnt at 0, so the message below covers both cases.
         Try
             Cnt = FBDataset.Tables("SmartCategories").Rows.Count

@@ -1037,7 +1037,7 @@ Public Class frmVoraussetzungenPrüfen
         ' Only active download mappings with a non-empty assignment are counted. Zero rows give a
         ' red, blocking message, and any other count reports nothing.
         sqlstring = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='ADRESSE' and Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='DOWN' and UPPER(Feldzuweisungen.inaktiv)='FALSE';"
-        FBFillDataset("FELDZUWEISUNGEN_ADRESSE", 51, "", sqlstring, "", Nothing, Nothing)
+        FBFillDataset("FELDZUWEISUNGEN_ADRESSE", FBDataAdapter_FELDZUWEISUNGEN_Adresse, "", sqlstring, "", Nothing, Nothing)
         einezahl = FBDataset.Tables("FELDZUWEISUNGEN_ADRESSE").Rows.Count
         If einezahl = 0 Then
             Meldung = "Es gibt keine Feldzuweisungen für den Download von Adressen (AS to büro+) - das darf nicht sein."
@@ -1057,7 +1057,7 @@ Public Class frmVoraussetzungenPrüfen
         aNumber += 1
         'Anschrift_RE
         sqlstring = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='ANSCHRIFT_RE' and Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='DOWN' and UPPER(Feldzuweisungen.inaktiv)='FALSE';"
-        FBFillDataset("Feldzuweisungen_Anschrift_RE", 52, "", sqlstring, "", Nothing, Nothing)
+        FBFillDataset("Feldzuweisungen_Anschrift_RE", FBDataAdapter_FELDZUWEISUNGEN_Anschrift_RE, "", sqlstring, "", Nothing, Nothing)
         einezahl = FBDataset.Tables("Feldzuweisungen_Anschrift_RE").Rows.Count
         If einezahl = 0 Then
             Meldung = "Es gibt keine Feldzuweisungen für den Download von Anschriften_RE (AS to büro+) - das darf nicht sein (AS to büro+)."
@@ -1077,7 +1077,7 @@ Public Class frmVoraussetzungenPrüfen
         aNumber += 1
         'Anschrift_LI
         sqlstring = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='ANSCHRIFT_LI' and Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='DOWN' and UPPER(Feldzuweisungen.inaktiv)='FALSE';"
-        FBFillDataset("Feldzuweisungen_Anschrift_LI", 53, "", sqlstring, "", Nothing, Nothing)
+        FBFillDataset("Feldzuweisungen_Anschrift_LI", FBDataAdapter_FELDZUWEISUNGEN_Anschrift_LI, "", sqlstring, "", Nothing, Nothing)
         einezahl = FBDataset.Tables("Feldzuweisungen_Anschrift_LI").Rows.Count
         If einezahl = 0 Then
             Meldung = "Es gibt keine Feldzuweisungen für den Download von Anschriften_LI (AS to büro+) - das darf nicht sein (AS to büro+)."
@@ -1097,7 +1097,7 @@ Public Class frmVoraussetzungenPrüfen
         'Ansprechpartner_RE
         aNumber += 1
         sqlstring = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='ANSPRECHPARTNER_RE' and Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='DOWN' and UPPER(Feldzuweisungen.inaktiv)='FALSE';"
-        FBFillDataset("Feldzuweisungen_Ansprechpartner_RE", 54, "", sqlstring, "", Nothing, Nothing)
+        FBFillDataset("Feldzuweisungen_Ansprechpartner_RE", FBDataAdapter_FELDZUWEISUNGEN_Ansprechpartner_RE, "", sqlstring, "", Nothing, Nothing)
         einezahl = FBDataset.Tables("Feldzuweisungen_Ansprechpartner_RE").Rows.Count
         If einezahl = 0 Then
             Meldung = "Es gibt keine Feldzuweisungen für den Download von Ansprechpartnern_RE (AS to büro+) - das darf nicht sein (AS to büro+)."
@@ -1117,7 +1117,7 @@ Public Class frmVoraussetzungenPrüfen
         'Ansprechpartner_LI
         aNumber += 1
         sqlstring = "Select * from Feldzuweisungen where UPPER(Feldzuweisungen.zielTabelle)='ANSPRECHPARTNER_LI' and Feldzuweisung<>'' and UPPER(Feldzuweisungen.upordown)='DOWN' and UPPER(Feldzuweisungen.inaktiv)='FALSE';"
-        FBFillDataset("Feldzuweisungen_Ansprechpartner_LI", 55, "", sqlstring, "", Nothing, Nothing)
+        FBFillDataset("Feldzuweisungen_Ansprechpartner_LI", FBDataAdapter_FELDZUWEISUNGEN_Ansprechpartner_LI, "", sqlstring, "", Nothing, Nothing)
         einezahl = FBDataset.Tables("Feldzuweisungen_Ansprechpartner_LI").Rows.Count
         If einezahl = 0 Then
             Meldung = "Es gibt keine Feldzuweisungen für den Download von Ansprechpartnern_LI (AS to büro+) - das darf nicht sein (AS to büro+)."
@@ -1481,7 +1481,7 @@ Public Class frmVoraussetzungenPrüfen
 
         FBConnectToDatabase(FBcsb.ToString)
         sqlstring = "Select * from Feldzuweisungen where UPPER(Pflicht)='TRUE';"
-        FBFillDataset("Feldzuweisungen", 50, "", sqlstring, "", Nothing, Nothing)
+        FBFillDataset("Feldzuweisungen", FBDataAdapter_FELDZUWEISUNGEN, "", sqlstring, "", Nothing, Nothing)
         Try
             ' Every mandatory mapping row advances the step counter, which pushes the percentage
             ' past 100 on larger configurations. The three tests are independent, so one row can

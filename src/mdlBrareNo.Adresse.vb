@@ -137,7 +137,7 @@ Partial Module mdlBrareNo
         If IsIde() Then Protokoll.WriteEntryProcedure(DublettenSel, 999)
 
         'Die Rechnungsadresse aus byzo holen:
-        If Not FBFillDataset("asaddress", 82, "", DublettenSel, "", FB_CON_byzo, Nothing) Then Return "-1"
+        If Not FBFillDataset("asaddress", fbDataAdapter_asaddress, "", DublettenSel, "", FB_CON_byzo, Nothing) Then Return "-1"
         If FBDataset.Tables("asaddress").Rows.Count <> 1 Then
             Meldung = "Da stimmt was nicht beim Versuch die Rechnungsadresse aus byzo mit der address.userID: " & ASUSERID_RE.ToString & " zu laden - die Adresse gibt es nicht! (Anzahl<>1)"
             Protokoll.WriteErrorEntry(Meldung)
@@ -721,7 +721,7 @@ Ansprechpartner_RE:
 
         ' A failed load is treated as "no separate delivery address" and is only logged. In that
         ' case rAnsNr_Li stays 0. A successful load with a row count other than one is an error.
-        If Not FBFillDataset("asaddress", 82, "", DublettenSel, "", FB_CON_byzo, Nothing) Then
+        If Not FBFillDataset("asaddress", fbDataAdapter_asaddress, "", DublettenSel, "", FB_CON_byzo, Nothing) Then
             Meldung = "Adresse im byzo hat keine separate Lieferanschrift"
             Protokoll.WriteEntryProcedure(Meldung, 999)
             'Das ist legitim und kein Grund irgendwas zu machen.

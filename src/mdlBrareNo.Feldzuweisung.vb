@@ -55,7 +55,7 @@ Partial Module mdlBrareNo
             SQLQuery = SQLQuery + " ORDER BY R.RDB$FIELD_POSITION"
             ' Returns False before the remaining tables are read. Changes already made for earlier
             ' tables stay.
-            If Not FBFillDataset("ALLEFELDER", 30, "", SQLQuery, "", FB_CON_byzo, Nothing) Then
+            If Not FBFillDataset("ALLEFELDER", FBSQLDataAdapter_AlleFelder, "", SQLQuery, "", FB_CON_byzo, Nothing) Then
                 Meldung = "Konnte keine Feldliste für Tabelle: " & strZielTAbelle & " einlesen. Bitte prüfen Sie das Protokoll."
                 Protokoll.WriteEntry(Meldung, 999)
                 MessageBox.Show(Meldung)
@@ -116,7 +116,7 @@ Partial Module mdlBrareNo
             Next
         Next
 
-        FBFillDataset("Feldzuweisungen", 40, "", "", "", Nothing, Nothing)
+        FBFillDataset("Feldzuweisungen", FBDataAdapter_FELDZUWEISUNGEN_Gesamt, "", "", "", Nothing, Nothing)
         For Each dr In FBDataset.Tables("Feldzuweisungen").Rows
             ' ASCF_ fields are not columns of the target table, so the column check below would
             ' hide them. They are skipped here and shown again by the list further down.

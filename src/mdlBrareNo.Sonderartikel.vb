@@ -52,7 +52,7 @@ Partial Module mdlBrareNo
         Protokoll.WriteEntryProcedure(SQLstr, 10)
 
         Try
-            If FBFillDataset("asorder", 131, "", SQLstr, "", FB_CON_byzo, Nothing) = False Then Return "-1"
+            If FBFillDataset("asorder", FBDataAdapter_ASorder, "", SQLstr, "", FB_CON_byzo, Nothing) = False Then Return "-1"
         Catch ex As Exception
             Return "-1"
         End Try

@@ -475,7 +475,7 @@ Partial Module mdlFBDatenbank
         ' Parameter-Datensatz
         If tablename = "BPPARAMETER" Then
             ' Parameterdatensatz neu hinzufügen
-            Call FBFillDataset("BPParameter", 10, "", "", "", Nothing, Nothing)
+            Call FBFillDataset("BPParameter", FBDataAdapter_BPParameter, "", "", "", Nothing, Nothing)
         End If
 
 

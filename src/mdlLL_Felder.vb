@@ -286,7 +286,7 @@ Module mdlLL_Felder
             sSql &= " AND " & SonderANDFeld
         End If
         sSql &= ";"
-        FBFillDataset("Feldzuweisungen_Einzel", 21, "", sSql)
+        FBFillDataset("Feldzuweisungen_Einzel", FBDataAdapter_FELDZUWEISUNGEN_Einzel, "", sSql)
         If IsNothing(FBDataset.Tables("Feldzuweisungen_Einzel")) Then
             Protokoll.WriteErrorEntry("Fehler bei 'GetBenötigteZuweisungsVariablen: " & sSql)
             Return ReturnVarList
@@ -445,7 +445,7 @@ Module mdlLL_Felder
         strSuche &= " And feldzuweisungen.USEDIDENTIFIERS <>''" & " and Upper(Feldzuweisungen.usedidentifiers) like '%" & Replace(Tabelle, "'", "''") & ".%'"
         strSuche &= " and trim(upper(Feldzuweisungen.inaktiv))<>'TRUE'"
         strSuche &= " group by usedidentifiers;"
-        Erfolg = FBFillDataset("USEDIDENTIFIERS", 240, "", strSuche)
+        Erfolg = FBFillDataset("USEDIDENTIFIERS", FBDataAdapter_UsedIdentifiers, "", strSuche)
         If Not Erfolg Then Return ListOfFelder
         For Each row As DataRow In FBDataset.Tables("USEDIDENTIFIERS").Rows
             Wert = row.Item("USEDIDENTIFIERS").ToString
