@@ -113,7 +113,7 @@ Public Class frmHauptForm
                     ' Keep this version number and the URLs the same as in
                     ' ToolStripMenuItemAufNeueVersionPrüfen_Click, so the automatic check and the
                     ' manual check agree.
-                    Updatecheck.CurrentFullVersion = 1535
+                    Updatecheck.CurrentFullVersion = InterneProgrammVersionNummerKurz
                     Updatecheck.ChangeURLPath = "http://updates.example/Dateien/V5/BrareNo/BrareNoChange.TXT"
                     Updatecheck.CheckforBeta = False
                     ' First check is silent. If the dialog returns Yes, the same dialog instance
@@ -470,7 +470,7 @@ Public Class frmHauptForm
         Updatecheck.CheckforFull = True
         Updatecheck.URL_PHP_BETA = ""
         Updatecheck.URL_PHP_FULL = "http://updates.example/Dateien/V5/BrareNo/BrareNoVersion.php"
-        Updatecheck.CurrentFullVersion = 1535
+        Updatecheck.CurrentFullVersion = InterneProgrammVersionNummerKurz
         Updatecheck.ChangeURLPath = "http://updates.example/Dateien/V5/BrareNo/BrareNoChange.TXT"
         Updatecheck.Silent = False
 

@@ -129,14 +129,14 @@ Public Class frmLogin
 
         'Wenn der Programmversionsparameter nicht vorhanden ist, dann wird er angelegt.
         If PROGRAMMVERSION = 0 Then
-            PROGRAMMVERSION = 1535001
+            PROGRAMMVERSION = InterneProgrammVersionNummerLang
             FBSetProgrammParameter("PROGRAMMVERSION", FBProgramParameterType.INTEGER, PROGRAMMVERSION, "APPPARAMETER", Nothing)
         End If
 
         'Zeit neu anstoßen, wenn die aktuelle Version nicht passt - auf Werkszustand zurücksetzen
-        If PROGRAMMVERSION <> 1535001 Then
+        If PROGRAMMVERSION <> InterneProgrammVersionNummerLang Then
             FBSetProgrammParameter("PRECHECKOK", FBProgramParameterType.BOOLEAN, False, "APPPARAMETER", Nothing)
-            FBSetProgrammParameter("PROGRAMMVERSION", FBProgramParameterType.INTEGER, 1535001, "APPPARAMETER", Nothing)
+            FBSetProgrammParameter("PROGRAMMVERSION", FBProgramParameterType.INTEGER, InterneProgrammVersionNummerLang, "APPPARAMETER", Nothing)
         End If
 
         'Das DBsync Datum auf ein altes Datum setzen um das DBsync auszulösen
@@ -220,10 +220,10 @@ Public Class frmLogin
 
         ' Val compares the versions as numbers, so "6305" passes and "6105" fails. Text that does
         ' not start with a digit gives 0 and counts as too old.
-        If Val(sinstalliert) < Val("6201") Then
+        If Val(sinstalliert) < Val(BPMindestversion) Then
             Meldung = "ACHTUNG - Ihre Version vom " & sgeladen & " ist zu alt." & vbNewLine
             Meldung = Meldung & "Ihr Versionsstand: " & sinstalliert & vbNewLine
-            Meldung = Meldung & "Mindestversionsstand: 6201" & vbNewLine
+            Meldung = Meldung & "Mindestversionsstand: " & BPMindestversion & vbNewLine
             Meldung = Meldung & "Das Programm kann nicht fortgesetzt werden."
             MessageBox.Show(Meldung, "Programmversion zu alt!", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, 0, False)
             Programm_beenden()

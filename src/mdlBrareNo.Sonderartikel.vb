@@ -299,12 +299,12 @@ Partial Module mdlBrareNo
         If ID = 0 Then
             SQL = "Insert into ""appsettings"" " & vbCrLf
             SQL &= " (""EnvironmentID"",""DbUserID"",""SiteID"",""DataKey"",""DataValue"",""ts"") values "
-            ' The version value is written as the fixed number 1535.
-            SQL &= "(-1,-1,-1,'ExternApp.ASConnect.Version','" & 1535.ToString & "','" & Guid.NewGuid.ToString & "');"
+            ' The version value is the program's short version number.
+            SQL &= "(-1,-1,-1,'ExternApp.ASConnect.Version','" & InterneProgrammVersionNummerKurz.ToString & "','" & Guid.NewGuid.ToString & "');"
 
         Else
 
-            SQL = "Update ""appsettings"" set ""DataValue""='" & 1535.ToString & "' where ""appsettings"".""ID""=" & ID.ToString
+            SQL = "Update ""appsettings"" set ""DataValue""='" & InterneProgrammVersionNummerKurz.ToString & "' where ""appsettings"".""ID""=" & ID.ToString
         End If
 
         IsOk1 = FBExecuteSQLNonQuery(SQL, FB_CON_byzo)

@@ -58,7 +58,7 @@ Module mdlCheckForUpdates
         Updatecheck.URL_PHP_BETA = ""
         Updatecheck.URL_PHP_FULL = "https://www.software-vendor.example/Dateien/V5/" & mdlVerschlüsselung.CSProgrammName & "/" & mdlVerschlüsselung.CSProgrammName & ".php"
         ' This number is both the query value and the "V:" marker searched for in the change text.
-        Updatecheck.CurrentFullVersion = 1535
+        Updatecheck.CurrentFullVersion = InterneProgrammVersionNummerKurz
         Updatecheck.ChangeURLPath = "https://www.software-vendor.example/Dateien/V5/" & mdlVerschlüsselung.CSProgrammName & "/" & mdlVerschlüsselung.CSProgrammName & "Change.txt"
         Updatecheck.Silent = False
 
