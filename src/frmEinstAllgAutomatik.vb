@@ -30,14 +30,14 @@ Public Class frmEinstAllgAutomatik
         'Combobox füllen
         Me.ComboAutoCloseMessagebox.Items.Clear()
         ' Seconds are added as Integer items, and 0 means messages are not closed automatically.
-        Me.ComboAutoCloseMessagebox.Items.Add(CInt(0))
-        Me.ComboAutoCloseMessagebox.Items.Add(CInt(30))
-        Me.ComboAutoCloseMessagebox.Items.Add(CInt(60))
-        Me.ComboAutoCloseMessagebox.Items.Add(CInt(120))
-        Me.ComboAutoCloseMessagebox.Items.Add(CInt(240))
-        Me.ComboAutoCloseMessagebox.Items.Add(CInt(300))
-        Me.ComboAutoCloseMessagebox.Items.Add(CInt(600))
-        Me.ComboAutoCloseMessagebox.Items.Add(CInt(1200))
+        Me.ComboAutoCloseMessagebox.Items.Add(0)
+        Me.ComboAutoCloseMessagebox.Items.Add(30)
+        Me.ComboAutoCloseMessagebox.Items.Add(60)
+        Me.ComboAutoCloseMessagebox.Items.Add(120)
+        Me.ComboAutoCloseMessagebox.Items.Add(240)
+        Me.ComboAutoCloseMessagebox.Items.Add(300)
+        Me.ComboAutoCloseMessagebox.Items.Add(600)
+        Me.ComboAutoCloseMessagebox.Items.Add(1200)
 
     End Sub
 

@@ -150,7 +150,7 @@ Module mdlBPKonstBilder
                 If MitGotoKeySuche = True Then
                     BPArtikel.Indices.Item("Nr").Select()
                     BPArtikel.SetKey()
-                    BPARTIKEL_ARTNR.AsString = CStr(IDFELD)
+                    BPARTIKEL_ARTNR.AsString = IDFELD
                     If BPArtikel.GotoKey = False Then
                         Return "FEHLER"
                     End If
@@ -161,7 +161,7 @@ Module mdlBPKonstBilder
                 If MitGotoKeySuche = True Then
                     BPAdressen.Indices.Item("Nr").Select()
                     BPAdressen.SetKey()
-                    BPAdressen_AdrNr.AsString = CStr(IDFELD)
+                    BPAdressen_AdrNr.AsString = IDFELD
                     If BPAdressen.GotoKey = False Then
                         Return "FEHLER"
                     End If
@@ -172,7 +172,7 @@ Module mdlBPKonstBilder
                 If MitGotoKeySuche = True Then
                     BPArtikelkategorien.Indices.Item("Nr").Select()
                     BPArtikelkategorien.SetKey()
-                    BPArtikelkategorien.Fields.Item("Nr").AsString = CStr(IDFELD)
+                    BPArtikelkategorien.Fields.Item("Nr").AsString = IDFELD
                     If BPArtikelkategorien.GotoKey = False Then
                         Return "FEHLER"
                     End If

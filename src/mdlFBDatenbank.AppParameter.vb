@@ -74,9 +74,9 @@ Partial Module mdlFBDatenbank
                 If Not ctl.Name.StartsWith("chkListbox", StringComparison.CurrentCultureIgnoreCase) Then
                     ' Check boxes are stored as 1 or 0 in the SMALLINT column BOOLVALUE.
                     If CType(ctl, CheckBox).Checked = True Then
-                        SQLValue = CStr(1)
+                        SQLValue = "1"
                     Else
-                        SQLValue = CStr(0)
+                        SQLValue = "0"
                     End If
                     sql &= SQLFld & " = " & SQLValue
                     ParaName = Mid(ctl.Name, 4).ToUpper
@@ -174,7 +174,7 @@ Partial Module mdlFBDatenbank
         End If
         ' Runs on a match, an empty stored name, or OK, so the stored name always ends up as this
         ' computer's name. A later start on another computer is then warned.
-        FBSetProgrammParameter("ComputerName", FBProgramParameterType.STRING, CStr(tname), "APPPARAMETER", Nothing)
+        FBSetProgrammParameter("ComputerName", FBProgramParameterType.STRING, tname, "APPPARAMETER", Nothing)
         Return True
     End Function
     Public Enum FBFeldtypen
