@@ -873,9 +873,7 @@ Module mdlChilkat
         ' timestamp.
         NET_FTPGetTimeDate = CType("01.01.1900 00:00:00", Date)
         Try
-            Dim myHostURL As String = FTPLink
-
-            Dim request As FtpWebRequest = CType(WebRequest.Create(myHostURL), FtpWebRequest)
+            Dim request As FtpWebRequest = CType(WebRequest.Create(FTPLink), FtpWebRequest)
             request.Credentials = New NetworkCredential(Benutzername, Kennwort)
             request.Method = System.Net.WebRequestMethods.Ftp.GetDateTimestamp
 

@@ -95,8 +95,7 @@ Partial Module mdlBPNext
 
         suchbegBP = Replacestr(suchbegBP, "-", "")
         ' The cut to 25 happens after stripping, so only kept characters count toward the limit.
-        Dim result As String = Left(suchbegBP, 25)
-        Return result
+        Return Left(suchbegBP, 25)
 
     End Function
 
@@ -270,13 +269,13 @@ Partial Module mdlBPNext
         Protokoll.WriteEntry("-------------------------------------------------", 999)
 
         For Each BPDBFFeld In BPDBF.Fields
-            If CType(BPDBFFeld, AutoField).CanAccess Then
+            If BPDBFFeld.CanAccess Then
                 ' "+" marks accessible fields and "/" marks fields that cannot be accessed.
                 AccTest = " +"
             Else
                 AccTest = " /"
             End If
-            Protokoll.WriteEntry("  " & CType(BPDBFFeld, AutoField).Name & " - " & CType(BPDBFFeld, AutoField).Info & " (" & CType(BPDBFFeld, AutoField).FieldType & ")" & AccTest, 999)
+            Protokoll.WriteEntry("  " & BPDBFFeld.Name & " - " & BPDBFFeld.Info & " (" & BPDBFFeld.FieldType & ")" & AccTest, 999)
         Next
     End Sub
 

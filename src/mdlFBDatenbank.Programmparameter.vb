@@ -334,22 +334,19 @@ Partial Module mdlFBDatenbank
     ''' </summary>
     Function FBHashGetProgrammParameter(ByVal Parametername As String, ByVal Datentyp As FBProgramParameterType) As Object
 
-        Dim DDX As Object
         Dim DDY As Object
 
         If FBHashProgrammParameter.ContainsKey(Parametername) = False Then
             DDY = FBGetProgrammParameter(Parametername, Datentyp)
             Try
                 ' A failed Add is ignored. The value just read is still returned.
-                FBHashProgrammParameter.Add(Parametername, CObj(DDY))
-                DDX = DDY
+                FBHashProgrammParameter.Add(Parametername, DDY)
             Catch ex As Exception
 
             End Try
             Return DDY
         Else
-            DDX = FBHashProgrammParameter.Item(Parametername)
-            Return DDX
+            Return FBHashProgrammParameter.Item(Parametername)
         End If
 
     End Function

@@ -43,7 +43,6 @@ Partial Module mdlFBDatenbank
         End If
         Dim Nummer As Long
         Dim i As Integer
-        Dim Ergebnis As Long
         Dim Befehl As FbCommand
         Dim SQL As String
         ' MaxNummer is taken before the generator is advanced, so both values compare against the
@@ -96,8 +95,7 @@ Partial Module mdlFBDatenbank
         Catch ex As Exception
         End Try
         FB_EXECUTE = False
-        Ergebnis = Nummer
-        Return Ergebnis
+        Return Nummer
     End Function
 
     ' Felgroesse bestimmen
@@ -107,7 +105,6 @@ Partial Module mdlFBDatenbank
         Dim Befehl As FbCommand = Nothing
         Dim i As Integer
         Dim Reader As FbDataReader = Nothing
-        Dim Ergebnis As Integer
         Dim SQL As String
         Dim Groesse As Integer = 0
         Dim Schema As DataTable
@@ -181,18 +178,15 @@ Partial Module mdlFBDatenbank
             Befehl.Dispose()
         Catch ex As Exception
         End Try
-        Ergebnis = Groesse
-        Return Ergebnis
+        Return Groesse
     End Function
 
     ' Feldtyp (VARCHAR) anpassen
     Public Function FBFeldgroesse_Aendern(ByVal Tabellenname As String, ByVal Tabellenfeld As String, ByVal Neue_Groesse As Integer) As Boolean
-        Dim Ergebnis As Boolean
         Dim SQL As String
         SQL = "ALTER TABLE " & Tabellenname & "  ALTER COLUMN " & Tabellenfeld & " TYPE VARCHAR(" & CStr(Neue_Groesse) & ");"
         ' Always runs on the default connection, with the names unquoted.
-        Ergebnis = FBExecuteSQLNonQuery(SQL, Nothing)
-        Return Ergebnis
+        Return FBExecuteSQLNonQuery(SQL, Nothing)
     End Function
 
     ' - ein Feldinhalt generieren

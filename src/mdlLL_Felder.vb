@@ -391,7 +391,6 @@ Module mdlLL_Felder
             FBCon = FB_Tabellen
         End If
         Dim strSuche As String
-        Dim strErg As String
         ' -100 means no subshop filter. Any other value restricts the lookup to that subshop.
         If Subshop = -100 Then
             strSuche = "Select Feldzuweisung from feldzuweisungen where Feldname='" & Replace(Feldname, "'", "''") & "' and zieltabelle='" & Replace(Zieltabelle, "'", "''") & "' and upper(inaktiv)<>'TRUE' and invisible=0;"
@@ -399,8 +398,7 @@ Module mdlLL_Felder
             strSuche = "Select Feldzuweisung from feldzuweisungen where Feldname='" & Replace(Feldname, "'", "''") & "' and zieltabelle='" & Replace(Zieltabelle, "'", "''") & "' and upper(inaktiv)<>'TRUE' and invisible=0 "
             strSuche &= " and subshop = " & Subshop.ToString & ";"
         End If
-        strErg = FBGetOneStringValue(strSuche, "", FBCon)
-        Return strErg
+        Return FBGetOneStringValue(strSuche, "", FBCon)
     End Function
     Public Function GetUsedIdentifiers(ByVal Zieltabelle As String, ByVal Feldname As String) As List(Of String)
         Dim sSql As String

@@ -8,7 +8,6 @@ Module mdlRTF2HTML
         If RTFtext = "" Then Return ""
         Dim return_html As String
         Dim rtfConv As RtfToHtml = New RtfToHtml()
-        Dim result_html As String
         Dim i As Integer
         Dim RTFSplitSTRING() As String
         RTFSplitSTRING = Split(RTFtext, "{\rtf1\")
@@ -33,8 +32,7 @@ Module mdlRTF2HTML
         For i = 0 To RTFSplitSTRING.Length - 1
             If RTFSplitSTRING(i).Length > 0 Then
                 RTFSplitSTRING(i) = "{\rtf1\" & RTFSplitSTRING(i)
-                result_html = rtfConv.ConvertString(RTFSplitSTRING(i))
-                return_html = return_html & result_html
+                return_html = return_html & rtfConv.ConvertString(RTFSplitSTRING(i))
             End If
         Next
         return_html = Replacestr(return_html, vbNewLine, "")
