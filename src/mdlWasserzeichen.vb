@@ -449,11 +449,8 @@ Module mdlWasserzeichen
             Return Nothing
         End If
 
-        objCopyOfWMLogo = New Bitmap(CType(Wasserzeichen.LOGOBILD, Image))
-
         'Kopie des Wasserzeichenlogos im Verhältnis zum Originalbild skalieren
 
-        objCopyOfWMLogo.Dispose()
         objCopyOfWMLogo = WatermarkScaleImage()
 
         ' auf das Bild 'objWatermarkImage' zeichnen die Instanz erzeugen
