@@ -319,8 +319,10 @@ Fehler:
             Protokoll.WriteEntryProcedure(Meldung, 999)
         End If
 
-        FBcsb.UserID = "SYSDBA"
-        FBcsb.Password = "masterkey"
+        ' Benutzer und Kennwort der eigenen Datenbank aus der INI Datei ([Database] FBUser=, FBPassword=);
+        ' ohne Eintrag gelten die bisherigen Werte.
+        FBcsb.UserID = New INIAccess().INIRead(ININAME, "Database", "FBUser", "SYSDBA")
+        FBcsb.Password = New INIAccess().INIRead(ININAME, "Database", "FBPassword", "masterkey")
         FBcsb.Dialect = 3
 
     End Sub

@@ -11,6 +11,18 @@ Public Class DatenbankTests
         For Each tabelle In {"APPPARAMETER", "FELDZUWEISUNGEN", "SYNC_N_ARTIKEL", "SYNC_A_ARTIKEL", "USER_DUBLETTE", "BPFELDER"}
             Assert.True(FBExistsTable(tabelle, FB_Tabellen), tabelle)
         Next
+        Assert.Equal("SYSDBA", FBcsb.UserID)
+        ' Benutzer und Kennwort, die in der INI stehen, gelten statt der eingebauten.
+        Dim ini = CommonAppDataFolder & "\Datenbank\BrareNo.INI"
+        Dim bisher = File.ReadAllText(ini)
+        Try
+            File.AppendAllText(ini, vbLf & "FBUser=BRARENO_ADMIN" & vbLf & "FBPassword=anders" & vbLf)
+            FB_Database_Connectionstring()
+            Assert.Equal({"BRARENO_ADMIN", "anders"}, {FBcsb.UserID, FBcsb.Password})
+        Finally
+            File.WriteAllText(ini, bisher)
+            FB_Database_Connectionstring()
+        End Try
     End Sub
 
     <Fact>
