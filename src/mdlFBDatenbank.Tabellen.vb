@@ -257,7 +257,8 @@ Partial Module mdlFBDatenbank
             Case FBFeldtypen.TIMESTAMP
                 SQL &= "TIMESTAMP"
             Case FBFeldtypen.BYTE
-                SQL &= "BYTE"
+                ' Firebird has no BYTE type; a byte is stored as SMALLINT.
+                SQL &= "SMALLINT"
             Case FBFeldtypen.MEMO
                 SQL &= "BLOB SUB_TYPE TEXT SEGMENT SIZE 20;"
         End Select

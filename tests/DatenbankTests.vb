@@ -30,6 +30,14 @@ Public Class DatenbankTests
         ShopDatenbankOeffnen()
         Assert.Equal(ConnectionState.Open, FB_CON_byzo.State)
         Assert.Equal(ShopDatenbank, New FirebirdSql.Data.FirebirdClient.FbConnectionStringBuilder(FB_CON_byzo.ConnectionString).Database)
+        ' FBCreateTableField (wie beim Verbinden auf dieser Seite) auch für ein Feld vom Typ BYTE,
+        ' den Firebird nicht kennt.
+        Assert.True(FBExecuteSQLNonQuery("CREATE TABLE FELDTYPEN_PROBE (ID INTEGER)", FB_CON_byzo))
+        Try
+            Assert.True(FBCreateTableField("FELDTYPEN_PROBE", "WERT", FBFeldtypen.BYTE, True, 0, False, FB_CON_byzo))
+        Finally
+            FBExecuteSQLNonQuery("DROP TABLE FELDTYPEN_PROBE", FB_CON_byzo)
+        End Try
     End Sub
 
 End Class
