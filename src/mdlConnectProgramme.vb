@@ -457,7 +457,7 @@ Module mdlConnectProgramme
 
             BPVorgangarchiv.Indices("WSHOPID").Select()
             BPVorgangarchiv.SetKey()
-            BPVorgangarchiv.Fields("WSHOPID").AsString = "ASCF:" & ShopOrderID
+            BPVorgangarchiv.Fields("WSHOPID").AsString = "ASCF:" & ShopOrderID.Trim
             BPVorgangarchiv_Art.AsInteger = VART
 
 
